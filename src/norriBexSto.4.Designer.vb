@@ -1,0 +1,4 @@
+Partial Class norriBexSto
+    Inherits System.Windows.Forms.Form
+
+End Class
