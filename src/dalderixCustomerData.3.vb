@@ -560,48 +560,5 @@ Partial Public Class dalderixCustomerData
         End Try
     End Sub
 
-    ''' <summary>
-    ''' Keeps a one-line, comma-delimited list of recent values, newest first, in the form
-    ''' ",a,b,c,".
-    ''' </summary>
-    Public Function WriteUnitData(ByVal Strt1 As String, ByVal Strt2 As String)
-        Dim st2 As String
-        ' Wrapping the value in commas matches whole entries only, so "ab" is not found inside
-        ' ",xab,".
-        st2 = "," & Strt2 & ","
-        Dim fx As StreamWriter
-        Dim iLastIndex As Integer
-        If File.Exists(Strt1) = False Then
-            ' A missing file starts the list with this value alone.
-            fx = New StreamWriter(Strt1, False, System.Text.Encoding.UTF8)
-            fx.WriteLine(st2)
-            fx.Close()
-        Else
-            Dim sr22 As StreamReader
-            sr22 = New StreamReader(Strt1, System.Text.Encoding.Default)
-            Filler = sr22.ReadLine().ToString()
-            sr22.Close()
-            ' A new value is put in front, so ",new" plus ",a,b," gives ",new,a,b,".
-            If Filler.IndexOf(st2) < 0 Then
-                Filler = "," & Strt2 & Filler
-                ' Above 300 characters the last entry is cut. Searching back from Length - 2 skips
-                ' the closing comma and finds the comma before the final entry, so ",new,a,b,"
-                ' becomes ",new,a,". Only one entry is dropped per call.
-                If Filler.Length > 300 Then
-                    iLastIndex = Filler.LastIndexOf(",", Filler.Length - 2)
-                    Filler = Filler.Substring(0, iLastIndex + 1)
-                End If
-                fx = New StreamWriter(Strt1, False, System.Text.Encoding.UTF8)
-                fx.WriteLine(Filler)
-                fx.Close()
-            ElseIf Filler.IndexOf(st2) > 0 Then
-                Filler = Filler.Replace(st2, ",")
-                Filler = "," & Strt2 & Filler
-                fx = New StreamWriter(Strt1, False, System.Text.Encoding.UTF8)
-                fx.WriteLine(Filler)
-                fx.Close()
-            End If
-        End If
-    End Function
 
 End Class

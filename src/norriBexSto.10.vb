@@ -108,9 +108,9 @@ Partial Public Class norriBexSto
             OpenTextDir1a = OpenDataDirTemp & "\ProductSearchtext.txt"
             Sw6 = New StreamWriter(OpenTextDir1a, False, System.Text.Encoding.UTF8)
             If CheckBox4.Checked = True Then
-                SearchTextWord = Year(m_picker3.Value) & "/" & Month(m_picker3.Value()) & "/" & Day(m_picker3.Value) & "," & Year(m_picker4.Value) & "/" & Month(m_picker4.Value()) & "/" & Day(m_picker4.Value) & "~1"
+                SearchTextWord = Year(m_picker3.Value) & "/" & Month(m_picker3.Value()) & "/" & m_picker3.Value.Day() & "," & Year(m_picker4.Value) & "/" & Month(m_picker4.Value()) & "/" & m_picker4.Value.Day() & "~1"
             Else
-                SearchTextWord = Year(m_picker3.Value) & "/" & Month(m_picker3.Value()) & "/" & Day(m_picker3.Value) & "," & Year(m_picker4.Value) & "/" & Month(m_picker4.Value()) & "/" & m_picker4.Value.Day() & "~0"
+                SearchTextWord = Year(m_picker3.Value) & "/" & Month(m_picker3.Value()) & "/" & m_picker3.Value.Day() & "," & Year(m_picker4.Value) & "/" & Month(m_picker4.Value()) & "/" & m_picker4.Value.Day() & "~0"
             End If
             ' The first line is written as text~start y/m/d,end y/m/d~flag, where the flag is 1
             ' when the date filter was on and 0 when off. These dates are not zero-padded.

@@ -7,9 +7,6 @@ Partial Public Class norriBexSto
 #Region " Windows Form Designer generated code "
 
 #End Region
-	Private OpenTextDir1b As String
-	Private OpenTextDir1c As String
-	Private OpenTextDir3 As String
 
 
 	Private Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem4.Click

@@ -1,0 +1,112 @@
+Imports System.IO
+
+Partial Public Class norriBexSto
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Looks for the key in OpenTextDir1 with DirS0 set to the record. Returns -2 when the key is
+    ''' there (LView3 = its offset), else the offset of the first record that sorts after the key,
+    ''' or -1 when none does.
+    ''' </summary>
+    Public Function FillerWriteFile22(ByVal FSno As String, ByVal record As String) As Integer
+        Dim Result As Integer = -1
+        DirS0 = record
+        ShowWaitCursor()
+        If ButtomRecord >= 0 And File.Exists(OpenTextDir1) Then
+            Dim Data2 As Byte() = RecordBytes(OpenTextDir1)
+            Dim fillerSeq1 As Byte() = System.Text.Encoding.UTF8.GetBytes(FSno)
+            Result = FindSequence(Data2, fillerSeq1)
+            If Result >= 0 Then
+                LView3 = 3 + Result
+                Return -2
+            End If
+            Result = FindSequence1(Data2, fillerSeq1)
+            If Result >= 0 Then Result += 3
+        End If
+        Return Result
+    End Function
+
+    ''' <summary>
+    ''' The search of FillerWriteFile22 for the key of the selected record, with that record as
+    ''' DirS0; FSno is not used.
+    ''' </summary>
+    Public Function FillerWriteFile21(ByVal FSno As String) As Integer
+        Return FillerWriteFile22(FillerSeqNotext, EditFillerText)
+    End Function
+
+    ''' <summary>
+    ''' Sets LView4 to the byte offset of the next "^" after pg3, the start of the following
+    ''' record, or to the file length when no record follows.
+    ''' </summary>
+    Public Function FillerWriteFile4(ByVal pg3 As Integer) As String
+        Dim Data1 As Byte() = File.ReadAllBytes(OpenTextDir1)
+        LView4 = Array.IndexOf(Data1, CByte(AscW("^")), pg3 + 1)
+        If LView4 < 0 Then LView4 = Data1.Length
+    End Function
+
+    ''' <summary>
+    ''' Writes OpenTextDir1b as bytes 0 to pg3 of OpenTextDir1, then DirS0 and CRLF when LView2 is
+    ''' 1, then the bytes from LView4 on. A negative pg3 writes nothing.
+    ''' </summary>
+    Public Function FillerWriteFile3(ByVal pg3 As Integer) As String
+        If File.Exists(OpenTextDir1b) Then File.Delete(OpenTextDir1b)
+        If pg3 >= 0 Then
+            Dim dirstr As String = Nothing
+            If LView2 = 1 Then dirstr = DirS0
+            SpliceFile(OpenTextDir1, OpenTextDir1b, pg3, dirstr, LView4)
+        End If
+    End Function
+
+    ''' <summary>
+    ''' Writes OpenTextDir1b as OpenTextDir1 with DirS0 and CRLF inserted at byte pg3, or appended
+    ''' when pg3 is negative.
+    ''' </summary>
+    Public Function FillerWriteFile1(ByVal pg3 As Integer) As String
+        SpliceFile(OpenTextDir1, OpenTextDir1b, pg3, DirS0, pg3)
+    End Function
+
+    ''' <summary>
+    ''' Checks the item in the entry fields before its line is written: 0 when it can be written,
+    ''' else 1 after saying why.
+    ''' </summary>
+    Function WritePro(ByVal Wp As Short) As Short
+        Dim ProductNo As String = Trim(TextBox7.Text)
+        If ProductNo = "" Then
+            Filler = FillerSeqNoAdd("Please input ", ThisYear) & FillerSeqNoAdd("ProductNo", ThisYear)
+        ElseIf ProductNo.Length > 16 Then
+            Filler = FillerSeqNoAdd("ProductNo", ThisYear) & " " & FillerSeqNoAdd("Up to 16 characters", ThisYear)
+        Else
+            Return 0
+        End If
+        MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+        Return 1
+    End Function
+
+    ''' <summary>
+    ''' Opens the selected record on the entry screen for editing, under MainMenu7.
+    ''' </summary>
+    Function EditMode()
+        ReadData(EditFillerText)
+        Panel1.Location = New Point(0, 0)
+        Panel1.Visible = True
+        Panelp2.Visible = False
+        Tab5 = 7
+        Me.Text = FillerMeText
+        Menu = MainMenu7
+        MenuItem76.Text = FillerSeqNoAdd("Done", ThisYear)
+        MenuItem77.Text = FillerSeqNoAdd("Menu", ThisYear)
+        MenuItem4.Text = FillerSeqNoAdd("Update", ThisYear)
+        MenuItem34.Text = FillerSeqNoAdd("Add Item", ThisYear)
+        MenuItem36.Text = FillerSeqNoAdd("Update Item", ThisYear)
+        MenuItem47.Text = FillerSeqNoAdd("Insert Item", ThisYear)
+        MenuItem48.Text = FillerSeqNoAdd("Delete Item", ThisYear)
+        MenuItem85.Text = FillerSeqNoAdd("Image", ThisYear)
+        MenuItem10.Text = FillerSeqNoAdd("Import photograph", ThisYear)
+        MenuItem41.Text = FillerSeqNoAdd("View image", ThisYear)
+        MenuItem39.Text = FillerSeqNoAdd("Import image file", ThisYear)
+        MenuItem42.Text = FillerSeqNoAdd("Delete image", ThisYear)
+        MenuItem86.Text = FillerSeqNoAdd("Price history(customer)", ThisYear)
+        MenuItem87.Text = FillerSeqNoAdd("Price history(All)", ThisYear)
+    End Function
+
+End Class
