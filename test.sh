@@ -8,10 +8,11 @@ if ! command -v mono >/dev/null || ! command -v xvfb-run >/dev/null || ! command
 fi
 dotnet build tests/NorriBex.Tests.vbproj -nologo -v q || exit 1
 runner="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe"
+log=$(mktemp)
 export MONO_IOMAP=all
-xvfb-run -a mono "$runner" tests/bin/Debug/net48/NorriBex.Tests.dll | tee /tmp/norribex-tests.log
+xvfb-run -a mono "$runner" tests/bin/Debug/net48/NorriBex.Tests.dll | tee "$log"
 status=${PIPESTATUS[0]}
-summary=$(grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*, Skipped: [0-9]*' /tmp/norribex-tests.log | tail -1)
+summary=$(grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*, Skipped: [0-9]*' "$log" | tail -1)
 total=$(echo "$summary" | sed 's/Total: \([0-9]*\).*/\1/'); errors=$(echo "$summary" | sed 's/.*Errors: \([0-9]*\).*/\1/')
 failed=$(echo "$summary" | sed 's/.*Failed: \([0-9]*\).*/\1/'); skipped=$(echo "$summary" | sed 's/.*Skipped: \([0-9]*\).*/\1/')
 [ -n "$summary" ] || { echo "0 passed, 1 failed"; exit 1; }
