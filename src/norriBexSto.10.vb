@@ -158,6 +158,8 @@ Partial Public Class norriBexSto
             ' The temporary file is overwritten on every search and gets one line per matching
             ' record.
             Sw5 = New StreamWriter(OpenDataDirData & "\DalderixProductDataTemp.txt", False, System.Text.Encoding.UTF8)
+            ' Its lines end in CRLF as the sales file's do: ComputeLength counts the CRs.
+            Sw5.NewLine = vbCrLf
             ' There are four paths: text only with case folding, text only with exact bytes, text
             ' and date range where text hits are then filtered by date, and date range only, read
             ' line by line.

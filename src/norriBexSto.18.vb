@@ -109,4 +109,48 @@ Partial Public Class norriBexSto
         MenuItem87.Text = FillerSeqNoAdd("Price history(All)", ThisYear)
     End Function
 
+    ''' <summary>
+    ''' Opens the search screen: Panel312 with the search text, its history button and the period,
+    ''' under MainMenu312. The list's counts are kept for Done (Com316616), and a missing search
+    ''' history starts with the code's own default list.
+    ''' </summary>
+    Private Sub MenuItem9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem9.Click
+        Dc1 = DataLong
+        PAllcount = ButtomRecord
+        Pcount = ButtomRecord6
+        LPos1 = LGrid1
+        Tab6 = 309
+        If File.Exists(OpenDataDirTemp & "\ProductSearchtext.txt") = False Then
+            Dim Sw As New StreamWriter(OpenDataDirTemp & "\ProductSearchtext.txt", False, System.Text.Encoding.UTF8)
+            Sw.WriteLine("")
+            Sw.WriteLine(",Search,text,")
+            Sw.Close()
+        End If
+        ListView1.Visible = False
+        TextBox312.Visible = True
+        Label312.Visible = True
+        Button11.Visible = True
+        Label314.Visible = True
+        m_picker3.Visible = True
+        m_picker4.Visible = True
+        CheckBox4.Visible = True
+        Panel312.Location = New Point(0, 0)
+        Panel312.Visible = True
+        Panelp2.Visible = False
+        Menu = MainMenu312
+        MenuItem312.Text = FillerSeqNoAdd("Done", ThisYear)
+        MenuItem313.Text = FillerSeqNoAdd("Search", ThisYear)
+        TextBox312.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' Done on the search screen: back to the list as it was left.
+    ''' </summary>
+    Private Sub MenuItem312_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem312.Click
+        Panel312.Visible = False
+        Panelp2.Visible = True
+        Menu = MainMenu1
+        Label22.Focus()
+    End Sub
+
 End Class
