@@ -83,6 +83,25 @@ Partial Public Class norriBexSto
     End Function
 
     ''' <summary>
+    ''' The report's Menu > Export: the export screen for the report's rows (Tab2 65).
+    ''' </summary>
+    Private Sub MenuItem65_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem65.Click
+        Tab2 = 65
+        ExportScr()
+    End Sub
+
+    ''' <summary>
+    ''' Scrolls the report: the row at the bar's value comes to the top and is picked.
+    ''' InitDraw33 sets GotNo1 to 1 while it moves the bar; an empty report has no rows to show.
+    ''' </summary>
+    Private Sub VScrollBar4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VScrollBar4.ValueChanged
+        If GotNo1 = 0 And VScrollBar4.Value < ArList.Count Then
+            ACountd1 = VScrollBar4.Value
+            InitDraw33()
+        End If
+    End Sub
+
+    ''' <summary>
     ''' Opens the selected record on the entry screen for editing, under MainMenu7.
     ''' </summary>
     Function EditMode()

@@ -220,9 +220,10 @@ Partial Public Class norriBexSto
     End Function
     Private Sub TreeView1_AfterSelect(ByVal sender As Object, ByVal e As TreeViewEventArgs) Handles TreeView1.AfterSelect
         FullDir = e.Node.FullPath.ToString
-        ' Paths under "My Documents" are rooted at FillerDir2, all others at FillerDir0.
+        ' Paths under "My Documents" are rooted at the user's documents folder, all others at
+        ' FillerDir0.
         If FullDir.IndexOf("My Documents") >= 0 Then
-            FillerDir = FillerDir2 & "\" & FullDir
+            FillerDir = FullDir.Replace("My Documents", Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments))
         Else
             FillerDir = FillerDir0 & "\" & FullDir
         End If

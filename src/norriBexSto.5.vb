@@ -487,6 +487,7 @@ Partial Public Class norriBexSto
                                         Else
                                             fldArray(field) = str5.Substring(findcomma, pFil - findcomma)
                                         End If
+                                        Dist = fldArray(field)
                                         field = field + 1
                                         findcomma = pFil + 1
                                     End If
@@ -585,6 +586,7 @@ Partial Public Class norriBexSto
                                         Else
                                             fldArray(field) = str5.Substring(findcomma, pFil - findcomma)
                                         End If
+                                        Dist = fldArray(field)
                                         field = field + 1
                                         findcomma = pFil + 1
                                     End If

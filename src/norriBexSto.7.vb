@@ -69,8 +69,8 @@ Partial Public Class norriBexSto
         Loop
         Sr31.Close()
         ' Drops the last character of OpenDataDir, which is assumed to be a trailing separator, so
-        ' that the last path segment can be taken as the folder name.
-        FillerDir0 = OpenDataDir.Substring(0, OpenDataDir.Length - 1)
+        ' that the last path segment can be taken as the folder name; "/" is written as "\".
+        FillerDir0 = OpenDataDir.Substring(0, OpenDataDir.Length - 1).Replace("/", "\")
         FillerDirName = FillerDir0.Substring(FillerDir0.LastIndexOf("\") + 1)
         Dim Dir1 As DirectoryInfo = New DirectoryInfo(FillerDir0)
         FillerDir = FillerDir0
@@ -90,7 +90,7 @@ Partial Public Class norriBexSto
         For Each DirectorySt In listDirectory
             TreeView1.Nodes.Item(0).Nodes.Add(DirectorySt.Name.ToString())
         Next
-        FillerDir2 = "\My Documents"
+        FillerDir2 = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
         Dim Dir2 As New DirectoryInfo(FillerDir2)
         Dim listDirectory2 As DirectoryInfo() = Dir2.GetDirectories("*")
         Dim DirectorySt2 As DirectoryInfo

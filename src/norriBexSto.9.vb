@@ -24,7 +24,7 @@ Partial Public Class norriBexSto
         Dim a1 As Integer
         Dim a2 As Integer
         Dim a3 As Integer
-        Dim a4 As Integer
+        Dim a4 As Double
         Dim a5 As Integer
         Dim Count1 As Integer
         Dim Count2 As Integer
@@ -443,9 +443,7 @@ Partial Public Class norriBexSto
 
                                     Reclen1 = NSr1.IndexOf("|")
                                     ' For Sht1 = 0 only records whose amount at 85 is positive are
-                                    ' listed. a4 is an Integer, so the quotient is rounded: a
-                                    ' field of "000000000040" gives 0.4, which rounds to 0, and
-                                    ' the record is skipped.
+                                    ' listed.
                                     a4 = CLng(NSr1.Substring(85, 12)) / 100
                                     a5 = Mysta2.Length
 
