@@ -91,12 +91,24 @@ Partial Public Class norriBexSto
     End Sub
 
     ''' <summary>
-    ''' Scrolls the report: the row at the bar's value comes to the top and is picked.
+    ''' Scrolls the report: the row at the bar's value comes to the top of the page.
     ''' InitDraw33 sets GotNo1 to 1 while it moves the bar; an empty report has no rows to show.
     ''' </summary>
     Private Sub VScrollBar4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VScrollBar4.ValueChanged
         If GotNo1 = 0 And VScrollBar4.Value < ArList.Count Then
             ACountd1 = VScrollBar4.Value
+            InitDraw33()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' A tap on a report row picks it. DataDraw1 draws the rows 18 pixels high under a heading
+    ''' band of the same height, ten to a page.
+    ''' </summary>
+    Private Sub PictureBox7_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox7.MouseDown
+        Dim row As Integer = e.Y \ 18 - 1
+        If row >= 0 And row < 10 And ACountd1 + row < ArList.Count Then
+            AUpButtom = row
             InitDraw33()
         End If
     End Sub

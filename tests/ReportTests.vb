@@ -43,7 +43,7 @@ Public Class ReportTests
 
     <Fact>
     Public Sub InvoiceTotalReportsListAndTotalTheInvoicesBetweenTheDatesAndDoneReturnsToThePickedOne()
-        Using app = Report("MenuItem23", 1, New Date(2026, 12, 1), New Date(2026, 12, 31))
+        Using app = Report("MenuItem23", 0, New Date(2026, 12, 1), New Date(2026, 12, 31))
             Assert.True(CType(app.Member("Panel8"), Panel).Visible)
             Assert.Equal("Reports", app.Form.Text)
 
@@ -57,16 +57,18 @@ Public Class ReportTests
             Next
             app.Click("MenuItem714")
             CType(app.Member("m_picker1"), DateTimePicker).Value = New Date(2025, 1, 1)
-            app.Click("MenuItem66")
-            Assert.Equal({"C001", "C001", "C002", "C002"}, Rows(app).Select(Function(r) r.Substring(0, 4)))
+            app.Click("MenuItem64")
+            Assert.Equal({"20251205C002", "20261201C001", "20261203C002", "20261210C001"}, Rows(app).Select(Function(r) r.Substring(0, 12)))
             Assert.Equal("475.50", DisPlayNo(15))
 
+            ' Scrolled down a row, then the second row of the page tapped: the third invoice.
             CType(app.Member("VScrollBar4"), VScrollBar).Value = 1
-            Assert.Equal("Reports2/4", app.Form.Text)
+            app.Tap("PictureBox7", 20, 2 * 18 + 5)
+            Assert.Equal("Reports3/4", app.Form.Text)
             app.Click("MenuItem24")
             Assert.True(CType(app.Member("Panelp2"), Panel).Visible)
-            Assert.Equal("^20261210120000", app.Member("FillerSeqNotext"))
-            Assert.Equal("Invoice3/3", app.Form.Text)
+            Assert.Equal("^20261203090000", app.Member("FillerSeqNotext"))
+            Assert.Equal("Invoice2/3", app.Form.Text)
             Assert.Empty(app.Messages)
         End Using
     End Sub
