@@ -9,12 +9,11 @@ Public Class ReportTests
             FormDriver.SalesRecord("20261210120000", "C001", "Acme Ltd", 75, 74.6, FormDriver.Item("P001", 1, 75)))
     End Sub
 
-    ''' <summary>Opens Sales2026, picks its invoice on the given list row and opens the report screen.</summary>
-    Private Shared Function Report(ByVal menu As String, ByVal row As Integer, ByVal first As Date, ByVal last As Date) As FormDriver
+    ''' <summary>Opens Sales2026 (its first invoice, Acme's, picked) and the report screen.</summary>
+    Private Shared Function Report(ByVal menu As String, ByVal first As Date, ByVal last As Date) As FormDriver
         Dim app As New FormDriver(prepare:=AddressOf Sales)
         app.Type("TextBox10", "Sales2026")
         app.Click("MenuItem15")
-        app.Tap("PictureBox3", 20, 10 + row * 48)
         app.Click(menu)
         CType(app.Member("m_picker1"), DateTimePicker).Value = first
         CType(app.Member("m_picker2"), DateTimePicker).Value = last
@@ -43,7 +42,7 @@ Public Class ReportTests
 
     <Fact>
     Public Sub InvoiceTotalReportsListAndTotalTheInvoicesBetweenTheDatesAndDoneReturnsToThePickedOne()
-        Using app = Report("MenuItem23", 0, New Date(2026, 12, 1), New Date(2026, 12, 31))
+        Using app = Report("MenuItem23", New Date(2026, 12, 1), New Date(2026, 12, 31))
             Assert.True(CType(app.Member("Panel8"), Panel).Visible)
             Assert.Equal("Reports", app.Form.Text)
 
@@ -75,7 +74,7 @@ Public Class ReportTests
 
     <Fact>
     Public Sub ItemLineReportsListTheItemLinesOfTheFocusedCustomer()
-        Using app = Report("MenuItem8", 0, New Date(2026, 12, 1), New Date(2026, 12, 31))
+        Using app = Report("MenuItem8", New Date(2026, 12, 1), New Date(2026, 12, 31))
             Assert.Equal("Reports(Focus of customer)", app.Form.Text)
             For Each menu As String In {"MenuItem70", "MenuItem72", "MenuItem73", "MenuItem75", "MenuItem78", "MenuItem79", "MenuItem97", "MenuItem98", "MenuItem100"}
                 app.Click(menu)
@@ -90,7 +89,7 @@ Public Class ReportTests
 
     <Fact>
     Public Sub AReportWithNothingBetweenTheDatesSaysDataNotFound()
-        Using app = Report("MenuItem23", 0, New Date(2027, 1, 1), New Date(2027, 1, 31))
+        Using app = Report("MenuItem23", New Date(2027, 1, 1), New Date(2027, 1, 31))
             app.Click("MenuItem64")
             Assert.Empty(Rows(app))
             Assert.Equal({"Data not found"}, app.Messages)
@@ -99,7 +98,7 @@ Public Class ReportTests
 
     <Fact>
     Public Sub ExportWritesTheReportRowsAsTextCsvOrXmlAndDoneReturnsToTheReport()
-        Using app = Report("MenuItem23", 0, New Date(2026, 12, 1), New Date(2026, 12, 31))
+        Using app = Report("MenuItem23", New Date(2026, 12, 1), New Date(2026, 12, 31))
             app.Click("MenuItem70")
             app.Click("MenuItem65")
             Assert.True(CType(app.Member("Panel5"), Panel).Visible)
@@ -157,7 +156,7 @@ Public Class ReportTests
 
     <Fact>
     Public Sub MailingTheExportHandsTheFileJustWritten()
-        Using app = Report("MenuItem23", 0, New Date(2026, 12, 1), New Date(2026, 12, 31))
+        Using app = Report("MenuItem23", New Date(2026, 12, 1), New Date(2026, 12, 31))
             Dim subject As String = "Report " & Guid.NewGuid().ToString("N")
             File.WriteAllLines(Path.Combine(app.DataDir, "Data", "MailAddressSales2.txt"), {"office@shop.example", subject, "The report"})
             app.Click("MenuItem64")
