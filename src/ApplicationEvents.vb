@@ -4,7 +4,8 @@ Namespace My
 
     ''' <summary>
     ''' The start: the data folder that the exe's .config names (a NorriBex folder in the user's
-    ''' documents when it names none), then the invoice form.
+    ''' documents when it names none), then the invoice form, or the customer form when the
+    ''' argument is "customer".
     ''' </summary>
     Partial Friend Class MyApplication
 

@@ -51,10 +51,12 @@ Public Module NorriBexShared
     End Sub
 
     ''' <summary>
-    ''' The form the program starts on, once the data folder is set and made.
+    ''' The form the program starts on, once the data folder is set and made: the customer form
+    ''' when the first argument is "customer", else the invoice form.
     ''' </summary>
     Public Function StartForm(ByVal dataFolder As String, ByVal args As IList(Of String)) As Form
         SetDataDir(dataFolder)
+        If args.Count > 0 AndAlso args(0) = "customer" Then Return New dalderixCustomerData()
         Return New norriBexSto()
     End Function
 

@@ -91,7 +91,7 @@ Partial Public Class dalderixCustomerData
         subtxt = System.Text.Encoding.UTF8.GetBytes(vbCr)
         Dim submax As Byte() = New Byte(1) {}
         submax = System.Text.Encoding.UTF8.GetBytes(vbLf)
-        Dim CalculatorStr As Single
+        Dim CalculatorStr As Double
         Dim YMDData As String
         Try
             Dim dtDate As System.DateTime

@@ -98,10 +98,10 @@ NotDoRead34:
     End Function
     Private Sub TreeView1_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView1.AfterSelect
         FullDir = e.Node.FullPath.ToString
-        ' A path containing "My Documents" anywhere is rooted under FillerDir2, and every other
-        ' path under FillerDir0.
+        ' A path containing "My Documents" anywhere is the documents folder FillerDir2 and what
+        ' follows that node, and every other path is rooted under FillerDir0.
         If FullDir.IndexOf("My Documents") >= 0 Then
-            FillerDir = FillerDir2 & "\" & FullDir
+            FillerDir = FillerDir2 & FullDir.Substring(12)
         Else
             FillerDir = FillerDir0 & "\" & FullDir
         End If

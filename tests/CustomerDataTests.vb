@@ -1,0 +1,198 @@
+Imports System.Text
+
+Public Class CustomerDataTests
+
+    Private Shared ReadOnly Customer As String() = {"customer"}
+    Private Const CustomerFile As String = "Data/DalderixCustomerData.txt"
+
+    ''' <summary>A customer record in the file's layout.</summary>
+    Private Shared Function Record(ByVal no As String, ByVal name As String) As String
+        Return "^" & no & " ~" & name & "~Ann Lee~Buyer~555-0100~555-0101~1 Main St~ann@acme.example~~Cash~30~1,000.00~500.00~19800102~Good~"
+    End Function
+
+    ''' <summary>A preparation that writes the customer file with these numbers, in order.</summary>
+    Private Shared Function Customers(ByVal ParamArray numbers As String()) As Action(Of String)
+        Return Sub(dataDir) File.WriteAllText(Path.Combine(dataDir, CustomerFile), String.Join(vbCrLf, numbers.Select(Function(n) Record(n, "Name " & n))) & vbCrLf, New UTF8Encoding(True))
+    End Function
+
+    Private Shared Function Numbers(ByVal count As Integer) As String()
+        Return Enumerable.Range(1, count).Select(Function(i) "C" & i.ToString("000")).ToArray()
+    End Function
+
+    Private Shared Function Photo(ByVal app As FormDriver, ByVal no As String) As String
+        Return Path.Combine(app.DataDir, "CustPhoto", no & ".jpg")
+    End Function
+
+    ''' <summary>Menu > New, the fields, then Done, which saves after its confirmation.</summary>
+    Private Shared Sub AddCustomer(ByVal app As FormDriver, ByVal no As String, ByVal name As String, Optional ByVal capital As String = "")
+        app.Click("MenuItem11")
+        app.Type("TextBox1", no)
+        app.Type("TextBox2", name)
+        app.Type("TextBox12", capital)
+        app.Answer(DialogResult.Yes)
+        app.Click("MenuItem68")
+    End Sub
+
+    Private Shared Function Keys(ByVal app As FormDriver) As String()
+        Return app.Lines(CustomerFile).Select(Function(l) l.Substring(0, l.IndexOf("~") + 1)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub TheListShowsTheLastCardsAndTheScrollBarMovesThroughThem()
+        Using app As New FormDriver(Customer, Customers(Numbers(12)))
+            Assert.True(CType(app.Member("Panelp2"), Panel).Visible)
+            Assert.NotNull(CType(app.Member("PictureBox3"), PictureBox).Image)
+            Assert.Equal("Customer12/12", app.Form.Text)
+            Assert.Equal("^C012 ~", app.Member("FillerSeqNotext"))
+
+            CType(app.Member("VScrollBar1"), VScrollBar).Value = 0
+            Assert.Equal("Customer5/12", app.Form.Text)
+            Assert.Equal(Record("C005", "Name C005"), app.Member("EditFillerText"))
+            Assert.Empty(app.Messages)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NewCustomersAreSavedInKeyOrderWithTheirAmounts()
+        Using app As New FormDriver(Customer)
+            AddCustomer(app, "C002", "Beta Co")
+            AddCustomer(app, "C001", "Acme Ltd", "250000.01")
+
+            Assert.Equal(New String() {"^C001 ~", "^C002 ~"}, Keys(app))
+            Assert.StartsWith("^C001 ~Acme Ltd~~~~~~~~~~250,000.01~0.00~", app.Lines(CustomerFile)(0))
+            Assert.Equal("Customer1/2", app.Form.Text)
+            Assert.True(CType(app.Member("Panelp2"), Panel).Visible)
+            Assert.Equal(New String() {"Do you want to save?", "Do you want to save?"}, app.Messages)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ANewCustomerIsRefusedForARepeatedNumberOrRefusedCharacters()
+        Using app As New FormDriver(Customer, Customers("C001"))
+            AddCustomer(app, "C001", "Again")
+            AddCustomer(app, "C0000000011", "Long")
+            AddCustomer(app, "C.1", "Dot")
+            AddCustomer(app, "C003", "Tilde~Co")
+
+            Assert.Equal(New String() {"Data repeat", "CustomerNo Up to 10 characters", "CustomerNo Don't including characters.(. and \ and / and * and &)", "Don't including characters.("" and * and | and ~)"}, app.Messages)
+            Assert.Equal(New String() {"^C001 ~"}, Keys(app))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheTrialStopsAtThirtyCustomers()
+        Using app As New FormDriver(Customer, Customers(Numbers(30)))
+            AddCustomer(app, "C031", "One more")
+            Assert.Equal(New String() {"The trail version is limited to 30 records"}, app.Messages)
+            Assert.Equal(30, Keys(app).Length)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditAndUpdateSaveTheCustomerAndANewNumberTakesItsPhoto()
+        Using app As New FormDriver(Customer, Customers("C001", "C002"))
+            File.WriteAllText(Photo(app, "C001"), "jpg")
+            app.Click("MenuItem3")
+            Assert.Equal("C001", app.Text("TextBox1"))
+            Assert.Equal("Ann Lee", app.Text("TextBox3"))
+            Assert.True(CType(app.Member("MenuItem23"), MenuItem).Enabled)
+
+            app.Type("TextBox2", "Acme Ltd")
+            app.Answer(DialogResult.Yes)
+            app.Click("MenuItem76")
+            Assert.StartsWith("^C001 ~Acme Ltd~Ann Lee~", app.Lines(CustomerFile)(0))
+
+            app.Click("MenuItem3")
+            app.Type("TextBox1", "C009")
+            app.Answer(DialogResult.Yes)
+            app.Click("MenuItem76")
+            Assert.Equal(New String() {"^C002 ~", "^C009 ~"}, Keys(app))
+            Assert.StartsWith("^C009 ~Acme Ltd~Ann Lee~", app.Lines(CustomerFile)(1))
+            Assert.False(File.Exists(Photo(app, "C001")))
+            Assert.True(File.Exists(Photo(app, "C009")))
+            Assert.Equal("Customer2/2", app.Form.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeleteRemovesTheCustomerAndItsPhotoAfterBothConfirmations()
+        Using app As New FormDriver(Customer, Customers("C001", "C002"))
+            File.WriteAllText(Photo(app, "C001"), "jpg")
+            app.Answer(DialogResult.Yes, DialogResult.Yes)
+            app.Click("MenuItem25")
+            Assert.Equal(New String() {"Do you want to delete?", "Do you want to delete again?"}, app.Messages)
+            Assert.Equal(New String() {"^C002 ~"}, Keys(app))
+            Assert.False(File.Exists(Photo(app, "C001")))
+            Assert.Equal("Customer1/1", app.Form.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeleteImageRemovesTheCustomersPhoto()
+        Using app As New FormDriver(Customer, Customers("C001"))
+            File.WriteAllText(Photo(app, "C001"), "jpg")
+            app.Click("MenuItem3")
+            app.Answer(DialogResult.Yes)
+            app.Click("MenuItem23")
+            Assert.False(File.Exists(Photo(app, "C001")))
+            Assert.False(CType(app.Member("MenuItem23"), MenuItem).Enabled)
+            Assert.Equal(1, Keys(app).Length)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExportWritesTheCustomersInThePickedFolderAndMailsThatFile()
+        Using app As New FormDriver(Customer, Customers("C001", "C002"))
+            app.Click("MenuItem8")
+            Assert.True(CType(app.Member("Panel5"), Panel).Visible)
+            Dim tree As TreeView = app.Member("TreeView1")
+            tree.SelectedNode = tree.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Temp")
+            app.Type("TextBox18", "cust")
+            For Each format As String In New String() {"CheckBox6", "CheckBox7", "CheckBox8"}
+                CType(app.Member(format), CheckBox).Checked = True
+                app.Answer(DialogResult.Yes)
+                app.Click("MenuItem108")
+            Next
+            Dim txt As String() = app.Lines("Temp/cust.txt")
+            Assert.Equal(2, txt.Length)
+            Assert.StartsWith("C001 " & vbTab & "Name C001" & vbTab & "Ann Lee", txt(0))
+            Assert.Contains(vbTab & "1980/1/2" & vbTab, txt(0))
+            Assert.StartsWith("""C002 "",""Name C002"",", app.Lines("Temp/cust.csv")(1))
+            Dim xml As New Xml.XmlDocument()
+            xml.Load(Path.Combine(app.DataDir, "Temp", "cust.xml"))
+            Assert.Equal("Name C002", xml.DocumentElement.ChildNodes(1).Attributes("F2").Value)
+
+            File.Delete(Path.Combine(app.DataDir, "Temp", "cust.xml"))
+            app.Click("MenuItem53")
+            Assert.Equal("File not found.", app.Messages.Last())
+            app.Click("MenuItem107")
+            Assert.True(CType(app.Member("Panelp2"), Panel).Visible)
+            Assert.Same(app.Member("MainMenu1"), app.Form.Menu)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheInvoicePickListListsTheSavedCustomersAndReturnTakesOne()
+        Dim saved As Byte()
+        Using app As New FormDriver(Customer)
+            AddCustomer(app, "C002", "Beta Co")
+            AddCustomer(app, "C001", "Acme Ltd")
+            saved = File.ReadAllBytes(Path.Combine(app.DataDir, CustomerFile))
+        End Using
+        Using app As New FormDriver(prepare:=Sub(dir)
+                                                 File.WriteAllBytes(Path.Combine(dir, CustomerFile), saved)
+                                                 FormDriver.WriteSales(dir, "Sales.txt", FormDriver.SalesRecord("20261201103000", "C001", "Acme Ltd", 100, 40))
+                                             End Sub)
+            app.Type("TextBox10", "Sales")
+            app.Click("MenuItem15")
+            app.Click("MenuItem11")
+            app.Press("TextBox3", Windows.Forms.Keys.Enter)
+            Assert.True(CType(app.Member("PanelP3"), Panel).Visible)
+            Assert.Equal("Customer1/2", app.Form.Text)
+            app.Click("MenuItem18")
+            Assert.Equal("C001", app.Text("TextBox3"))
+            Assert.Equal("Acme Ltd", app.Text("TextBox4"))
+        End Using
+    End Sub
+
+End Class
