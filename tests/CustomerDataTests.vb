@@ -33,7 +33,7 @@ Public Class CustomerDataTests
         app.Click("MenuItem68")
     End Sub
 
-    Private Shared Function Keys(ByVal app As FormDriver) As String()
+    Private Shared Function SavedKeys(ByVal app As FormDriver) As String()
         Return app.Lines(CustomerFile).Select(Function(l) l.Substring(0, l.IndexOf("~") + 1)).ToArray()
     End Function
 
@@ -58,7 +58,7 @@ Public Class CustomerDataTests
             AddCustomer(app, "C002", "Beta Co")
             AddCustomer(app, "C001", "Acme Ltd", "250000.01")
 
-            Assert.Equal(New String() {"^C001 ~", "^C002 ~"}, Keys(app))
+            Assert.Equal(New String() {"^C001 ~", "^C002 ~"}, SavedKeys(app))
             Assert.StartsWith("^C001 ~Acme Ltd~~~~~~~~~~250,000.01~0.00~", app.Lines(CustomerFile)(0))
             Assert.Equal("Customer1/2", app.Form.Text)
             Assert.True(CType(app.Member("Panelp2"), Panel).Visible)
@@ -75,7 +75,7 @@ Public Class CustomerDataTests
             AddCustomer(app, "C003", "Tilde~Co")
 
             Assert.Equal(New String() {"Data repeat", "CustomerNo Up to 10 characters", "CustomerNo Don't including characters.(. and \ and / and * and &)", "Don't including characters.("" and * and | and ~)"}, app.Messages)
-            Assert.Equal(New String() {"^C001 ~"}, Keys(app))
+            Assert.Equal(New String() {"^C001 ~"}, SavedKeys(app))
         End Using
     End Sub
 
@@ -84,7 +84,7 @@ Public Class CustomerDataTests
         Using app As New FormDriver(Customer, Customers(Numbers(30)))
             AddCustomer(app, "C031", "One more")
             Assert.Equal(New String() {"The trail version is limited to 30 records"}, app.Messages)
-            Assert.Equal(30, Keys(app).Length)
+            Assert.Equal(30, SavedKeys(app).Length)
         End Using
     End Sub
 
@@ -106,7 +106,7 @@ Public Class CustomerDataTests
             app.Type("TextBox1", "C009")
             app.Answer(DialogResult.Yes)
             app.Click("MenuItem76")
-            Assert.Equal(New String() {"^C002 ~", "^C009 ~"}, Keys(app))
+            Assert.Equal(New String() {"^C002 ~", "^C009 ~"}, SavedKeys(app))
             Assert.StartsWith("^C009 ~Acme Ltd~Ann Lee~", app.Lines(CustomerFile)(1))
             Assert.False(File.Exists(Photo(app, "C001")))
             Assert.True(File.Exists(Photo(app, "C009")))
@@ -121,7 +121,7 @@ Public Class CustomerDataTests
             app.Answer(DialogResult.Yes, DialogResult.Yes)
             app.Click("MenuItem25")
             Assert.Equal(New String() {"Do you want to delete?", "Do you want to delete again?"}, app.Messages)
-            Assert.Equal(New String() {"^C002 ~"}, Keys(app))
+            Assert.Equal(New String() {"^C002 ~"}, SavedKeys(app))
             Assert.False(File.Exists(Photo(app, "C001")))
             Assert.Equal("Customer1/1", app.Form.Text)
         End Using
@@ -136,7 +136,7 @@ Public Class CustomerDataTests
             app.Click("MenuItem23")
             Assert.False(File.Exists(Photo(app, "C001")))
             Assert.False(CType(app.Member("MenuItem23"), MenuItem).Enabled)
-            Assert.Equal(1, Keys(app).Length)
+            Assert.Equal(1, SavedKeys(app).Length)
         End Using
     End Sub
 
@@ -186,7 +186,7 @@ Public Class CustomerDataTests
             app.Type("TextBox10", "Sales")
             app.Click("MenuItem15")
             app.Click("MenuItem11")
-            app.Press("TextBox3", Windows.Forms.Keys.Enter)
+            app.Press("TextBox3", Keys.Enter)
             Assert.True(CType(app.Member("PanelP3"), Panel).Visible)
             Assert.Equal("Customer1/2", app.Form.Text)
             app.Click("MenuItem18")
