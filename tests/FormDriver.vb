@@ -96,6 +96,22 @@ Public Class FormDriver
         End Try
     End Sub
 
+    ''' <summary>The folder that tmail.exe kept the message with this subject in, once it is there.</summary>
+    Public Shared Function Sent(ByVal subject As String) As String
+        ' The setting Outbox of tmail.exe.config, a folder beside tmail.exe.
+        Dim outbox As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Outbox")
+        For i As Integer = 1 To 200
+            If Directory.Exists(outbox) Then
+                For Each message As String In Directory.GetDirectories(outbox)
+                    Dim text As String = Path.Combine(message, "message.txt")
+                    If File.Exists(text) AndAlso File.ReadAllText(text).Contains("Subject: " & subject) Then Return message
+                Next
+            End If
+            Threading.Thread.Sleep(100)
+        Next
+        Throw New Xunit.Sdk.XunitException("tmail.exe kept no message """ & subject & """ in " & outbox)
+    End Function
+
     ''' <summary>A sales record in the file's layout, amounts in units.</summary>
     Public Shared Function SalesRecord(ByVal key As String, ByVal customer As String, ByVal name As String, ByVal total As Double, ByVal received As Double, ByVal ParamArray items As String()) As String
         Dim amounts As New StringBuilder()

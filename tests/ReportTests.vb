@@ -24,22 +24,6 @@ Public Class ReportTests
         Return CType(app.Member("ArList"), ArrayList).Cast(Of String)().ToArray()
     End Function
 
-    ''' <summary>The folder that tmail.exe kept the message with this subject in, once it is there.</summary>
-    Private Shared Function Sent(ByVal subject As String) As String
-        ' The setting Outbox of tmail.exe.config, a folder beside tmail.exe.
-        Dim outbox As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Outbox")
-        For i As Integer = 1 To 200
-            If Directory.Exists(outbox) Then
-                For Each message As String In Directory.GetDirectories(outbox)
-                    Dim text As String = Path.Combine(message, "message.txt")
-                    If File.Exists(text) AndAlso File.ReadAllText(text).Contains("Subject: " & subject) Then Return message
-                Next
-            End If
-            Threading.Thread.Sleep(100)
-        Next
-        Throw New Xunit.Sdk.XunitException("tmail.exe kept no message """ & subject & """ in " & outbox)
-    End Function
-
     <Fact>
     Public Sub InvoiceTotalReportsListAndTotalTheInvoicesBetweenTheDatesAndDoneReturnsToThePickedOne()
         Using app = Report("MenuItem23", New Date(2026, 12, 1), New Date(2026, 12, 31))
@@ -143,7 +127,7 @@ Public Class ReportTests
             File.WriteAllLines(Path.Combine(app.DataDir, "Data", "MailAddressSales1.txt"), {"sales@shop.example", subject, "The sales file"})
             app.Type("TextBox10", "Sales2026")
             app.Click("MenuItem50")
-            Dim message As String = Sent(subject)
+            Dim message As String = FormDriver.Sent(subject)
             Assert.Equal({"To: sales@shop.example", "Subject: " & subject, "Body: The sales file"}, File.ReadAllLines(Path.Combine(message, "message.txt")).Take(3))
             Assert.Equal(File.ReadAllBytes(Path.Combine(app.DataDir, "Stock", "Sales2026.txt")), File.ReadAllBytes(Path.Combine(message, "Sales2026.txt")))
             Directory.Delete(message, True)
@@ -165,7 +149,7 @@ Public Class ReportTests
             app.Answer(DialogResult.Yes)
             app.Click("MenuItem108")
             app.Click("MenuItem53")
-            Dim message As String = Sent(subject)
+            Dim message As String = FormDriver.Sent(subject)
             Assert.Equal("To: office@shop.example", File.ReadAllLines(Path.Combine(message, "message.txt"))(0))
             Assert.Equal(File.ReadAllBytes(Path.Combine(app.DataDir, "Invoices.txt")), File.ReadAllBytes(Path.Combine(message, "Invoices.txt")))
             Directory.Delete(message, True)
