@@ -82,6 +82,10 @@ Partial Public Class norriBexSto
         Return 1
     End Function
 
+    Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
+        EditMode()
+    End Sub
+
     ''' <summary>
     ''' Opens the selected record on the entry screen for editing, under MainMenu7.
     ''' </summary>

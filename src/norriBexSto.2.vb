@@ -618,7 +618,7 @@ Partial Public Class norriBexSto
         TextBox11.Text = ""
         TextBox13.Text = ""
         TextBox17.Text = ""
-        TextBox11.Text = ""
+        TextBox14.Text = ""
         ' Builds today's date with no time part, the same as the date set on load.
         m_picker.Value = CDate(System.DateTime.Now.Year & "/" & System.DateTime.Now.Month & "/" & System.DateTime.Now.Day)
         Tab5 = 6

@@ -9,7 +9,7 @@ Partial Public Class norriBexSto
 #End Region
 
 
-	Private Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem4.Click
+	Private Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem4.Click, MenuItem26.Click
 		Dim recNo As Integer
 		Dim DrawFlag As Integer
 		Dim EmptyText As Object
@@ -154,9 +154,10 @@ Partial Public Class norriBexSto
 		End If
 
 		' FillerSeqNotext starts with "^", so characters 1 to 8 are its date. If the date is
-		' unchanged, the stored 14-digit stamp is kept so the key stays the same. A changed date
-		' takes the time of day from the clock, not from the picker.
-		If SeqNoDate <> FillerSeqNotext.Substring(1, 8) Then
+		' unchanged, the stored 14-digit stamp is kept so the key stays the same. A new invoice
+		' (Tab5 6, Menu > Save) and a changed date take the time of day from the clock, not from
+		' the picker.
+		If Tab5 = 6 OrElse SeqNoDate <> FillerSeqNotext.Substring(1, 8) Then
 			If Now().Hour > 9 Then
 				SeqNoDate = SeqNoDate & CStr(Now().Hour)
 			Else
@@ -202,9 +203,20 @@ Partial Public Class norriBexSto
 		FillerSeqF = SeqNoKey & NoSeqText & SeqNoText & SeqFiller
 
 		ShowWaitCursor()
-		' The first 9 characters are "^" plus the date. If they match, the record is updated under
-		' its old key. Otherwise it is rewritten under a new key and its photo is renamed.
-		If SeqNoKey.Substring(0, 9) = FillerSeqNotext.Substring(0, 9) Then
+		' A new invoice goes in at its key and removes no old record. Otherwise the first 9
+		' characters are "^" plus the date. If they match, the record is updated under its old
+		' key. Otherwise it is rewritten under a new key and its photo is renamed.
+		If Tab5 = 6 Then
+			recNo = FillerWriteFile22(SeqNoKey, FillerSeqF)
+			If recNo = -2 Then
+				ShowWaitCursor1()
+				MsgBox(FillerSeqNoAdd("Data repeat", ThisYear), 0, Smes1)
+				Exit Sub
+			End If
+			FillerWriteFile1(recNo)
+			ShowWaitCursor1()
+			If MsgBox(FillerSeqNoAdd("Do you want to save?", ThisYear), 4, Smes1) = 7 Then Exit Sub
+		ElseIf SeqNoKey.Substring(0, 9) = FillerSeqNotext.Substring(0, 9) Then
 			CustomerNo = ""
 			recNo = FillerWriteFile22(SeqNoKey, FillerSeqF)
 			FillerWriteFile4(LView3)
