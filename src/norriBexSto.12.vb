@@ -142,6 +142,7 @@ Partial Public Class norriBexSto
             J1 = 0
             Dim Sw As IO.StreamWriter
             Sw = New System.IO.StreamWriter(OpenDataDirData & "\DalderixProductDataTemp.txt", False, System.Text.Encoding.UTF8)
+            Sw.NewLine = vbCrLf
             If L1 = 1 Then
                 ToFileSearch = DirS0.ToUpper
                 FindText1 = System.Text.Encoding.UTF8.GetBytes(ToFileSearch)
@@ -578,6 +579,7 @@ Partial Public Class norriBexSto
         Dim sw1 As IO.StreamWriter
         ' True opens OpenTextDir3 for appending, so each added item goes after the existing lines.
         sw1 = New System.IO.StreamWriter(OpenTextDir3, True, System.Text.Encoding.UTF8) 'Append text file
+        sw1.NewLine = vbCrLf
         sw1.WriteLine(ReadFillerText)
         sw1.Close()
 

@@ -633,6 +633,7 @@ Ok:
         Rstr = WriteItem(Rstr)
 
         Dim Sw As New StreamWriter(OpenTextDir3, True, System.Text.Encoding.UTF8)
+        Sw.NewLine = vbCrLf
         Sw.WriteLine(Rstr)
 
         Sw.Close()
@@ -681,6 +682,7 @@ Ok:
         Rstr = WriteItem(Rstr)
 
         Dim Sw As New StreamWriter(OpenTextDir3, True, System.Text.Encoding.UTF8)
+        Sw.NewLine = vbCrLf
         Sw.WriteLine(Rstr)
         'fungsi difinition
 
@@ -717,6 +719,7 @@ Ok:
 
         File.Move(OpenTextDir3, textfill)
         Sw = New StreamWriter(OpenTextDir3, False, System.Text.Encoding.UTF8)
+        Sw.NewLine = vbCrLf
         'Player
 
         Sr34 = New StreamReader(textfill, System.Text.Encoding.UTF8)
@@ -914,6 +917,7 @@ Ok:
                 Rstr = WriteItem(Rstr)
 
                 Dim Sw As New StreamWriter(OpenTextDir3, True, System.Text.Encoding.UTF8)
+                Sw.NewLine = vbCrLf
                 Sw.WriteLine(Rstr)
                 'fungsi difinition
 

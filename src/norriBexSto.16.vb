@@ -197,6 +197,7 @@ Partial Public Class norriBexSto
         ' The temp file is overwritten on every search. StreamWriter with UTF8 writes a 3-byte
         ' preamble first, which is why reading it back starts at position 3.
         FillerSW1 = New StreamWriter(OpenDataDirData & "\DalderixProductDataTemp.txt", False, System.Text.Encoding.UTF8)
+        FillerSW1.NewLine = vbCrLf
 
         ' PoN is 1 when any character has a code from 65 to 255. In that case each byte may match
         ' either the lower-case or the upper-case form; otherwise only the lower-case bytes are
@@ -517,6 +518,7 @@ Partial Public Class norriBexSto
         SeqNo = 0
         CurrentLen = 0
         FillerSW1 = New StreamWriter(OpenDataDirData & "\DalderixProductDataTemp.txt", False, System.Text.Encoding.UTF8)
+        FillerSW1.NewLine = vbCrLf
 
         If PoN = 1 Then
             ProductNoA = DirS0.ToUpper

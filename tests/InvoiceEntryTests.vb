@@ -245,6 +245,15 @@ Public Class InvoiceEntryTests
             app.Tap("PictureBox4", 20, 52)
             app.Click("MenuItem33")
             Assert.Equal({"|P009", "|P009"}, Items(app).Select(Function(l) l.Substring(0, 5)).ToArray())
+            For i As Integer = 1 To 4
+                EnterItem(app, "Q00" & i, "1", "1", "0")
+                app.Click("MenuItem27")
+            Next
+            Assert.EndsWith("(6/6)", app.Form.Text)
+            EnterItem(app, "R001", "1", "1", "0")
+            app.Click("MenuItem29")
+            Assert.EndsWith("(6/6)", app.Form.Text)
+            Assert.Equal("|R001", Items(app)(5).Substring(0, 5))
         End Using
     End Sub
 
