@@ -124,6 +124,12 @@ Public Class InvoiceEntryTests
 
             app.Click("MenuItem11")
             Assert.Equal("", app.Text("TextBox14"))
+            Assert.Equal({"Remark", "Memo"}, {app.Text("Label10"), app.Text("Label3")})
+            SetDate(app, New DateTime(2026, 12, 6))
+            app.Type("TextBox3", "C002")
+            app.Answer(DialogResult.Yes)
+            app.Click("MenuItem26")
+            Assert.Equal("000000000000", Records(app)(1).Substring(25, 12))
         End Using
     End Sub
 
