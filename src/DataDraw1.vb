@@ -510,13 +510,13 @@ Public Class DataDraw1
                     End If
                     Bru1 = New SolidBrush(Color.DarkBlue)
                     ' Field 1, after its first character, is fixed-width: an eight-digit date at
-                    ' offset 0 and a 10-character text at offset 16.
+                    ' offset 0 and the 10-character customer number at offset 14.
                     WW3 = xx2(1)
                     WW3 = WW3.Substring(1)
                     xx3 = WW3.Substring(0, 4) & "/" & CInt(WW3.Substring(4, 2)) & "/" & CInt(WW3.Substring(6, 2))
                     gra1.DrawString(xx3, f, Bru1, 0, (a * d) + 1)
                     gra1.DrawString(xx2(3), f, Bru1, 234, (a * d) + 1)
-                    xx3 = Trim(WW3.Substring(16, 10)) & " " & xx2(5)
+                    xx3 = Trim(WW3.Substring(14, 10)) & " " & xx2(5)
                     Bru1 = New SolidBrush(Color.DarkGreen)
                     gra1.DrawString(xx3, f, Bru1, 0, (a * d) + 33)
                     ' After dropping 24 characters, the offsets 16, 28, 40, 52 and 64 read

@@ -82,8 +82,12 @@ Partial Public Class norriBexSto
         Return 1
     End Function
 
+    ''' <summary>
+    ''' Menu > Edit opens the selected record as a double tap on its row does, so only when the
+    ''' list holds a record.
+    ''' </summary>
     Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
-        EditMode()
+        If ButtomRecord > 0 Then EditMode()
     End Sub
 
     ''' <summary>

@@ -93,6 +93,8 @@ Public Class InvoiceEntryTests
     <Fact>
     Public Sub NewInvoiceCreatesTheSalesFileAndIsListed()
         Using app As FormDriver = Open()
+            app.Click("MenuItem3")
+            Assert.Same(app.Member("MainMenu1"), app.Form.Menu)
             app.Click("MenuItem11")
             Assert.Same(app.Member("MainMenu6"), app.Form.Menu)
             SetDate(app, New DateTime(2026, 12, 5))
