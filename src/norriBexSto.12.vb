@@ -617,9 +617,9 @@ Partial Public Class norriBexSto
                     End If
                 Next
                 If tbS1 = 0 Then
-                    DgId1 = ComputeLengthBe1(OpenTextDir2, ACountd1 + 1, tb3, tb2)
+                    ADgId1 = ComputeLengthBe1(OpenTextDir2, ACountd1 + 1, tb3, tb2)
                 Else
-                    DgId1 = ComputeLengthBe1(OpenTextDir2, ACountd1, tb3, tb2)
+                    ADgId1 = ComputeLengthBe1(OpenTextDir2, ACountd1, tb3, tb2)
                 End If
             End If
             ' Never position inside the 3-byte byte order mark.

@@ -51,6 +51,22 @@ Public Class InvoiceEntryToolTests
     End Sub
 
     <Fact>
+    Public Sub ProductListScrollsThroughAFileOverAMegabyte()
+        Using app As FormDriver = InvoiceEntryTests.Open()
+            Dim products As New StringBuilder()
+            For i As Integer = 1 To 30000
+                products.Append("^P" & i.ToString("00000") & " ~|~Product " & i & "~pcs~1.50~1.00~~~" & vbCrLf)
+            Next
+            File.WriteAllText(Path.Combine(app.DataDir, "Data", "DalderixProductData.txt"), products.ToString(), New UTF8Encoding(True))
+            app.Click("MenuItem11")
+            Push(app, "Button3")
+            CType(app.Member("VScrollBar2"), VScrollBar).Value = 20000
+            Assert.Equal("Product20001/30000", app.Form.Text)
+            Assert.StartsWith("^P20001 ", app.Member("AEditFillerText"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CustomerPickListFillsNumberAndName()
         Using app As FormDriver = InvoiceEntryTests.Open()
             app.Click("MenuItem11")
