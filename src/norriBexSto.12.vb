@@ -142,6 +142,7 @@ Partial Public Class norriBexSto
             J1 = 0
             Dim Sw As IO.StreamWriter
             Sw = New System.IO.StreamWriter(OpenDataDirData & "\DalderixProductDataTemp.txt", False, System.Text.Encoding.UTF8)
+            ' CR LF as on the device: ComputeLengthA counts CR and AEndPos looks for vbCrLf.
             Sw.NewLine = vbCrLf
             If L1 = 1 Then
                 ToFileSearch = DirS0.ToUpper

@@ -95,12 +95,12 @@ Partial Public Class norriBexSto
 			CustomerDiscount = CDbl(TextBox6.Text)
 		End If
 
-		' Example: total 100, discount 10 and tax 5 give a grand total of 95. A TextBox6 value of
-		' 40 leaves a balance of 55. The balance never goes below 0 and is 0 whenever CheckBox5 is
-		' ticked.
 		' Without an item file (no item added, or an invoice without items) the totals of the
 		' item list shown before do not belong to this invoice.
 		If File.Exists(OpenTextDir3) = False Then ItemTotal = 0 : ItemEarn = 0
+		' Example: total 100, discount 10 and tax 5 give a grand total of 95. A TextBox6 value of
+		' 40 leaves a balance of 55. The balance never goes below 0 and is 0 whenever CheckBox5 is
+		' ticked.
 		ItemGrand = ItemTotal - ItemDiscount + ItemTax
 		CustomerBalance = ItemGrand - CustomerDiscount
 		If CustomerBalance < 0 Then

@@ -127,8 +127,8 @@ Partial Public Class norriBexSto
             ' Encoding.UTF8 writes a 3-byte BOM first. That is why the length test uses 3 and the
             ' reader starts at position 3.
             Dim Sw6 As New StreamWriter(OpenTextDir3, False, System.Text.Encoding.UTF8)
-            ' Lines end in CR LF, as on the device, also under Mono on Linux: BendPos and ItemUpdate
-            ' look for vbCrLf, and ComputeLengthA counts CR.
+            ' Lines end in CR LF as on the device, also under Mono on Linux where WriteLine ends
+            ' them in LF: BendPos and ItemUpdate look for vbCrLf.
             Sw6.NewLine = vbCrLf
             Sw6.WriteLine(Sstring0)
             Sw6.Close()
