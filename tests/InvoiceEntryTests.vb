@@ -16,7 +16,6 @@ Public Class InvoiceEntryTests
     Friend Shared Function Open(ByVal ParamArray records As String()) As FormDriver
         Dim app As New FormDriver(prepare:=Sub(dir)
                                                If records.Length > 0 Then FormDriver.WriteSales(dir, "Sales.txt", records)
-                                               Directory.CreateDirectory(Path.Combine(dir, "StockPhoto"))
                                                File.WriteAllText(Path.Combine(dir, "Data", "DalderixProductData.txt"), "^P001 ~|~Pen~pcs~1.50~1.00~~~" & vbCrLf & "^P002 ~|~Ink~box~8.00~5.00~~~" & vbCrLf, New UTF8Encoding(True))
                                                File.WriteAllText(Path.Combine(dir, "Data", "DalderixCustomerData.txt"), "^C001 ~Acme Ltd~Ann~Buyer~1~2~Street~a@b~~~~~~~~" & vbCrLf, New UTF8Encoding(True))
                                            End Sub)
