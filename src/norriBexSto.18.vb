@@ -114,6 +114,14 @@ Partial Public Class norriBexSto
     End Sub
 
     ''' <summary>
+    ''' Menu > Edit opens the selected record as a double tap on its row does, so only when the
+    ''' list holds a record.
+    ''' </summary>
+    Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
+        If ButtomRecord > 0 Then EditMode()
+    End Sub
+
+    ''' <summary>
     ''' Opens the selected record on the entry screen for editing, under MainMenu7.
     ''' </summary>
     Function EditMode()

@@ -212,11 +212,11 @@ Partial Public Class norriBexSto
         Label9.Text = FillerSeqNoAdd("Date", ThisYear)
         Label1.Text = FillerSeqNoAdd("Customer", ThisYear)
         Label7.Text = FillerSeqNoAdd("Received", ThisYear)
-        Label3.Text = FillerSeqNoAdd("Remark", ThisYear)
+        Label3.Text = FillerSeqNoAdd("Memo", ThisYear)
         Label2.Text = FillerSeqNoAdd("Delevery", ThisYear)
         Label5.Text = FillerSeqNoAdd("Product", ThisYear)
         Label4.Text = FillerSeqNoAdd("Quantity", ThisYear)
-        Label10.Text = FillerSeqNoAdd("Memo", ThisYear)
+        Label10.Text = FillerSeqNoAdd("Remark", ThisYear)
         Label8.Text = FillerSeqNoAdd("SalePrice", ThisYear)
         CheckBox5.Text = FillerSeqNoAdd("Received Up", ThisYear)
         Label28.Text = FillerSeqNoAdd("CostPrice", ThisYear)
@@ -618,7 +618,7 @@ Partial Public Class norriBexSto
         TextBox11.Text = ""
         TextBox13.Text = ""
         TextBox17.Text = ""
-        TextBox11.Text = ""
+        TextBox14.Text = ""
         ' Builds today's date with no time part, the same as the date set on load.
         m_picker.Value = CDate(System.DateTime.Now.Year & "/" & System.DateTime.Now.Month & "/" & System.DateTime.Now.Day)
         Tab5 = 6
