@@ -437,6 +437,7 @@ NotDoRead34:
                 Case 0 : Os54 = SR3.ReadLine().ToString
                 Case 1 : Os55 = SR3.ReadLine().ToString
                 Case 2 : Os56 = SR3.ReadLine().ToString
+                Case Else : SR3.ReadLine()
             End Select
             YD45 = YD45 + 1
         Loop

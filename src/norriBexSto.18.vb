@@ -192,4 +192,28 @@ Partial Public Class norriBexSto
         Label22.Focus()
     End Sub
 
+    ''' <summary>
+    ''' Reports on the search results: TabA 626 turns "All sales data file" off in Reportfun, and
+    ''' TabA 313 makes the report's Done go back to the results. Dc1, PAllcount, Pcount and LPos1
+    ''' keep the whole list's counts from MenuItem9 for the search's Done.
+    ''' </summary>
+    Private Sub MenuItem626_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem626.Click
+        TabA = 626
+        UpStartSeqNo = -1
+        Reportfun()
+        TabA = 313
+    End Sub
+
+    ''' <summary>
+    ''' Done on the invoice list: back to the file screen with the sales files listed again.
+    ''' </summary>
+    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
+        Panelp2.Visible = False
+        smartpcountin_Load(sender, e)
+    End Sub
+
+    Private Sub MenuItem12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem12.Click
+        Me.Close()
+    End Sub
+
 End Class

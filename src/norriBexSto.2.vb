@@ -283,6 +283,8 @@ Partial Public Class norriBexSto
                     Line2Add2 = recString2.ReadLine().ToString
                 Case 2
                     Line2Add3 = recString2.ReadLine().ToString
+                Case Else
+                    recString2.ReadLine()
             End Select
             zz = zz + 1
         End While
@@ -643,7 +645,9 @@ Partial Public Class norriBexSto
         BLGrid1 = 0
         BDgId1 = 0
         BDataLong = 0
+        GotNo1 = 1
         Me.VScrollBar3.Maximum = 0
+        GotNo1 = 0
         PictureBox4.Image = MakeBitmap4(PictureBox4.Width, PictureBox4.Height)
         ' Deleting the temporary item file makes a new invoice start with no items carried over
         ' from the last one.

@@ -120,7 +120,9 @@ Partial Public Class norriBexSto
         ' -1 marks "no item lines". ComputeLengthB replaces it with the line count, and only then
         ' does InitDraw32 run.
         BButtomRecord = -1
+        GotNo1 = 1
         VScrollBar3.Maximum = 0
+        GotNo1 = 0
 
 
         If Sstring0 <> "" Then

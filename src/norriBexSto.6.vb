@@ -648,7 +648,7 @@ Partial Public Class norriBexSto
         If e.KeyCode = Keys.Enter Then
             Tab6 = 107
             Dim Strt1 As String
-            Strt1 = OpenDataDirTemp & "\SalesRemarkData.txt"
+            Strt1 = OpenDataDirTemp & "\SalesremarkData.txt"
             ReadTimeData(Strt1, "Remark")
         End If
     End Sub
@@ -656,21 +656,21 @@ Partial Public Class norriBexSto
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
         Tab6 = 107
         Dim Strt1 As String
-        Strt1 = OpenDataDirTemp & "\SalesRemarkData.txt"
+        Strt1 = OpenDataDirTemp & "\SalesremarkData.txt"
         ReadTimeData(Strt1, "Remark")
     End Sub
     Private Sub TextBox14_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox14.KeyDown
         If e.KeyCode = Keys.Enter Then
             Tab6 = 108
             Dim Strt1 As String
-            Strt1 = OpenDataDirTemp & "\SalesPromarkData.txt"
+            Strt1 = OpenDataDirTemp & "\SalespromarkData.txt"
             ReadTimeData(Strt1, "ItemMark")
         End If
     End Sub
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         Tab6 = 108
         Dim Strt1 As String
-        Strt1 = OpenDataDirTemp & "\SalesPromarkData.txt"
+        Strt1 = OpenDataDirTemp & "\SalespromarkData.txt"
         ReadTimeData(Strt1, "ItemMark")
     End Sub
 

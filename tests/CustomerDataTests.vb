@@ -163,7 +163,7 @@ Public Class CustomerDataTests
             Assert.Equal("Name C002", xml.DocumentElement.ChildNodes(1).Attributes("F2").Value)
 
             Dim subject As String = "Customers " & Guid.NewGuid().ToString("N")
-            File.WriteAllLines(Path.Combine(app.DataDir, "Data", "MailAddressCust.txt"), {"office@shop.example", subject, "The customers"})
+            File.WriteAllLines(Path.Combine(app.DataDir, "Data", "MailAddressCust.txt"), {"office@shop.example", subject, "The customers", ""})
             app.Click("MenuItem53")
             Dim message As String = FormDriver.Sent(subject)
             Assert.Equal(File.ReadAllBytes(Path.Combine(app.DataDir, "Temp", "cust.xml")), File.ReadAllBytes(Path.Combine(message, "cust.xml")))

@@ -309,4 +309,56 @@ Public Class InvoiceEntryTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub NewAndEditAfterAScrolledItemListStartFromTheirOwnItems()
+        Dim six As String() = Enumerable.Range(1, 6).Select(Function(i) FormDriver.Item("P00" & i, 1, i)).ToArray()
+        Using app As FormDriver = Open(FormDriver.SalesRecord(Key(1, "090000"), "C001", "Acme Ltd", 10, 0, FormDriver.Item("P009", 1, 10)),
+                                       FormDriver.SalesRecord(Key(3, "090000"), "C002", "Beta Co", 21, 0, six))
+            app.Tap("PictureBox3", 20, 60)
+            app.Click("MenuItem3")
+            CType(app.Member("VScrollBar3"), VScrollBar).Value = 2
+            app.Click("MenuItem76")
+            app.Tap("PictureBox3", 20, 20)
+            app.Click("MenuItem3")
+            Assert.Equal({"|P009"}, Items(app).Select(Function(l) l.Substring(0, 5)).ToArray())
+
+            app.Click("MenuItem76")
+            app.Tap("PictureBox3", 20, 60)
+            app.Click("MenuItem3")
+            CType(app.Member("VScrollBar3"), VScrollBar).Value = 2
+            app.Click("MenuItem76")
+            app.Click("MenuItem11")
+            Assert.False(File.Exists(Path.Combine(app.DataDir, "Temp", "SalesItemTemp.txt")))
+            EnterItem(app, "P007", "1", "1", "0")
+            app.Click("MenuItem27")
+            app.Answer(DialogResult.Yes)
+            app.Click("MenuItem26")
+            Assert.Equal({"|P007"}, Records(app)(2).Split("|"c).Skip(1).Select(Function(l) "|" & l.Substring(0, 4)).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheRemarkAndMemoListsOfferWhatWasSavedAndReturnPutsThePickedOneBack()
+        Using app As FormDriver = Open()
+            For Each day As Integer In {5, 6}
+                app.Click("MenuItem11")
+                SetDate(app, New DateTime(2026, 12, day))
+                app.Type("TextBox2", "Remark " & day)
+                app.Type("TextBox14", "Memo " & day)
+                app.Answer(DialogResult.Yes)
+                app.Click("MenuItem26")
+            Next
+            app.Click("MenuItem11")
+            Dim list As ListView = app.Member("ListView1")
+            app.Press("TextBox2", Keys.Enter)
+            Assert.Equal({"Remark 6", "Remark 5"}, list.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray())
+            list.Items(1).Focused = True
+            list.Items(1).Selected = True
+            app.Click("MenuItem315")
+            Assert.Equal("Remark 5", app.Text("TextBox2"))
+            app.Press("TextBox14", Keys.Enter)
+            Assert.Equal({"Memo 6", "Memo 5"}, list.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray())
+        End Using
+    End Sub
+
 End Class

@@ -48,4 +48,24 @@ Public Class InvoiceFileTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub DoneOnTheListGoesBackToTheFilesAndDoneThereEndsTheProgram()
+        Using app As New FormDriver(prepare:=AddressOf TwoFiles)
+            app.Type("TextBox10", "Sales2026")
+            app.Click("MenuItem15")
+            app.Click("MenuItem1")
+            Assert.True(CType(app.Member("Panel2"), Panel).Visible)
+            Assert.False(CType(app.Member("Panelp2"), Panel).Visible)
+            Assert.Same(app.Member("MainMenu2"), app.Form.Menu)
+            Assert.Equal(2, CType(app.Member("ListView2"), ListView).Items.Count)
+
+            app.Type("TextBox10", "Sales2025")
+            app.Click("MenuItem15")
+            Assert.Equal("Invoice1/1", app.Form.Text)
+            app.Click("MenuItem1")
+            app.Click("MenuItem12")
+            Assert.True(app.Form.IsDisposed)
+        End Using
+    End Sub
+
 End Class

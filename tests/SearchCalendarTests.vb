@@ -160,4 +160,27 @@ Public Class SearchCalendarTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ReportsOnTheSearchResultsListOnlyTheInvoicesFoundAndDoneGoesBackAStepAtATime()
+        Using app As FormDriver = OpenSales()
+            app.Click("MenuItem9")
+            app.Type("TextBox312", "acme")
+            app.Click("MenuItem313")
+            app.Click("MenuItem626")
+            Assert.True(Visible(app, "Panel8"))
+            Assert.False(CType(app.Member("MenuItem714"), MenuItem).Enabled)
+            app.Member("m_picker1").Value = New Date(2025, 1, 1)
+            app.Member("m_picker2").Value = New Date(2025, 12, 31)
+            app.Click("MenuItem64")
+            Assert.Equal({"20250303C001", "20250310C001"}, CType(app.Member("ArList"), ArrayList).Cast(Of String)().Select(Function(r) r.Substring(0, 12)).ToArray())
+
+            app.Click("MenuItem24")
+            Assert.Same(app.Member("MainMenu614"), app.Form.Menu)
+            Assert.Equal("Invoice1/2", app.Form.Text)
+            app.Click("MenuItem616")
+            Assert.Same(app.Member("MainMenu1"), app.Form.Menu)
+            Assert.Equal("Invoice7/12", app.Form.Text)
+        End Using
+    End Sub
+
 End Class
