@@ -406,7 +406,7 @@ Partial Public Class dalderixCustomerData
         End If
     End Function
 
-    Private Sub MenuItem68_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem68.Click
+    Private Sub MenuItem68_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem68.Click, MenuItem16.Click
         ' While NoReg is 1, adding is refused once DataLong reaches 30.
         If NoReg = 1 And DataLong >= 30 Then
             Filler = FillerSeqNoAdd("The trail version is limited to 30 records", ThisYear)

@@ -142,7 +142,8 @@ Partial Public Class dalderixCustomerData
             Answer = MsgBox(Filler, vbYesNo, Smes1)
             If Answer = vbNo Then GoTo L0
         Else
-            ' The old key is kept so the photo can be renamed once the update is confirmed.
+            ' The old key is kept so the photo can be renamed once the update is confirmed, and
+            ' stays the customer being edited when the update is refused or declined.
             OldKey = FillerSeqNotext
             ' A TempCustomerData1.txt left from an earlier save is removed before the
             ' changed-number path starts.
@@ -180,6 +181,7 @@ Partial Public Class dalderixCustomerData
             OpenTextDir1b = OpenDataDirData & "\TempCustomerData.txt"
             ReadData(RecordText)
             RetV = FillerWriteFile2(TextWord)
+            FillerSeqNotext = OldKey
             If RetV = -2 Then
                 ShowWaitCursor1()
                 OpenTextDir1 = OpenDataDirData & "\DalderixCustomerData.txt"

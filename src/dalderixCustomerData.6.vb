@@ -96,7 +96,7 @@ Partial Public Class dalderixCustomerData
 
     ''' <summary>
     ''' Menu > New: the entry panel with its fields cleared, today in the picker, and MainMenu6,
-    ''' whose Done (MenuItem68) saves the new customer.
+    ''' whose Save (MenuItem16) and Done (MenuItem68) save the new customer.
     ''' </summary>
     Private Sub MenuItem11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem11.Click
         Panel1.Location = New Point(0, 0)
@@ -142,6 +142,28 @@ Partial Public Class dalderixCustomerData
         MenuItem23.Enabled = File.Exists(Filler)
         Tab21 = 0
         TextBox1.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' Cancel on the edit screen: back to the list, redrawn at its page, without saving, as the
+    ''' invoice form's Done on its edit screen does.
+    ''' </summary>
+    Private Sub MenuItem77_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem77.Click
+        Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
+        Sr23.BaseStream.Position = DgId1
+        FillerSeq = Sr23.ReadLine().ToString
+        InitDraw3()
+        Panelp2.Visible = True
+        Panel1.Visible = False
+        Menu = MainMenu1
+        Label22.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' Done on the customer list ends the program.
+    ''' </summary>
+    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
+        Me.Close()
     End Sub
 
     ''' <summary>
@@ -268,6 +290,29 @@ Partial Public Class dalderixCustomerData
         DataDrawNo(0).draw(g)
         PictureBox3.Image = Bmp2
         g.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Selects the tapped card (cards are 50 pixels tall) and redraws the page from DgId1, as the
+    ''' invoice form's PictureBox3_MouseDown does. Edit opens, as Menu > Edit does, when Tab9 is 0,
+    ''' this tap comes within 2 seconds of the previous one, and that one left the key unchanged.
+    ''' </summary>
+    Private Sub PictureBox3_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox3.MouseDown
+        Dim Morefuture, TimeCount, PointY As Integer
+        PointY = Int(e.Y / 50)
+        TimeCount = Now.Hour * 3600 + Now.Minute * 60 + Now.Second
+        Morefuture = 0
+        If TimeT3 + 2 >= TimeCount And FillerSeqSearch = FillerSeqNotext Then Morefuture = 1
+        FillerSeqSearch = FillerSeqNotext
+        TimeT3 = TimeCount
+        If PointY < 5 And PointY < ButtomRecord Then
+            UpButtom = PointY
+            Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
+            Sr23.BaseStream.Position = DgId1
+            FillerSeq = Sr23.ReadLine().ToString
+            InitDraw3()
+            If (Morefuture = 1) And (Tab9 = 0) Then MenuItem3_Click(sender, e)
+        End If
     End Sub
 
     ''' <summary>

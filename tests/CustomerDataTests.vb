@@ -53,6 +53,20 @@ Public Class CustomerDataTests
     End Sub
 
     <Fact>
+    Public Sub ATapSelectsTheTappedCardAndTwoMoreOnItOpenIt()
+        Using app As New FormDriver(Customer, Customers(Numbers(10)))
+            CType(app.Member("VScrollBar1"), VScrollBar).Value = 5
+            app.Tap("PictureBox3", 20, 175)
+            Assert.Equal("Customer9/10", app.Form.Text)
+            Assert.Equal("^C009 ~", app.Member("FillerSeqNotext"))
+            app.Tap("PictureBox3", 20, 175)
+            app.Tap("PictureBox3", 20, 175)
+            Assert.Same(app.Member("MainMenu7"), app.Form.Menu)
+            Assert.Equal("C009", app.Text("TextBox1"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub NewCustomersAreSavedInKeyOrderWithTheirAmounts()
         Using app As New FormDriver(Customer)
             AddCustomer(app, "C002", "Beta Co")
@@ -63,6 +77,20 @@ Public Class CustomerDataTests
             Assert.Equal("Customer1/2", app.Form.Text)
             Assert.True(CType(app.Member("Panelp2"), Panel).Visible)
             Assert.Equal(New String() {"Do you want to save?", "Do you want to save?"}, app.Messages)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SaveOnTheNewScreenSavesTheNewCustomer()
+        Using app As New FormDriver(Customer)
+            app.Click("MenuItem11")
+            app.Type("TextBox1", "C001")
+            app.Type("TextBox2", "Acme Ltd")
+            app.Answer(DialogResult.Yes)
+            app.Click("MenuItem16")
+            Assert.Equal(New String() {"Do you want to save?"}, app.Messages)
+            Assert.StartsWith("^C001 ~Acme Ltd~", app.Lines(CustomerFile)(0))
+            Assert.Same(app.Member("MainMenu1"), app.Form.Menu)
         End Using
     End Sub
 
@@ -115,6 +143,44 @@ Public Class CustomerDataTests
     End Sub
 
     <Fact>
+    Public Sub ARefusedOrDeclinedUpdateKeepsTheOpenedCustomerBeingEdited()
+        Using app As New FormDriver(Customer, Customers("A010", "C200"))
+            File.WriteAllText(Photo(app, "A010"), "a")
+            File.WriteAllText(Photo(app, "C200"), "c")
+            app.Tap("PictureBox3", 20, 75)
+            app.Click("MenuItem3")
+            app.Type("TextBox1", "A010")
+            app.Click("MenuItem76")
+            app.Type("TextBox1", "F100")
+            app.Answer(DialogResult.No, DialogResult.Yes)
+            app.Click("MenuItem76")
+            app.Click("MenuItem76")
+
+            Assert.Equal(New String() {"Data repeat", "Do you want to update?", "Do you want to update?"}, app.Messages)
+            Assert.Equal(New String() {"^A010 ~", "^F100 ~"}, SavedKeys(app))
+            Assert.Equal(Record("A010", "Name A010"), app.Lines(CustomerFile)(0))
+            Assert.StartsWith("^F100 ~Name C200~", app.Lines(CustomerFile)(1))
+            Assert.Equal("a", File.ReadAllText(Photo(app, "A010")))
+            Assert.Equal("c", File.ReadAllText(Photo(app, "F100")))
+            Assert.False(File.Exists(Photo(app, "C200")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CancelLeavesTheFileAsItWasAndGoesBackToTheList()
+        Using app As New FormDriver(Customer, Customers("C001"))
+            Dim before As Byte() = File.ReadAllBytes(Path.Combine(app.DataDir, CustomerFile))
+            app.Click("MenuItem3")
+            app.Type("TextBox2", "Changed")
+            app.Click("MenuItem77")
+            Assert.Equal(before, File.ReadAllBytes(Path.Combine(app.DataDir, CustomerFile)))
+            Assert.True(CType(app.Member("Panelp2"), Panel).Visible)
+            Assert.Same(app.Member("MainMenu1"), app.Form.Menu)
+            Assert.Empty(app.Messages)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DeleteRemovesTheCustomerAndItsPhotoAfterBothConfirmations()
         Using app As New FormDriver(Customer, Customers("C001", "C002"))
             File.WriteAllText(Photo(app, "C001"), "jpg")
@@ -137,6 +203,14 @@ Public Class CustomerDataTests
             Assert.False(File.Exists(Photo(app, "C001")))
             Assert.False(CType(app.Member("MenuItem23"), MenuItem).Enabled)
             Assert.Equal(1, SavedKeys(app).Length)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DoneOnTheListClosesTheProgram()
+        Using app As New FormDriver(Customer, Customers("C001"))
+            app.Click("MenuItem1")
+            Assert.True(app.Form.IsDisposed)
         End Using
     End Sub
 
