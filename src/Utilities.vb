@@ -9,7 +9,7 @@ Public Class Utilities
         ' Two bytes per char plus a terminator: "abc" needs 8 bytes.
         Dim cb As Integer = 2 * (1 + cchMem)
         Dim hlocal As IntPtr = Memory.LocalAlloc(0, cb)
-        If hlocal.ToInt32 = IntPtr.Zero.ToInt32 Then
+        If hlocal = IntPtr.Zero Then
             Throw New OutOfMemoryException()
         End If
         Marshal.Copy(s.ToCharArray, 0, hlocal, s.Length)
