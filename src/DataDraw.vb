@@ -58,7 +58,7 @@ Public Class DataDraw
       Else
          g.FillRectangle(New SolidBrush(Drawing.Color.White), 0, 0, WideNO, SubWideNO)
       End If
-      ' Da is cleared only here, before the first row, not again between rows.
+      ' Da is cleared here and, past the fields each row fills, again after each row's split.
       For I = 0 To 20
          Da(I) = ""
       Next
@@ -108,6 +108,10 @@ Public Class DataDraw
                ' At most 20 fields are read; Da(20) is never filled by the split.
                If Lt < 0 Or FieldNo > 19 Then Exit Do
             Loop
+            ' Slots this row does not fill are cleared of the row before.
+            For L1 = FieldNo To 20
+               Da(L1) = ""
+            Next
 
 
             ' The fill height of Y - 1 stops just above the next separator.

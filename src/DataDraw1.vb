@@ -90,6 +90,10 @@ Public Class DataDraw1
                             b = p2 + 1
                         End If
                     Loop Until (p2 < 0) Or (j > 19)
+                    ' Slots this record does not fill are cleared of the record before.
+                    For xx10 = j To 20
+                        xx2(xx10) = ""
+                    Next
                     ' A first field of exactly "B" tints the row before any text is drawn, so the
                     ' text stays on top.
                     If xx2(0) = "B" Then
@@ -293,6 +297,10 @@ Public Class DataDraw1
                             b = p2 + 1
                         End If
                     Loop Until (p2 < 0) Or (j > 19)
+                    ' Slots this record does not fill are cleared of the record before.
+                    For xx10 = j To 20
+                        xx2(xx10) = ""
+                    Next
 
                     If xx2(0) = "B" Then
                         Bru2 = New SolidBrush(Color.LightSeaGreen)
@@ -503,6 +511,10 @@ Public Class DataDraw1
                             b = p2 + 1
                         End If
                     Loop Until (p2 < 0) Or (j > 19)
+                    ' Slots this record does not fill are cleared of the record before.
+                    For xx10 = j To 20
+                        xx2(xx10) = ""
+                    Next
 
                     If xx2(0) = "B" Then
                         Bru2 = New SolidBrush(Color.LemonChiffon)
@@ -591,6 +603,10 @@ Public Class DataDraw1
                             b = p2 + 1
                         End If
                     Loop Until (p2 < 0) Or (j > 19)
+                    ' Slots this record does not fill are cleared of the record before.
+                    For xx10 = j To 20
+                        xx2(xx10) = ""
+                    Next
 
                     If xx2(0) = "B" Then
                         Bru2 = New SolidBrush(Color.LemonChiffon)
@@ -676,6 +692,10 @@ Public Class DataDraw1
                             b = p2 + 1
                         End If
                     Loop Until (p2 < 0) Or (j > 19)
+                    ' Slots this record does not fill are cleared of the record before.
+                    For xx10 = j To 20
+                        xx2(xx10) = ""
+                    Next
 
                     If xx2(0) = "B" Then
                         Bru2 = New SolidBrush(Color.LemonChiffon)

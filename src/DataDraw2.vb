@@ -92,7 +92,7 @@ Public Class DataDraw2
 				' not widen the column.
 				If (LineNumber1 > 0) And (LineNumber2 > 0) Then
 					TotalAmountStr = TotalAmountStr.Substring((LineNumber1 + 1), (LineNumber2 - LineNumber1 - 1))
-					marginstr = Trim(TotalAmountStr.Substring(4, 16))
+					marginstr = Trim(TotalAmountStr.Substring(5, 16))
 					p5 = g.MeasureString(marginstr, f)
 					If (p5.Width + 4) > MaxWidth Then
 						MaxWidth = CInt(p5.Width + 4)
@@ -140,6 +140,10 @@ Public Class DataDraw2
 						LineNumber1 = Frame + 1
 					End If
 				Loop Until (Frame < 0) Or k1 > 19
+				' Slots this row does not fill are cleared of the row before.
+				For j = k1 To 20
+					featureStrs(j) = ""
+				Next
 				' rows marked "B" get a highlighted background
 				If featureStrs(0) = "B" Then
 					ptr = New SolidBrush(Color.LemonChiffon)

@@ -67,6 +67,22 @@ Public Class CustomerDataTests
     End Sub
 
     <Fact>
+    Public Sub ACardAfterALongerRecordShowsOnlyItsOwnFields()
+        Using app As New FormDriver(Customer, Sub(dataDir) File.WriteAllText(Path.Combine(dataDir, CustomerFile), String.Join(vbCrLf, Record("C001", "Acme"), "^C002 ~Beta Co~", Record("C003", "Gamma")) & vbCrLf, New UTF8Encoding(True)))
+            ' The second card (y 50 to 99) holds only a number and a name, both left of x = 120.
+            Dim cards As Drawing.Bitmap = CType(app.Member("PictureBox3"), PictureBox).Image
+            Dim background As Drawing.Color = cards.GetPixel(478, 75)
+            Dim drawn As Integer = 0
+            For x As Integer = 120 To 470
+                For y As Integer = 52 To 98
+                    If cards.GetPixel(x, y) <> background Then drawn += 1
+                Next
+            Next
+            Assert.Equal(0, drawn)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub NewCustomersAreSavedInKeyOrderWithTheirAmounts()
         Using app As New FormDriver(Customer)
             AddCustomer(app, "C002", "Beta Co")
