@@ -42,6 +42,7 @@ Public Class DataDraw
       g = Graphics.FromImage(Bmp2)
       Dim Htitle As System.Drawing.Font
       Htitle = New System.Drawing.Font("Impact", 10, FontStyle.Regular)
+      f.Dispose()
       f = New System.Drawing.Font("Arial", 10, FontStyle.Regular)
       Dim blackBrush As SolidBrush
       Dim blueBrush As SolidBrush
@@ -510,6 +511,8 @@ Public Class DataDraw
       ' draw uses only Bmp2 and chords, so neither the font nor the graphics object is needed
       ' after this.
       f.Dispose()
+      Htitle.Dispose()
+      pen.Dispose()
       g.Dispose()
 
    End Sub

@@ -37,6 +37,7 @@ Public Class DataDraw1
         Dim xx5(20), xx7(20) As Short
         gra1 = Graphics.FromImage(Bmp1)
         Font1 = New Font("Arial", 10, FontStyle.Regular)
+        f.Dispose()
         f = New Font("Arial", 10, FontStyle.Regular)
         Bru1 = New SolidBrush(Color.Blue)
         Pen1 = New Pen(Color.Black)
@@ -753,6 +754,8 @@ Public Class DataDraw1
         number = thisnumber
         ' f is disposed here, so the instance holds no live font after construction.
         f.Dispose()
+        Font1.Dispose()
+        Pen1.Dispose()
         gra1.Dispose()
     End Sub
     ''' <summary>

@@ -71,6 +71,7 @@ Public Class DataDraw2
 
 		g = Graphics.FromImage(Bmp3)
         F1 = New Font("Arial", 10, FontStyle.Regular)
+		f.Dispose()
 		f = New Font("Arial", 10, FontStyle.Regular)
 		a = New SolidBrush(Color.Blue)
 		E = New Pen(Color.Black)
@@ -379,6 +380,8 @@ Public Class DataDraw2
 		' f is replaced on each construction and disposed here, so it cannot be used after New
 		' returns.
 		f.Dispose()
+		F1.Dispose()
+		E.Dispose()
 		g.Dispose()
 
 	End Sub
