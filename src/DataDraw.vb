@@ -42,6 +42,7 @@ Public Class DataDraw
       g = Graphics.FromImage(Bmp2)
       Dim Htitle As System.Drawing.Font
       Htitle = New System.Drawing.Font("Impact", 10, FontStyle.Regular)
+      f.Dispose()
       f = New System.Drawing.Font("Arial", 10, FontStyle.Regular)
       Dim blackBrush As SolidBrush
       Dim blueBrush As SolidBrush
@@ -58,7 +59,7 @@ Public Class DataDraw
       Else
          g.FillRectangle(New SolidBrush(Drawing.Color.White), 0, 0, WideNO, SubWideNO)
       End If
-      ' Da is cleared only here, before the first row, not again between rows.
+      ' Da is cleared here and, past the fields each row fills, again after each row's split.
       For I = 0 To 20
          Da(I) = ""
       Next
@@ -108,6 +109,10 @@ Public Class DataDraw
                ' At most 20 fields are read; Da(20) is never filled by the split.
                If Lt < 0 Or FieldNo > 19 Then Exit Do
             Loop
+            ' Slots this row does not fill are cleared of the row before.
+            For L1 = FieldNo To 20
+               Da(L1) = ""
+            Next
 
 
             ' The fill height of Y - 1 stops just above the next separator.
@@ -506,6 +511,8 @@ Public Class DataDraw
       ' draw uses only Bmp2 and chords, so neither the font nor the graphics object is needed
       ' after this.
       f.Dispose()
+      Htitle.Dispose()
+      pen.Dispose()
       g.Dispose()
 
    End Sub

@@ -37,6 +37,7 @@ Public Class DataDraw1
         Dim xx5(20), xx7(20) As Short
         gra1 = Graphics.FromImage(Bmp1)
         Font1 = New Font("Arial", 10, FontStyle.Regular)
+        f.Dispose()
         f = New Font("Arial", 10, FontStyle.Regular)
         Bru1 = New SolidBrush(Color.Blue)
         Pen1 = New Pen(Color.Black)
@@ -90,6 +91,10 @@ Public Class DataDraw1
                             b = p2 + 1
                         End If
                     Loop Until (p2 < 0) Or (j > 19)
+                    ' Slots this record does not fill are cleared of the record before.
+                    For xx10 = j To 20
+                        xx2(xx10) = ""
+                    Next
                     ' A first field of exactly "B" tints the row before any text is drawn, so the
                     ' text stays on top.
                     If xx2(0) = "B" Then
@@ -293,6 +298,10 @@ Public Class DataDraw1
                             b = p2 + 1
                         End If
                     Loop Until (p2 < 0) Or (j > 19)
+                    ' Slots this record does not fill are cleared of the record before.
+                    For xx10 = j To 20
+                        xx2(xx10) = ""
+                    Next
 
                     If xx2(0) = "B" Then
                         Bru2 = New SolidBrush(Color.LightSeaGreen)
@@ -503,6 +512,10 @@ Public Class DataDraw1
                             b = p2 + 1
                         End If
                     Loop Until (p2 < 0) Or (j > 19)
+                    ' Slots this record does not fill are cleared of the record before.
+                    For xx10 = j To 20
+                        xx2(xx10) = ""
+                    Next
 
                     If xx2(0) = "B" Then
                         Bru2 = New SolidBrush(Color.LemonChiffon)
@@ -591,6 +604,10 @@ Public Class DataDraw1
                             b = p2 + 1
                         End If
                     Loop Until (p2 < 0) Or (j > 19)
+                    ' Slots this record does not fill are cleared of the record before.
+                    For xx10 = j To 20
+                        xx2(xx10) = ""
+                    Next
 
                     If xx2(0) = "B" Then
                         Bru2 = New SolidBrush(Color.LemonChiffon)
@@ -676,6 +693,10 @@ Public Class DataDraw1
                             b = p2 + 1
                         End If
                     Loop Until (p2 < 0) Or (j > 19)
+                    ' Slots this record does not fill are cleared of the record before.
+                    For xx10 = j To 20
+                        xx2(xx10) = ""
+                    Next
 
                     If xx2(0) = "B" Then
                         Bru2 = New SolidBrush(Color.LemonChiffon)
@@ -733,6 +754,8 @@ Public Class DataDraw1
         number = thisnumber
         ' f is disposed here, so the instance holds no live font after construction.
         f.Dispose()
+        Font1.Dispose()
+        Pen1.Dispose()
         gra1.Dispose()
     End Sub
     ''' <summary>
