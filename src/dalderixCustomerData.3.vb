@@ -115,8 +115,8 @@ Partial Public Class dalderixCustomerData
         Dim MenoData As String
         Dim MenoData2 As String
         ' Each record is one line, so line breaks in the note fields become "!!".
-        MenoData = TextBox7.Text.Replace(vbCrLf, "!!")
-        MenoData2 = TextBox15.Text.Replace(vbCrLf, "!!")
+        MenoData = TextBox7.Text.Replace(vbCrLf, "!!").Replace(vbLf, "!!")
+        MenoData2 = TextBox15.Text.Replace(vbCrLf, "!!").Replace(vbLf, "!!")
         Dim FSeq As Byte() = New Byte(1) {}
         Dim writeData As String
         Dim FillerDir1a As String
@@ -431,10 +431,15 @@ Partial Public Class dalderixCustomerData
             Exit Sub
         End If
         CheckText = TextBox1.Text + TextBox2.Text + TextBox3.Text + TextBox4.Text
-        CheckText = CheckText + TextBox7.Text + TextBox5.Text + TextBox6.Text + TextBox8.Text + TextBox9.Text
-        If CheckText.IndexOf(""""c) >= 0 Or CheckText.IndexOf("*"c) >= 0 Or CheckText.IndexOf("~"c) >= 0 Or CheckText.IndexOf("|"c) >= 0 Then
+        CheckText = CheckText + TextBox7.Text + TextBox5.Text + TextBox6.Text + TextBox8.Text + TextBox9.Text + TextBox10.Text + TextBox11.Text + TextBox15.Text
+        If CheckText.IndexOf(""""c) >= 0 Or CheckText.IndexOf("*"c) >= 0 Or CheckText.IndexOf("~"c) >= 0 Or CheckText.IndexOf("|"c) >= 0 Or CheckText.IndexOf("^"c) >= 0 Then
             Filler = FillerSeqNoAdd("Don't including characters.", ThisYear)
-            MsgBox(Filler & "(" & """" & " and " & "*" & " and " & "|" & " and " & "~" & ")", , Smes1)
+            MsgBox(Filler & "(" & """" & " and " & "*" & " and " & "|" & " and " & "~" & " and " & "^" & ")", , Smes1)
+            Exit Sub
+        End If
+        If (TextBox12.Text <> "" And Not IsNumeric(TextBox12.Text)) Or (TextBox13.Text <> "" And Not IsNumeric(TextBox13.Text)) Then
+            Filler = FillerSeqNoAdd("Only numeric character", ThisYear)
+            MsgBox(Filler, , Smes1)
             Exit Sub
         End If
         Dim SearchSeq As String

@@ -56,11 +56,17 @@ Partial Public Class dalderixCustomerData
         End If
 
         TextWord = TextBox1.Text & TextBox2.Text & TextBox3.Text & TextBox4.Text
-        TextWord = String.Concat(TextWord, TextBox7.Text, TextBox5.Text, TextBox6.Text, TextBox8.Text, TextBox9.Text)
-        ' "~" ends each stored field, so a typed "~" would shift every later field.
-        If TextWord.IndexOf(ControlChars.Quote) >= 0 Or TextWord.IndexOf("*"c) >= 0 Or TextWord.IndexOf("~"c) >= 0 Or TextWord.IndexOf("|"c) >= 0 Then
+        TextWord = String.Concat(TextWord, TextBox7.Text, TextBox5.Text, TextBox6.Text, TextBox8.Text, TextBox9.Text, TextBox10.Text, TextBox11.Text, TextBox15.Text)
+        ' "~" ends each stored field, so a typed "~" would shift every later field, and a typed "^"
+        ' would count as a record start.
+        If TextWord.IndexOf(ControlChars.Quote) >= 0 Or TextWord.IndexOf("*"c) >= 0 Or TextWord.IndexOf("~"c) >= 0 Or TextWord.IndexOf("|"c) >= 0 Or TextWord.IndexOf("^"c) >= 0 Then
             Filler = FillerSeqNoAdd("Don't including characters.", ThisYear)
-            MsgBox(Filler & "(" & ControlChars.Quote & " and " & "*" & " and " & "|" & " and " & "~" & ")", , Smes1)
+            MsgBox(Filler & "(" & ControlChars.Quote & " and " & "*" & " and " & "|" & " and " & "~" & " and " & "^" & ")", , Smes1)
+            Exit Sub
+        End If
+        If (TextBox12.Text <> "" And Not IsNumeric(TextBox12.Text)) Or (TextBox13.Text <> "" And Not IsNumeric(TextBox13.Text)) Then
+            Filler = FillerSeqNoAdd("Only numeric character", ThisYear)
+            MsgBox(Filler, , Smes1)
             Exit Sub
         End If
         ' The date is stored as yyyyMMdd with the month and day zero-padded, so month 3 and day 7

@@ -95,6 +95,30 @@ Public Class CustomerDataTests
     End Sub
 
     <Fact>
+    Public Sub LineBreaksInTheAddressAndRemarkAreSavedAsTwoExclamationMarksOnNewAndUpdate()
+        Using app As New FormDriver(Customer)
+            app.Click("MenuItem11")
+            app.Type("TextBox1", "C001")
+            ' Enter in a multi-line box gives a bare LF under Mono.
+            app.Type("TextBox7", "1 Main St" & vbLf & "Springfield")
+            app.Type("TextBox15", "Call first" & vbLf & "after noon")
+            app.Answer(DialogResult.Yes)
+            app.Click("MenuItem68")
+            Dim saved As String() = app.Lines(CustomerFile)
+            Assert.Equal(1, saved.Length)
+            Assert.Contains("~1 Main St!!Springfield~", saved(0))
+            Assert.EndsWith("~Call first!!after noon~", saved(0))
+
+            app.Click("MenuItem3")
+            Assert.Equal(New String() {"Call first", "after noon"}, CType(app.Member("TextBox15"), TextBox).Lines)
+            app.Type("TextBox15", "Call first" & vbLf & "after noon")
+            app.Answer(DialogResult.Yes)
+            app.Click("MenuItem76")
+            Assert.Equal(saved, app.Lines(CustomerFile))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ANewCustomerIsRefusedForARepeatedNumberOrRefusedCharacters()
         Using app As New FormDriver(Customer, Customers("C001"))
             AddCustomer(app, "C001", "Again")
@@ -102,8 +126,40 @@ Public Class CustomerDataTests
             AddCustomer(app, "C.1", "Dot")
             AddCustomer(app, "C003", "Tilde~Co")
 
-            Assert.Equal(New String() {"Data repeat", "CustomerNo Up to 10 characters", "CustomerNo Don't including characters.(. and \ and / and * and &)", "Don't including characters.("" and * and | and ~)"}, app.Messages)
+            Assert.Equal(New String() {"Data repeat", "CustomerNo Up to 10 characters", "CustomerNo Don't including characters.(. and \ and / and * and &)", "Don't including characters.("" and * and | and ~ and ^)"}, app.Messages)
             Assert.Equal(New String() {"^C001 ~"}, SavedKeys(app))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ASeparatorOrRecordMarkInAnyFieldIsRefusedOnNewAndUpdate()
+        Using app As New FormDriver(Customer, Customers("C001"))
+            Dim before As Byte() = File.ReadAllBytes(Path.Combine(app.DataDir, CustomerFile))
+            For Each field As String() In {New String() {"TextBox10", "Cash~30"}, New String() {"TextBox11", "30|60"}, New String() {"TextBox15", "Call^first"}, New String() {"TextBox1", "C^2"}}
+                app.Click("MenuItem11")
+                app.Type("TextBox1", "C002")
+                app.Type(field(0), field(1))
+                app.Click("MenuItem68")
+                app.Click("MenuItem3")
+                app.Type(field(0), field(1))
+                app.Click("MenuItem76")
+                app.Click("MenuItem77")
+            Next
+            Assert.Equal(Enumerable.Repeat("Don't including characters.("" and * and | and ~ and ^)", 8), app.Messages)
+            Assert.Equal(before, File.ReadAllBytes(Path.Combine(app.DataDir, CustomerFile)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnAmountThatIsNoNumberIsRefusedOnNewAndUpdate()
+        Using app As New FormDriver(Customer, Customers("C001"))
+            Dim before As Byte() = File.ReadAllBytes(Path.Combine(app.DataDir, CustomerFile))
+            AddCustomer(app, "C002", "Beta Co", "1.2.3")
+            app.Click("MenuItem3")
+            app.Type("TextBox13", "-")
+            app.Click("MenuItem76")
+            Assert.Equal(New String() {"Only numeric character", "Only numeric character"}, app.Messages)
+            Assert.Equal(before, File.ReadAllBytes(Path.Combine(app.DataDir, CustomerFile)))
         End Using
     End Sub
 
