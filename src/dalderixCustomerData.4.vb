@@ -453,7 +453,7 @@ L0:
                 ' longer than the window, and the view falls back to offset 3.
                 Do
                     GetLength2 = FileDel.LastIndexOf(ControlChars.CrLf, GetPos)
-                    If GetLength2 > 0 Then
+                    If GetLength2 >= 0 Then
                         ReturnFlag = ReturnFlag + 1
                         GetPos = GetLength2 - 1
                     End If

@@ -291,6 +291,6 @@ Partial Public Class dalderixCustomerData
     ''' which one is larger.
     ''' </summary>
     Public Declare Function timeGetTime Lib "winmm.dll" _
-Alias "timeGetTime" () As Long
+Alias "timeGetTime" () As UInteger
 
 End Class

@@ -250,6 +250,22 @@ Public Class CustomerDataTests
     End Sub
 
     <Fact>
+    Public Sub DeleteGoesBackARecordWhenItsLineBreakOpensTheWindowBeforeThePage()
+        ' Eleven customers open on the last five, C007 to C011; C006 and its line break fill the
+        ' 2046 bytes before C007, so the 2048 bytes read back start with the line break of C005.
+        Dim lines As String() = Numbers(11).Select(Function(n) Record(n, "Name " & n)).ToArray()
+        lines(5) = Record("C006", New String("x"c, 2044 - Record("C006", "").Length))
+        Using app As New FormDriver(Customer, Sub(dir) File.WriteAllText(Path.Combine(dir, CustomerFile), String.Join(vbCrLf, lines) & vbCrLf, New UTF8Encoding(True)))
+            Assert.Equal("^C011 ~", app.Member("FillerSeqNotext"))
+            app.Answer(DialogResult.Yes, DialogResult.Yes)
+            app.Click("MenuItem25")
+            Assert.Equal(Numbers(10).Select(Function(n) "^" & n & " ~"), SavedKeys(app))
+            Assert.Equal("Customer10/10", app.Form.Text)
+            Assert.Equal("^C010 ~", app.Member("FillerSeqNotext"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DeleteImageRemovesTheCustomersPhoto()
         Using app As New FormDriver(Customer, Customers("C001"))
             File.WriteAllText(Photo(app, "C001"), "jpg")
