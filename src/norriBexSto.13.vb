@@ -276,14 +276,14 @@ Partial Public Class norriBexSto
         If pressY = 0 Then
             pressY = 1
         End If
-        If pressY >= 6 Then
-            pressY = 5
+        If pressY >= 5 Then
+            pressY = 4
         End If
-        ' Turns the tap row 1..5 into a window row 0..4. Only the selection changes; BCountd1
-        ' stays the same.
+        ' Turns the tap row 1..4 into a window row 0..3, the four rows InitDraw32 draws. Only the
+        ' selection changes; BCountd1 stays the same.
         pressY = pressY - 1
         VScrollBar5.Value = 4
-        If pressY < BButtomRecord Then
+        If BCountd1 + pressY < BButtomRecord Then
             BUpButtom = pressY
 
             ' The base stream is positioned before the first ReadLine. Once the reader has
@@ -364,8 +364,8 @@ Ok:
 
         ElseIf Tab3 = 86 Then
 
-            ' Because field 0 keeps the leading "|", offset 53 is the same field that InitDraw32
-            ' reads at 52.
+            ' A price-history line is "^", 24 characters of date and customer number, then the item
+            ' segment without its "|": the product at 25, the quantity at 41 and the price at 53.
             KEKAL = CDbl(reReplace0.Substring(53, 12))
             reReplace7 = FormatNumber(KEKAL / 100, 2, True, True, True)
 
@@ -717,6 +717,9 @@ Ok:
 
         ' STOCK ITEM
 
+        ' The form record is built before the file is moved, so a box that does not convert stops
+        ' here with the file untouched.
+        If Dit <= 2 Then Rstr = WriteItem(Rstr)
         File.Move(OpenTextDir3, textfill)
         Sw = New StreamWriter(OpenTextDir3, False, System.Text.Encoding.UTF8)
         Sw.NewLine = vbCrLf
@@ -733,7 +736,6 @@ Ok:
                 ' Dit 1 and 2 write the form record; Dit 2 also keeps the old record after it; Dit
                 ' 3 writes neither.
                 If Dit <= 2 Then
-                    Rstr = WriteItem(Rstr)
                     Sw.WriteLine(Rstr)
 
                 End If

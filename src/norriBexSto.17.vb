@@ -83,6 +83,7 @@ Partial Public Class norriBexSto
         End If
     End Sub
 
+    <System.Runtime.InteropServices.StructLayout(System.Runtime.InteropServices.LayoutKind.Sequential)> _
     Public Class SIPINFO
         Public cbSize As Integer
         Public fdwFlags As Integer
@@ -151,7 +152,8 @@ Public Class DailyList
         End If
         ' For cells 14 to 21 and from 42 on, CInt needs the stripped label to be a plain number,
         ' or construction throws. In those cells, numbers above 20 (early) or below 15 (late) are
-        ' shrunk to 6 pt.
+        ' shrunk to 6 pt. Every path replaces the field's starting font, which is released first.
+        f.Dispose()
         If thisnumber >= 14 And thisnumber <= 21 Then
             If CInt(thismsg) > 20 Then
                 f = New Font("Impact", 6, FontStyle.Regular)

@@ -265,6 +265,46 @@ Public Class InvoiceEntryTests
     End Sub
 
     <Fact>
+    Public Sub ATapUnderTheLastItemRowSelectsTheLastRowThatIsDrawn()
+        Dim six As String() = Enumerable.Range(1, 6).Select(Function(i) FormDriver.Item("P00" & i, 1, i)).ToArray()
+        Using app As FormDriver = Open(FormDriver.SalesRecord(Key(1, "090000"), "C001", "Acme Ltd", 21, 0, six))
+            app.Click("MenuItem3")
+            app.Tap("PictureBox4", 20, 20)
+            Assert.Equal("P001", app.Text("TextBox7"))
+            ' Four rows are drawn; a tap in the band below them takes the fourth.
+            app.Tap("PictureBox4", 20, 80)
+            Assert.Equal("P004", app.Text("TextBox7"))
+            Assert.EndsWith("(4/6)", app.Form.Text)
+            EnterItem(app, "R001", "1", "1", "0")
+            app.Click("MenuItem29")
+            Assert.Equal({"|P003", "|R001", "|P005"}, Items(app).Skip(2).Take(3).Select(Function(l) l.Substring(0, 5)).ToArray())
+            ' The tap reads the input panel's state into this structure.
+            Assert.True(New norriBexSto.SIPINFO().cbSize > 0)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnItemAmountThatDoesNotConvertLeavesTheItemListAsItWas()
+        Dim three As String() = Enumerable.Range(1, 3).Select(Function(i) FormDriver.Item("P00" & i, 1, i)).ToArray()
+        Using app As FormDriver = Open(FormDriver.SalesRecord(Key(1, "090000"), "C001", "Acme Ltd", 6, 0, three))
+            app.Click("MenuItem3")
+            Dim before As String() = Items(app)
+            app.Tap("PictureBox4", 20, 20)
+            EnterItem(app, "R001", "1-2", "1", "0")
+            For Each menuItem As String In {"MenuItem29", "MenuItem30"}
+                Try
+                    app.Click(menuItem)
+                Catch ex As InvalidCastException
+                End Try
+                Assert.Equal(before, Items(app))
+            Next
+            EnterItem(app, "R001", "1", "1", "0")
+            app.Click("MenuItem29")
+            Assert.Equal({"|R001", "|P002", "|P003"}, Items(app).Select(Function(l) l.Substring(0, 5)).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SavingStopsOnARepeatedKeyALongCustomerNumberOrARefusedCharacter()
         Dim existing As New List(Of String)
         Dim start As DateTime = DateTime.Now
