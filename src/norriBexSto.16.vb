@@ -67,6 +67,8 @@ Partial Public Class norriBexSto
         End If
 
         PictureBox5.Image = Bmp4
+        GraphicsNow.Dispose()
+        GraphicsB.Dispose()
         GraphicsNow = Nothing
         GraphicsB = Nothing
     End Sub
@@ -210,7 +212,9 @@ Partial Public Class norriBexSto
             FirstSeqA = 0
             ' Each pass reads 100000 bytes but advances only 99975, so neighbouring windows
             ' overlap by 25 bytes. That is the 15-byte gap after '^' plus the 10-byte customer
-            ' key, so a key cut at a window edge is seen whole in the next window.
+            ' key, so a key cut at a window edge is seen whole in the next window. A '^' is looked
+            ' for only in the first 99975 bytes, so one in the overlap is taken once, by the next
+            ' window.
             ProductNoLen = 99975
             SeqNo2 = 0
             Do
@@ -221,7 +225,7 @@ Partial Public Class norriBexSto
                 SeqC = 0
                 CurrentPosb = 0
 
-                For I = 0 To 100000
+                For I = 0 To ProductNoLen - 1
                     ' A record starts at a '^'. Its customer key is expected 15 bytes later and is
                     ' compared byte for byte against the padded key.
                     If OneByte(I) = OpenNo(0) Then
@@ -255,10 +259,10 @@ Partial Public Class norriBexSto
                                 ' The record begins with '^' at index 0, so the key can never sit
                                 ' at 0. Testing for more than 0 therefore rejects both a miss (-1)
                                 ' and index 0.
-                                If FillerSeq.IndexOf(ProductNoC) > 0 Then
+                                If FillerSeq.IndexOf(ProductNoC, StringComparison.OrdinalIgnoreCase) > 0 Then
                                     CurrentPosb = 0
                                     Do
-                                        CurrentPos = FillerSeq.IndexOf(ProductNoC, CurrentPosb)
+                                        CurrentPos = FillerSeq.IndexOf(ProductNoC, CurrentPosb, StringComparison.OrdinalIgnoreCase)
                                         If CurrentPos > 0 Then
                                             ' Searching from CurrentPos + 16 skips the key's own
                                             ' leading '|', so the next '|' found ends this product
@@ -314,7 +318,7 @@ Partial Public Class norriBexSto
                 SeqC = 0
                 CurrentPosb = 0
 
-                For I = 0 To 100000
+                For I = 0 To ProductNoLen - 1
                     CurrentPosb = OneByte(I)
                     CurrentPos = OpenNo(0)
                     If OneByte(I) = OpenNo(0) Then
@@ -338,10 +342,10 @@ Partial Public Class norriBexSto
                                 Sr.BaseStream.Position = SeqNo2
                                 FillerSeq = Sr.ReadLine().ToString
                                 Sr.Close()
-                                If FillerSeq.IndexOf(ProductNoC) > 0 Then
+                                If FillerSeq.IndexOf(ProductNoC, StringComparison.OrdinalIgnoreCase) > 0 Then
                                     CurrentPosb = 0
                                     Do
-                                        CurrentPos = FillerSeq.IndexOf(ProductNoC, CurrentPosb)
+                                        CurrentPos = FillerSeq.IndexOf(ProductNoC, CurrentPosb, StringComparison.OrdinalIgnoreCase)
                                         If CurrentPos > 0 Then
                                             CurrentPos2 = FillerSeq.IndexOf("|", CurrentPos + 16)
                                             If CurrentPos2 > 0 Then
@@ -479,7 +483,8 @@ Partial Public Class norriBexSto
         ProductNoA = "                "
         ProductNodir = Trim(TextBox7.Text)
         ' The same 17-character key is built here, '|' plus the product padded to 16. It is used
-        ' both as the byte pattern (lower-cased) and as the search string (as typed).
+        ' both as the byte pattern (lower-cased) and as the search string (as typed, matched in
+        ' any case).
         ProductNoA = "|" & ProductNodir & ProductNoA.Substring(0, 16 - ProductNodir.Length)
         ProductNoC = ProductNoA
         DirS0 = ProductNoA.ToLower
@@ -568,10 +573,10 @@ Partial Public Class norriBexSto
                                     Sr.BaseStream.Position = SeqNo2
                                     FillerSeq = Sr.ReadLine().ToString
                                     Sr.Close()
-                                    If FillerSeq.IndexOf(ProductNoC) > 0 Then
+                                    If FillerSeq.IndexOf(ProductNoC, StringComparison.OrdinalIgnoreCase) > 0 Then
                                         CurrentPosb = 0
                                         Do
-                                            CurrentPos = FillerSeq.IndexOf(ProductNoC, CurrentPosb)
+                                            CurrentPos = FillerSeq.IndexOf(ProductNoC, CurrentPosb, StringComparison.OrdinalIgnoreCase)
                                             If CurrentPos > 0 Then
                                                 CurrentPos2 = FillerSeq.IndexOf("|", CurrentPos + 16)
                                                 If CurrentPos2 > 0 Then
