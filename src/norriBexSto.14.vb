@@ -12,8 +12,6 @@ Partial Public Class norriBexSto
         'Open an existing image file.
         Dim kj1 As New System.IO.FileStream(s1, IO.FileMode.Open)
         Dim bmpOriginal As New Bitmap(kj1)
-        kj1.Close()
-        kj1 = Nothing
 
         Dim new_bm As New Bitmap(width, height)
         Dim new_gr As Graphics = Graphics.FromImage(new_bm)
@@ -23,6 +21,7 @@ Partial Public Class norriBexSto
         Dim solidRed As Brush = New SolidBrush(Color.Red)
         Dim new_pen2 As Pen = New Pen(Color.Black)
 
+        solidRed.Dispose()
         solidRed = New SolidBrush(Color.LightYellow)
 
         ' VB "/" divides in floating point, and assigning the result to Short rounds it to the
@@ -41,6 +40,13 @@ Partial Public Class norriBexSto
         Dim r2 As New Rectangle(0, 0, bmpOriginal.Width, bmpOriginal.Height)
         new_gr.DrawImage(bmpOriginal, r1, r2, GraphicsUnit.Pixel)
         new_gr.Dispose()
+        original_gr.Dispose()
+        new_pen2.Dispose()
+        solidRed.Dispose()
+        bmpOriginal.Dispose()
+        ' A bitmap made from a stream reads from it while it lives, so the stream closes after it.
+        kj1.Close()
+        kj1 = Nothing
 
         Return new_bm
     End Function
@@ -53,6 +59,7 @@ Partial Public Class norriBexSto
         Dim original_gr As Graphics = Graphics.FromImage(m_bmpOriginal)
         Dim new_pen1 As Pen = New Pen(Color.Red)
         Dim new_pen2 As Pen = New Pen(Color.Black)
+        solidRed.Dispose()
         solidRed = New SolidBrush(Color.LightYellow)
         Dim w1 As Short = m_bmpOriginal.Width() / 4 - 1
         Dim w2 As Short = m_bmpOriginal.Width() / 4
@@ -67,6 +74,9 @@ Partial Public Class norriBexSto
             End If
         Next i1
         original_gr.Dispose()
+        new_pen1.Dispose()
+        new_pen2.Dispose()
+        solidRed.Dispose()
         Return m_bmpOriginal
     End Function
 
@@ -309,7 +319,7 @@ Partial Public Class norriBexSto
         Dim Pi As Integer, Pi2 As Object
         Dim Pi3 As Integer 'Reaing Length
         Dim DataByte() As Byte
-        Dim Fv1 As Single
+        Dim Fv1 As Double
         Dim ListRowByte1() As Byte = New Byte(1) {}
         Dim ListRowByte2() As Byte = New Byte(1) {}
         ListRowByte1 = System.Text.Encoding.UTF8.GetBytes(vbCr)
@@ -611,7 +621,7 @@ Partial Public Class norriBexSto
         End If
 
         ' Clamps the day so CDate does not fail: 31 becomes 30 in April, June, September and
-        ' November, and any day from 29 up becomes 28 in February, leap years included.
+        ' November, and a day past the end of February becomes its last day, 29 in a leap year.
         Select Case Fd3
 
             Case 4, 6, 9, 11 'If 30 days rtn
@@ -621,8 +631,8 @@ Partial Public Class norriBexSto
             Case 2 'If Feb 
                 Try
                     Fd1 = CInt(FpText)
-                    If Fd1 >= 29 Then
-                        FpText = "28"
+                    If Fd1 > Date.DaysInMonth(Fd2, 2) Then
+                        FpText = Date.DaysInMonth(Fd2, 2)
                     End If
                 Catch ex As Exception
                 End Try

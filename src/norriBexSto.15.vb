@@ -500,10 +500,10 @@ vbot5:
         If ColPoint >= 7 Then ColPoint = 6
         If RowPoint >= 8 Then RowPoint = 7
         ReadSales2 = RowPoint * 7 + ColPoint
-        StartSeqNo = ReadSales2
 
         ' Cells 0-13 are headers, so taps on them change nothing.
         If ReadSales2 > 13 Then
+            StartSeqNo = ReadSales2
             ColS1 = ColPoint
             RowS1 = RowPoint
             ReadSales7 = DisPlayNo(ReadSales2)

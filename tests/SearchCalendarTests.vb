@@ -150,6 +150,23 @@ Public Class SearchCalendarTests
     End Sub
 
     <Fact>
+    Public Sub TheArrowKeysReachThe29thOfFebruaryInALeapYear()
+        Dim days As String() = {"0201", "0203", "0205", "0207", "0209", "0228", "0229", "0301", "0304", "0308", "0312", "0320"}
+        Using app As New FormDriver(prepare:=Sub(dir) FormDriver.WriteSales(dir, "Sales2024.txt", days.Select(Function(d) FormDriver.SalesRecord("2024" & d & "090000", "C001", "Acme Ltd", 10, 10)).ToArray()))
+            app.Type("TextBox10", "Sales2024")
+            app.Click("MenuItem15")
+            app.Click("MenuItem58")
+            app.Click("MenuItem61")
+            ' February 2024 starts on a Thursday: day N is cell 17 + N.
+            TapDay(app, 45)
+            app.Press("Label16", Keys.Right)
+            Assert.Equal(46, StartSeqNo)
+            app.Press("Label16", Keys.Enter)
+            Assert.Equal("Invoice7/12", app.Form.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ReturnOnADayWithoutInvoicesSaysDataNotFound()
         Using app As FormDriver = OpenSales()
             app.Click("MenuItem58")
