@@ -75,6 +75,9 @@ Partial Public Class norriBexSto
             Filler = FillerSeqNoAdd("Please input ", ThisYear) & FillerSeqNoAdd("ProductNo", ThisYear)
         ElseIf ProductNo.Length > 16 Then
             Filler = FillerSeqNoAdd("ProductNo", ThisYear) & " " & FillerSeqNoAdd("Up to 16 characters", ThisYear)
+        ElseIf (TextBox9.Text <> "" And Not IsNumeric(TextBox9.Text)) Or (TextBox11.Text <> "" And Not IsNumeric(TextBox11.Text)) Or (TextBox17.Text <> "" And Not IsNumeric(TextBox17.Text)) Then
+            ' WriteItem converts these three boxes, which the LostFocus check only warns about.
+            Filler = FillerSeqNoAdd("Only numeric character", ThisYear)
         Else
             Return 0
         End If

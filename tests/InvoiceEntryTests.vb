@@ -292,12 +292,10 @@ Public Class InvoiceEntryTests
             app.Tap("PictureBox4", 20, 20)
             EnterItem(app, "R001", "1-2", "1", "0")
             For Each menuItem As String In {"MenuItem29", "MenuItem30"}
-                Try
-                    app.Click(menuItem)
-                Catch ex As InvalidCastException
-                End Try
+                app.Click(menuItem)
                 Assert.Equal(before, Items(app))
             Next
+            Assert.Equal({"Only numeric character", "Only numeric character"}, app.Messages)
             EnterItem(app, "R001", "1", "1", "0")
             app.Click("MenuItem29")
             Assert.Equal({"|R001", "|P002", "|P003"}, Items(app).Select(Function(l) l.Substring(0, 5)).ToArray())
