@@ -552,7 +552,7 @@ Partial Public Class norriBexSto
     ''' "AB" in list "AC" returns 0, because C is greater than B.
     ''' </summary>
     Function FindSequence1(ByVal list() As Byte, ByVal value As Byte()) As Integer
-        Dim start_ix As Int32
+        Dim start_ix As Int32 = -1
         Dim ix1 As Int32
         Dim ix2 As Int32
         Dim length As Integer = value.Length
@@ -575,8 +575,8 @@ Partial Public Class norriBexSto
                 match_count = match_count + 1
             Next
             ' ix2 still holds the index where the compare loop stopped, meaning the first
-            ' differing byte.
-            If value(ix2) < list(start_ix + ix2) Then
+            ' differing byte. A full match has none and is passed over.
+            If match_count < value.Length AndAlso value(ix2) < list(start_ix + ix2) Then
                 FindSequence1 = start_ix
                 Exit Function
             End If
@@ -597,7 +597,9 @@ Partial Public Class norriBexSto
     Function MakeBitmap4(ByVal width As Integer, ByVal height As Integer) As Bitmap
         Dim bm As New Bitmap(width, height)
         Dim gr As Graphics = Graphics.FromImage(bm)
-        gr.FillRectangle(New SolidBrush(Color.White), 0, 0, width, height)
+        Dim br As New SolidBrush(Color.White)
+        gr.FillRectangle(br, 0, 0, width, height)
+        br.Dispose()
         gr.Dispose()
 
         Return bm

@@ -92,7 +92,13 @@ Partial Public Class norriBexSto
 		If TextBox6.Text = "" Then
 			CustomerBalance = 0
 		Else
-			CustomerDiscount = CDbl(TextBox6.Text)
+			Try
+				CustomerDiscount = CDbl(TextBox6.Text)
+			Catch s As Exception
+				Filler = FillerSeqNoAdd("Only numeric character", ThisYear)
+				MsgBox(Filler, 0, Smes1)
+				Exit Sub
+			End Try
 		End If
 
 		' Without an item file (no item added, or an invoice without items) the totals of the
@@ -440,6 +446,7 @@ Partial Public Class norriBexSto
 				ReDim Play(Px22)
 			End If
 			Sr23.BaseStream.Read(Play, 0, Px22)
+			Sr23.Close()
 			Px22 = FindLength1a(Play)
 			cTotal = cTotal + Px22
 			Nx22 = Nx22 + 100000
@@ -568,7 +575,7 @@ Partial Public Class norriBexSto
 			Ch1 = 0
 			Do
 				buttomR = StrCp.LastIndexOf(vbCrLf, nextL)
-				If buttomR > 0 Then
+				If buttomR >= 0 Then
 					Ch1 = Ch1 + 1
 					nextL = buttomR - 1
 				End If
@@ -632,7 +639,9 @@ Partial Public Class norriBexSto
 	Public Function MakeBitmap1(ByVal fillColor As Color, ByVal width As Integer, ByVal height As Integer) As Bitmap
 		Dim bmp1 As New Bitmap(PictureBox3.Width, PictureBox3.Height)
 		Dim g1 As Graphics = Graphics.FromImage(bmp1)
-		g1.FillRectangle(New SolidBrush(Color.White), 0, 0, PictureBox3.Width, PictureBox3.Height)
+		Dim br1 As New SolidBrush(Color.White)
+		g1.FillRectangle(br1, 0, 0, PictureBox3.Width, PictureBox3.Height)
+		br1.Dispose()
 		g1.Dispose()
 		Return bmp1
 	End Function

@@ -52,15 +52,15 @@ Partial Public Class norriBexSto
         St = 0
         Cnt = 0
         ' Everything after the first "|" is the item list. Each segment is rewritten as one line
-        ' starting with "|".
+        ' starting with "|"; an empty segment between two "|" gives no line.
         Result = Fs1.IndexOf("|")
         If Result > 0 Then
             Sstring = Fs1.Substring(Result + 1)
             Res = 0
             Do
                 Result1 = Sstring.IndexOf("|", Res)
-                If Result1 > 0 Then
-                    Sstring0 = Sstring0 & "|" & Sstring.Substring(Res, Result1 - Res) & vbCrLf
+                If Result1 >= 0 Then
+                    If Result1 > Res Then Sstring0 = Sstring0 & "|" & Sstring.Substring(Res, Result1 - Res) & vbCrLf
                     Res = Result1 + 1
                 End If
             Loop Until Result1 < 0

@@ -234,9 +234,10 @@ Partial Public Class norriBexSto
                                             PFil1 = 1
                                         End If
                                         If PFil1 = 0 Then
-                                            ' Each kept value is wrapped in double quotes and
-                                            ' followed by a comma, so every row ends in a comma.
-                                            tring = tring & Chr(34) & Itm & Chr(34) & ","
+                                            ' Each kept value is wrapped in double quotes, a quote
+                                            ' in it doubled, and followed by a comma, so every row
+                                            ' ends in a comma.
+                                            tring = tring & Chr(34) & Replace(Itm, Chr(34), Chr(34) & Chr(34)) & Chr(34) & ","
                                         End If
                                     Next ws2
                                     builder.WriteLine(tring)
@@ -356,6 +357,7 @@ Partial Public Class norriBexSto
                                 findcomma = 0
                                 ptr = 0
                                 field = 1
+                                ReDim fldArray(20)
                                 Do
                                     pFil = str5.IndexOf("~", findcomma)
                                     If pFil >= 0 Then
@@ -479,6 +481,7 @@ Partial Public Class norriBexSto
                                 findcomma = 0
                                 ptr = 0
                                 field = 1
+                                ReDim fldArray(20)
                                 Do
                                     pFil = str5.IndexOf("~", findcomma)
                                     If pFil >= 0 Then
@@ -542,7 +545,7 @@ Partial Public Class norriBexSto
                                             PFil1 = 1
                                         End If
                                         If PFil1 = 0 Then
-                                            tring = tring & Chr(34) & Itm & Chr(34) & ","
+                                            tring = tring & Chr(34) & Replace(Itm, Chr(34), Chr(34) & Chr(34)) & Chr(34) & ","
                                         End If
                                     End If
                                 Next Pfil
@@ -578,6 +581,7 @@ Partial Public Class norriBexSto
                                 findcomma = 0
                                 ptr = 0
                                 field = 1
+                                ReDim fldArray(20)
                                 Do
                                     pFil = str5.IndexOf("~", findcomma)
                                     If pFil >= 0 Then

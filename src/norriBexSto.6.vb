@@ -401,7 +401,7 @@ Partial Public Class norriBexSto
         FillerSeqSearch = FillerSeqNotext
         TimeT3 = TimeCount
         If PointX >= 0 Then
-            If PointY >= 6 Then PointY = 5
+            If PointY >= 5 Then PointY = 4
             ' Taps below the last record are ignored when fewer rows than the page holds exist.
             If PointY < ButtomRecord Then
                 UpButtom = PointY
@@ -494,6 +494,7 @@ Partial Public Class norriBexSto
         InitDraw3()
     End Function
     Private Sub MenuItem76_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem76.Click
+        Bmp2.Dispose()
         Bmp2 = Nothing
         Bmp2 = New Bitmap(480, 276)
         Count = 0

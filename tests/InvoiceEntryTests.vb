@@ -122,6 +122,8 @@ Public Class InvoiceEntryTests
             Assert.Contains(",Truck,", File.ReadAllText(Path.Combine(app.DataDir, "Temp", "SalesDeleveryData.txt")))
             Assert.Equal("Invoice1/1", app.Form.Text)
             Assert.Same(app.Member("MainMenu1"), app.Form.Menu)
+            ' The save left no reader open on the sales file.
+            File.Open(Path.Combine(app.DataDir, "Stock", "Sales.txt"), FileMode.Open, FileAccess.ReadWrite, FileShare.None).Close()
 
             app.Click("MenuItem11")
             Assert.Equal("", app.Text("TextBox14"))
@@ -179,6 +181,15 @@ Public Class InvoiceEntryTests
     End Sub
 
     <Fact>
+    Public Sub EditReadsItemsAfterAnEmptyItemSegment()
+        Using app As FormDriver = Open(FormDriver.SalesRecord(Key(1, "090000"), "C001", "Acme Ltd", 100, 40, "|", FormDriver.Item("P001", 2, 50)))
+            app.Click("MenuItem3")
+            Assert.Equal({"|P001"}, Items(app).Select(Function(l) l.Substring(0, 5)).ToArray())
+            Assert.Equal("Acme Ltd", app.Text("TextBox4"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheLeftKeyLeavesAnEditWithoutSaving()
         Dim record As String = FormDriver.SalesRecord(Key(1, "090000"), "C001", "Acme Ltd", 100, 40, FormDriver.Item("P001", 2, 50))
         Using app As FormDriver = Open(record)
@@ -205,6 +216,20 @@ Public Class InvoiceEntryTests
             Assert.StartsWith("^" & Key(3, "090000"), Assert.Single(Records(app)))
             Assert.False(File.Exists(photo))
             Assert.Equal("Invoice1/1", app.Form.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeleteMovesThePageBackOverAnInvoiceOf2044Characters()
+        ' The second line and its CR LF take 2046 bytes, so the 2048 bytes before the page's top
+        ' row begin with the CR LF of the first line.
+        Dim seven As String() = Enumerable.Range(1, 7).Select(Function(day) FormDriver.SalesRecord(Key(day, "090000"), "C001", If(day = 2, New String("x"c, 1918), "Acme"), 1, 0)).ToArray()
+        Using app As FormDriver = Open(seven)
+            CType(app.Member("VScrollBar1"), VScrollBar).Value = 2
+            app.Answer(DialogResult.Yes, DialogResult.Yes)
+            app.Click("MenuItem25")
+            Assert.Equal(seven.Where(Function(r, i) i <> 2), Records(app))
+            Assert.Equal("Invoice2/6", app.Form.Text)
         End Using
     End Sub
 
@@ -283,6 +308,18 @@ Public Class InvoiceEntryTests
             app.Click("MenuItem26")
             Assert.Equal({"Data repeat", "CustomerNo Up to 10 characters", "Don't including characters.("" and * and ~)"}, app.Messages)
             Assert.Equal(existing, Records(app))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SavingStopsOnAReceivedAmountThatIsNotANumber()
+        Using app As FormDriver = Open()
+            app.Click("MenuItem11")
+            app.Type("TextBox6", "1-2")
+            app.Click("MenuItem26")
+            Assert.Equal({"Only numeric character"}, app.Messages)
+            Assert.False(File.Exists(Path.Combine(app.DataDir, "Stock", "Sales.txt")))
+            Assert.Same(app.Member("MainMenu6"), app.Form.Menu)
         End Using
     End Sub
 
