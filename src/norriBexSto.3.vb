@@ -70,11 +70,11 @@ Partial Public Class norriBexSto
 		arrStr(4) = TextBox7.Text
 		arrStr(5) = TextBox8.Text
 		CustomerNo = String.Concat(arrStr)
-		' The "~" character separates fields in the saved record, so it is refused in any input
-		' along with the double quote and the asterisk.
-		If CustomerNo.IndexOf(Chr(34)) >= 0 Or CustomerNo.IndexOf(Chr(42)) >= 0 Or CustomerNo.IndexOf(Chr(126)) >= 0 Then
+		' The "~" character separates fields in the saved record and "|" its items, so they are
+		' refused in any input along with the double quote and the asterisk.
+		If CustomerNo.IndexOf(Chr(34)) >= 0 Or CustomerNo.IndexOf(Chr(42)) >= 0 Or CustomerNo.IndexOf(Chr(126)) >= 0 Or CustomerNo.IndexOf(Chr(124)) >= 0 Then
 			Filler = FillerSeqNoAdd("Don't including characters.", ThisYear)
-			MsgBox(Filler & "(" & Chr(34) & " and " & Chr(42) & " and " & Chr(126) & ")", 0, Smes1)
+			MsgBox(Filler & "(" & Chr(34) & " and " & Chr(42) & " and " & Chr(124) & " and " & Chr(126) & ")", 0, Smes1)
 			Exit Sub
 		End If
 		SeqNoText = ""
@@ -227,12 +227,17 @@ Partial Public Class norriBexSto
 			If MsgBox(FillerSeqNoAdd("Do you want to save?", ThisYear), 4, Smes1) = 7 Then Exit Sub
 		ElseIf SeqNoKey.Substring(0, 9) = FillerSeqNotext.Substring(0, 9) Then
 			CustomerNo = ""
+			' The sales file is updated, also from a list of search results, whose file is put
+			' back when nothing is saved.
+			Dim ListFile As String = OpenTextDir1
+			OpenTextDir1 = OpenTextDir1c
 			recNo = FillerWriteFile22(SeqNoKey, FillerSeqF)
 			FillerWriteFile4(LView3)
 			LView2 = 1
 			' Any result other than -2 from FillerWriteFile22 is treated as the record not being
 			' found.
 			If recNo <> -2 Then
+				OpenTextDir1 = ListFile
 				ShowWaitCursor1()
 				Filler = FillerSeqNoAdd("Data not found.", ThisYear)
 				MsgBox(Filler, 0, Smes1)
@@ -245,6 +250,7 @@ Partial Public Class norriBexSto
 			recNo = MsgBox(Filler, 4, Smes1)
 			' MsgBox style 4 asks Yes/No, and a result of 7 means No.
 			If recNo = 7 Then
+				OpenTextDir1 = ListFile
 				Exit Sub
 			End If
 		Else

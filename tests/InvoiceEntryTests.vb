@@ -160,6 +160,27 @@ Public Class InvoiceEntryTests
     End Sub
 
     <Fact>
+    Public Sub UpdateFromTheSearchResultsKeepsTheOtherInvoices()
+        Using app As FormDriver = Open(FormDriver.SalesRecord(Key(1, "090000"), "C001", "Acme Ltd", 100, 40, FormDriver.Item("P001", 2, 50)),
+                                       FormDriver.SalesRecord(Key(3, "090000"), "C002", "Beta Co", 10, 0, FormDriver.Item("P002", 1, 10)),
+                                       FormDriver.SalesRecord(Key(5, "090000"), "C001", "Acme Ltd", 10, 0, FormDriver.Item("P002", 1, 10)))
+            app.Click("MenuItem9")
+            app.Type("TextBox312", "beta")
+            app.Click("MenuItem313")
+            app.Tap("PictureBox3", 20, 20)
+            app.Tap("PictureBox3", 20, 20)
+            app.Type("TextBox4", "Beta Group")
+            app.Answer(DialogResult.Yes)
+            app.Click("MenuItem4")
+
+            Dim saved As String() = Records(app)
+            Assert.Equal({Key(1, "090000"), Key(3, "090000"), Key(5, "090000")}, saved.Select(Function(r) r.Substring(1, 14)).ToArray())
+            Assert.Contains("Beta Group~", saved(1))
+            Assert.Equal("Invoice2/3", app.Form.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub EditWithAnotherDateMovesTheInvoiceAndItsPhoto()
         Using app As FormDriver = Open(FormDriver.SalesRecord(Key(1, "090000"), "C001", "Acme Ltd", 100, 40, FormDriver.Item("P001", 2, 50)),
                                        FormDriver.SalesRecord(Key(3, "090000"), "C002", "Beta Co", 10, 0, FormDriver.Item("P002", 1, 10)))
@@ -306,7 +327,10 @@ Public Class InvoiceEntryTests
             app.Type("TextBox3", "C001")
             app.Type("TextBox4", "Acme ~ Co")
             app.Click("MenuItem26")
-            Assert.Equal({"Data repeat", "CustomerNo Up to 10 characters", "Don't including characters.("" and * and ~)"}, app.Messages)
+            app.Type("TextBox4", "Acme")
+            app.Type("TextBox2", "Cash | card")
+            app.Click("MenuItem26")
+            Assert.Equal({"Data repeat", "CustomerNo Up to 10 characters"}.Concat(Enumerable.Repeat("Don't including characters.("" and * and | and ~)", 2)), app.Messages)
             Assert.Equal(existing, Records(app))
         End Using
     End Sub
