@@ -70,11 +70,11 @@ Partial Public Class norriBexSto
 		arrStr(4) = TextBox7.Text
 		arrStr(5) = TextBox8.Text
 		CustomerNo = String.Concat(arrStr)
-		' The "~" character separates fields in the saved record, so it is refused in any input
-		' along with the double quote and the asterisk.
-		If CustomerNo.IndexOf(Chr(34)) >= 0 Or CustomerNo.IndexOf(Chr(42)) >= 0 Or CustomerNo.IndexOf(Chr(126)) >= 0 Then
+		' The "~" character separates fields in the saved record and "|" its items, so they are
+		' refused in any input along with the double quote and the asterisk.
+		If CustomerNo.IndexOf(Chr(34)) >= 0 Or CustomerNo.IndexOf(Chr(42)) >= 0 Or CustomerNo.IndexOf(Chr(126)) >= 0 Or CustomerNo.IndexOf(Chr(124)) >= 0 Then
 			Filler = FillerSeqNoAdd("Don't including characters.", ThisYear)
-			MsgBox(Filler & "(" & Chr(34) & " and " & Chr(42) & " and " & Chr(126) & ")", 0, Smes1)
+			MsgBox(Filler & "(" & Chr(34) & " and " & Chr(42) & " and " & Chr(124) & " and " & Chr(126) & ")", 0, Smes1)
 			Exit Sub
 		End If
 		SeqNoText = ""
@@ -92,7 +92,13 @@ Partial Public Class norriBexSto
 		If TextBox6.Text = "" Then
 			CustomerBalance = 0
 		Else
-			CustomerDiscount = CDbl(TextBox6.Text)
+			Try
+				CustomerDiscount = CDbl(TextBox6.Text)
+			Catch s As Exception
+				Filler = FillerSeqNoAdd("Only numeric character", ThisYear)
+				MsgBox(Filler, 0, Smes1)
+				Exit Sub
+			End Try
 		End If
 
 		' Without an item file (no item added, or an invoice without items) the totals of the
@@ -221,12 +227,17 @@ Partial Public Class norriBexSto
 			If MsgBox(FillerSeqNoAdd("Do you want to save?", ThisYear), 4, Smes1) = 7 Then Exit Sub
 		ElseIf SeqNoKey.Substring(0, 9) = FillerSeqNotext.Substring(0, 9) Then
 			CustomerNo = ""
+			' The sales file is updated, also from a list of search results, whose file is put
+			' back when nothing is saved.
+			Dim ListFile As String = OpenTextDir1
+			OpenTextDir1 = OpenTextDir1c
 			recNo = FillerWriteFile22(SeqNoKey, FillerSeqF)
 			FillerWriteFile4(LView3)
 			LView2 = 1
 			' Any result other than -2 from FillerWriteFile22 is treated as the record not being
 			' found.
 			If recNo <> -2 Then
+				OpenTextDir1 = ListFile
 				ShowWaitCursor1()
 				Filler = FillerSeqNoAdd("Data not found.", ThisYear)
 				MsgBox(Filler, 0, Smes1)
@@ -239,6 +250,7 @@ Partial Public Class norriBexSto
 			recNo = MsgBox(Filler, 4, Smes1)
 			' MsgBox style 4 asks Yes/No, and a result of 7 means No.
 			If recNo = 7 Then
+				OpenTextDir1 = ListFile
 				Exit Sub
 			End If
 		Else
@@ -440,6 +452,7 @@ Partial Public Class norriBexSto
 				ReDim Play(Px22)
 			End If
 			Sr23.BaseStream.Read(Play, 0, Px22)
+			Sr23.Close()
 			Px22 = FindLength1a(Play)
 			cTotal = cTotal + Px22
 			Nx22 = Nx22 + 100000
@@ -568,7 +581,7 @@ Partial Public Class norriBexSto
 			Ch1 = 0
 			Do
 				buttomR = StrCp.LastIndexOf(vbCrLf, nextL)
-				If buttomR > 0 Then
+				If buttomR >= 0 Then
 					Ch1 = Ch1 + 1
 					nextL = buttomR - 1
 				End If
@@ -632,7 +645,9 @@ Partial Public Class norriBexSto
 	Public Function MakeBitmap1(ByVal fillColor As Color, ByVal width As Integer, ByVal height As Integer) As Bitmap
 		Dim bmp1 As New Bitmap(PictureBox3.Width, PictureBox3.Height)
 		Dim g1 As Graphics = Graphics.FromImage(bmp1)
-		g1.FillRectangle(New SolidBrush(Color.White), 0, 0, PictureBox3.Width, PictureBox3.Height)
+		Dim br1 As New SolidBrush(Color.White)
+		g1.FillRectangle(br1, 0, 0, PictureBox3.Width, PictureBox3.Height)
+		br1.Dispose()
 		g1.Dispose()
 		Return bmp1
 	End Function

@@ -122,6 +122,8 @@ Public Class InvoiceEntryTests
             Assert.Contains(",Truck,", File.ReadAllText(Path.Combine(app.DataDir, "Temp", "SalesDeleveryData.txt")))
             Assert.Equal("Invoice1/1", app.Form.Text)
             Assert.Same(app.Member("MainMenu1"), app.Form.Menu)
+            ' The save left no reader open on the sales file.
+            File.Open(Path.Combine(app.DataDir, "Stock", "Sales.txt"), FileMode.Open, FileAccess.ReadWrite, FileShare.None).Close()
 
             app.Click("MenuItem11")
             Assert.Equal("", app.Text("TextBox14"))
@@ -158,6 +160,27 @@ Public Class InvoiceEntryTests
     End Sub
 
     <Fact>
+    Public Sub UpdateFromTheSearchResultsKeepsTheOtherInvoices()
+        Using app As FormDriver = Open(FormDriver.SalesRecord(Key(1, "090000"), "C001", "Acme Ltd", 100, 40, FormDriver.Item("P001", 2, 50)),
+                                       FormDriver.SalesRecord(Key(3, "090000"), "C002", "Beta Co", 10, 0, FormDriver.Item("P002", 1, 10)),
+                                       FormDriver.SalesRecord(Key(5, "090000"), "C001", "Acme Ltd", 10, 0, FormDriver.Item("P002", 1, 10)))
+            app.Click("MenuItem9")
+            app.Type("TextBox312", "beta")
+            app.Click("MenuItem313")
+            app.Tap("PictureBox3", 20, 20)
+            app.Tap("PictureBox3", 20, 20)
+            app.Type("TextBox4", "Beta Group")
+            app.Answer(DialogResult.Yes)
+            app.Click("MenuItem4")
+
+            Dim saved As String() = Records(app)
+            Assert.Equal({Key(1, "090000"), Key(3, "090000"), Key(5, "090000")}, saved.Select(Function(r) r.Substring(1, 14)).ToArray())
+            Assert.Contains("Beta Group~", saved(1))
+            Assert.Equal("Invoice2/3", app.Form.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub EditWithAnotherDateMovesTheInvoiceAndItsPhoto()
         Using app As FormDriver = Open(FormDriver.SalesRecord(Key(1, "090000"), "C001", "Acme Ltd", 100, 40, FormDriver.Item("P001", 2, 50)),
                                        FormDriver.SalesRecord(Key(3, "090000"), "C002", "Beta Co", 10, 0, FormDriver.Item("P002", 1, 10)))
@@ -175,6 +198,15 @@ Public Class InvoiceEntryTests
             Assert.Contains("Acme Ltd~", saved(1))
             Assert.Equal({saved(1).Substring(1, 14) & ".jpg"}, Directory.GetFiles(photos).Select(Function(f) Path.GetFileName(f)).ToArray())
             Assert.Equal("Invoice2/2", app.Form.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditReadsItemsAfterAnEmptyItemSegment()
+        Using app As FormDriver = Open(FormDriver.SalesRecord(Key(1, "090000"), "C001", "Acme Ltd", 100, 40, "|", FormDriver.Item("P001", 2, 50)))
+            app.Click("MenuItem3")
+            Assert.Equal({"|P001"}, Items(app).Select(Function(l) l.Substring(0, 5)).ToArray())
+            Assert.Equal("Acme Ltd", app.Text("TextBox4"))
         End Using
     End Sub
 
@@ -205,6 +237,20 @@ Public Class InvoiceEntryTests
             Assert.StartsWith("^" & Key(3, "090000"), Assert.Single(Records(app)))
             Assert.False(File.Exists(photo))
             Assert.Equal("Invoice1/1", app.Form.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeleteMovesThePageBackOverAnInvoiceOf2044Characters()
+        ' The second line and its CR LF take 2046 bytes, so the 2048 bytes before the page's top
+        ' row begin with the CR LF of the first line.
+        Dim seven As String() = Enumerable.Range(1, 7).Select(Function(day) FormDriver.SalesRecord(Key(day, "090000"), "C001", If(day = 2, New String("x"c, 1918), "Acme"), 1, 0)).ToArray()
+        Using app As FormDriver = Open(seven)
+            CType(app.Member("VScrollBar1"), VScrollBar).Value = 2
+            app.Answer(DialogResult.Yes, DialogResult.Yes)
+            app.Click("MenuItem25")
+            Assert.Equal(seven.Where(Function(r, i) i <> 2), Records(app))
+            Assert.Equal("Invoice2/6", app.Form.Text)
         End Using
     End Sub
 
@@ -319,8 +365,23 @@ Public Class InvoiceEntryTests
             app.Type("TextBox3", "C001")
             app.Type("TextBox4", "Acme ~ Co")
             app.Click("MenuItem26")
-            Assert.Equal({"Data repeat", "CustomerNo Up to 10 characters", "Don't including characters.("" and * and ~)"}, app.Messages)
+            app.Type("TextBox4", "Acme")
+            app.Type("TextBox2", "Cash | card")
+            app.Click("MenuItem26")
+            Assert.Equal({"Data repeat", "CustomerNo Up to 10 characters"}.Concat(Enumerable.Repeat("Don't including characters.("" and * and | and ~)", 2)), app.Messages)
             Assert.Equal(existing, Records(app))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SavingStopsOnAReceivedAmountThatIsNotANumber()
+        Using app As FormDriver = Open()
+            app.Click("MenuItem11")
+            app.Type("TextBox6", "1-2")
+            app.Click("MenuItem26")
+            Assert.Equal({"Only numeric character"}, app.Messages)
+            Assert.False(File.Exists(Path.Combine(app.DataDir, "Stock", "Sales.txt")))
+            Assert.Same(app.Member("MainMenu6"), app.Form.Menu)
         End Using
     End Sub
 
