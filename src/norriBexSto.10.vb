@@ -99,7 +99,7 @@ Partial Public Class norriBexSto
                 Else
                     Filler = "," & TextBox312.Text & Filler
                     If Filler.Length > 10000 Then
-                        Seti = Filler.IndexOf(",", Filler.Length - 2)
+                        Seti = Filler.LastIndexOf(",", Filler.Length - 2)
                         Filler = Filler.Substring(0, Seti + 1)
                     End If
                 End If

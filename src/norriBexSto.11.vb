@@ -440,10 +440,14 @@ Partial Public Class norriBexSto
                 gr.DrawLine(myPen20b, 5, 62, 15, 67)
                 gr.DrawLine(myPen20b, 5, 62, 15, 68)
                 gr.DrawLine(myPen20b, 5, 62, 15, 69)
+                myPen20b.Dispose()
 
             End If
         Next X0
         gr.Dispose()
+        myFont11.Dispose()
+        myBrush11.Dispose()
+        myPen20.Dispose()
         ' Return the bitmap.
         Return bm
 
@@ -484,15 +488,15 @@ Partial Public Class norriBexSto
         If Label90.Text = "" Then
             Label90.Text = "0"
         End If
-        ' CInt drops leading zeros from the whole part only, so "05" becomes "5" and "0" then "."
+        ' CDec drops leading zeros from the whole part only, so "05" becomes "5" and "0" then "."
         ' stays "0.". Digits after the point are kept as typed.
         If Label90.Text.IndexOf(".") >= 0 Then
             KeyPad1 = Label90.Text.Substring(0, Label90.Text.IndexOf("."))
             KeyPad2 = Label90.Text.Substring(Label90.Text.IndexOf(".") + 1)
-            KeyPad1 = CInt(KeyPad1)
+            KeyPad1 = CDec(KeyPad1)
             Label90.Text = KeyPad1 & "." & KeyPad2
         Else
-            Label90.Text = CInt(Label90.Text)
+            Label90.Text = CDec(Label90.Text)
         End If
 
 
@@ -534,10 +538,10 @@ Partial Public Class norriBexSto
         If Label100.Text.IndexOf(".") >= 0 Then
             KeyPad1 = Label100.Text.Substring(0, Label100.Text.IndexOf("."))
             KeyPad2 = Label100.Text.Substring(Label100.Text.IndexOf(".") + 1)
-            KeyPad1 = CInt(KeyPad1)
+            KeyPad1 = CDec(KeyPad1)
             Label100.Text = KeyPad1 & "." & KeyPad2
         Else
-            Label100.Text = CInt(Label100.Text)
+            Label100.Text = CDec(Label100.Text)
         End If
     End Sub
 

@@ -120,6 +120,13 @@ Partial Public Class norriBexSto
             ReDim D1567(100001)
             A1 = 0
             Filesize1 = 0
+            ' A missing file holds nothing to find: the search says so, as it does for no match.
+            If File.Exists(OpenTextDir2) = False Then
+                Filler = FillerSeqNoAdd("Search text", ThisYear)
+                FillerNow = FillerSeqNoAdd("Not found", ThisYear)
+                MsgBox(Filler & DirS0 & " " & FillerNow, , Smes1)
+                Exit Function
+            End If
             ShowWaitCursor()
             Sr24 = New StreamReader(OpenTextDir2, System.Text.Encoding.UTF8)
             Filesize1 = Sr24.BaseStream.Length
@@ -815,7 +822,7 @@ Partial Public Class norriBexSto
 
             ' Only rows holding a record can be selected. The top record is reread from ADgId1 so
             ' the redraw starts from the same place with the new highlight.
-            If XP8 < AButtomRecord Then
+            If XP8 < 5 And ACountd1 + XP8 < AButtomRecord Then
                 AUpButtom = XP8
 
                 Sr24 = New StreamReader(OpenTextDir2, System.Text.Encoding.UTF8)

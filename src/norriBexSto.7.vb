@@ -412,6 +412,7 @@ End Sub
         Dim I As Integer
         Dim rand1 As New Random
         W1 = 0
+        If PictureBox7.Image IsNot Nothing Then PictureBox7.Image.Dispose()
         Bmp1 = Nothing
         Bmp1 = New Bitmap(1700, 234)
         W1 = 0

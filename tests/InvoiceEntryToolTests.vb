@@ -51,6 +51,21 @@ Public Class InvoiceEntryToolTests
     End Sub
 
     <Fact>
+    Public Sub KeypadsTakeMoreThanTenDigits()
+        Using app As FormDriver = InvoiceEntryTests.Open()
+            app.Click("MenuItem11")
+            Push(app, "Button3")
+            For Each pad As String In {"PictureBox9", "PictureBox10"}
+                TapUp(app, pad, 10, 65)
+                For i As Integer = 1 To 11
+                    TapUp(app, pad, 10, 5)
+                Next
+            Next
+            Assert.Equal({"11111111111", "11111111111"}, {app.Text("Label90"), app.Text("Label100")})
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ProductListScrollsThroughAFileOverAMegabyte()
         Using app As FormDriver = InvoiceEntryTests.Open()
             Dim products As New StringBuilder()
@@ -63,6 +78,17 @@ Public Class InvoiceEntryToolTests
             CType(app.Member("VScrollBar2"), VScrollBar).Value = 20000
             Assert.Equal("Product20001/30000", app.Form.Text)
             Assert.StartsWith("^P20001 ", app.Member("AEditFillerText"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProductSearchWithoutAProductFileSaysNotFound()
+        Using app As FormDriver = InvoiceEntryTests.Open()
+            File.Delete(Path.Combine(app.DataDir, "Data", "DalderixProductData.txt"))
+            app.Click("MenuItem11")
+            app.Type("TextBox7", "p001")
+            app.Press("TextBox7", Keys.Enter)
+            Assert.Equal({"Search textp001 Not found"}, app.Messages)
         End Using
     End Sub
 
