@@ -180,6 +180,8 @@ Partial Public Class norriBexSto
                     LineStart = 0
                     Do
                         Sr23.BaseStream.Seek(i8mb, SeekOrigin.Begin)
+                        ' Cleared, a last and shorter window keeps no bytes of the window before.
+                        Array.Clear(B0Byte, 0, 100000)
                         Sr23.BaseStream.Read(B0Byte, 0, 100000)
                         LFinD5 = 0
                         For Seti = 0 To 100000
@@ -265,6 +267,7 @@ Partial Public Class norriBexSto
                     LineStart = 0
                     Do
                         Sr23.BaseStream.Seek(i8mb, SeekOrigin.Begin)
+                        Array.Clear(B0Byte, 0, 100000)
                         Sr23.BaseStream.Read(B0Byte, 0, 100000)
                         LFinD5 = 0
                         For Seti = 0 To 100000
@@ -338,6 +341,7 @@ Partial Public Class norriBexSto
                         LineStart = 0
                         Do
                             Sr23.BaseStream.Seek(i8mb, SeekOrigin.Begin)
+                            Array.Clear(B0Byte, 0, 100000)
                             Sr23.BaseStream.Read(B0Byte, 0, 100000)
                             LFinD5 = 0
                             For Seti = 0 To 100000
@@ -419,6 +423,7 @@ Partial Public Class norriBexSto
                         LineStart = 0
                         Do
                             Sr23.BaseStream.Seek(i8mb, SeekOrigin.Begin)
+                            Array.Clear(B0Byte, 0, 100000)
                             Sr23.BaseStream.Read(B0Byte, 0, 100000)
                             LFinD5 = 0
                             For Seti = 0 To 100000

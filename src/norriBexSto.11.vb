@@ -264,6 +264,8 @@ Partial Public Class norriBexSto
         Do
             Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
             Sr23.BaseStream.Seek(Ptr8, SeekOrigin.Begin)
+            ' Cleared, a last and shorter window keeps no bytes of the window before.
+            Array.Clear(BytesRead, 0, 100000)
             Sr23.BaseStream.Read(BytesRead, 0, 100000)
             Ptr9 = FindSequence(BytesRead, EditFillerNo1)
             ' Each pass moves on 99950 bytes but reads 100000, so consecutive windows overlap by

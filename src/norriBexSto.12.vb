@@ -165,6 +165,8 @@ Partial Public Class norriBexSto
                 Do
                     Sr24 = New StreamReader(OpenTextDir2, System.Text.Encoding.UTF8)
                     Sr24.BaseStream.Seek(i1, 0)
+                    ' Cleared, a last and shorter chunk keeps no bytes of the chunk before.
+                    Array.Clear(D1567, 0, 100000)
                     Sr24.BaseStream.Read(D1567, 0, 100000)
                     Sr24.Close()
                     c1 = 0
@@ -251,6 +253,7 @@ Partial Public Class norriBexSto
                 Do
                     Sr24 = New StreamReader(OpenTextDir2, System.Text.Encoding.UTF8)
                     Sr24.BaseStream.Seek(i1, 0)
+                    Array.Clear(D1567, 0, 100000)
                     Sr24.BaseStream.Read(D1567, 0, 100000)
                     Sr24.Close()
                     c1 = 0

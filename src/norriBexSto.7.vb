@@ -321,6 +321,8 @@ End Sub
         Do
             Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
             Sr23.BaseStream.Seek(Count7, 0)
+            ' Cleared, a last and shorter chunk keeps no bytes of the chunk before.
+            Array.Clear(byteData2, 0, 100000)
             Sr23.BaseStream.Read(byteData2, 0, 100000)
             Count6 = FindSequence(byteData2, byteData)
             ' Chunks are 100000 bytes long but the start advances by 99950, so each read overlaps

@@ -180,6 +180,8 @@ Partial Public Class norriBexSto
                 Do
 
                     Sr34.BaseStream.Seek(Seekfrom, System.IO.SeekOrigin.Begin)
+                    ' Cleared, a last and shorter window keeps no bytes of the window before.
+                    Array.Clear(BufferAry, 0, 100000)
                     Sr34.BaseStream.Read(BufferAry, 0, 100000)
 
                     a2 = 0

@@ -82,6 +82,26 @@ Public Class InvoiceEntryToolTests
     End Sub
 
     <Fact>
+    Public Sub ProductSearchOverAFileOfTwoWindowsListsOnlyTheProductHoldingTheText()
+        Using app As FormDriver = InvoiceEntryTests.Open()
+            ' 2381 lines of 42 bytes: a 6-byte text is scanned in 100000-byte windows 99995 bytes
+            ' apart, and the last one is given 7 bytes.
+            Dim products As New StringBuilder()
+            For i As Integer = 1 To 2381
+                products.Append("^P" & i.ToString("0000") & " ~|~" & If(i = 1, "Quartz 987654", "Product " & i.ToString("00000")) & "~pcs~1.50~1.00~~~" & vbCrLf)
+            Next
+            File.WriteAllText(Path.Combine(app.DataDir, "Data", "DalderixProductData.txt"), products.ToString(), New UTF8Encoding(True))
+            app.Click("MenuItem11")
+            For Each text As String In {"quartz", "987654"}
+                app.Type("TextBox7", text)
+                app.Press("TextBox7", Keys.Enter)
+                Assert.Equal("Product1/1", app.Form.Text)
+                app.Click("MenuItem17")
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ProductSearchWithoutAProductFileSaysNotFound()
         Using app As FormDriver = InvoiceEntryTests.Open()
             File.Delete(Path.Combine(app.DataDir, "Data", "DalderixProductData.txt"))

@@ -114,6 +114,40 @@ Public Class SearchCalendarTests
         End Using
     End Sub
 
+    ''' <summary>Thirty invoices of Acme Ltd, 1 to 30 March 2025, each with the note as its remark.</summary>
+    Private Shared Function LongNotes(ByVal note As String) As List(Of String)
+        Return Enumerable.Range(1, 30).Select(Function(day) FormDriver.SalesRecord("202503" & day.ToString("00") & "090000", "C001", "Acme Ltd", 10, 10, FormDriver.Item("P001", 1, 10)).Replace("~Remark~", "~" & note & "~")).ToList()
+    End Function
+
+    <Fact>
+    Public Sub SearchOverAFileOfTwoWindowsListsOnlyTheInvoiceHoldingTheText()
+        Using app As New FormDriver(prepare:=Sub(dir)
+                                                 Dim note As String = String.Concat(Enumerable.Repeat("Deliver to the back door. ", 120))
+                                                 Dim records As List(Of String) = LongNotes(note)
+                                                 records(0) = records(0).Replace(note, note & "quartz")
+                                                 ' A 6-byte text is scanned in 100000-byte windows 99995 bytes apart: the
+                                                 ' last one starts at byte 99998 and is given 600 bytes.
+                                                 Dim size As Integer = 3 + System.Text.Encoding.UTF8.GetByteCount(String.Join(vbCrLf, records) & vbCrLf)
+                                                 records(29) = records(29).Replace(note, note & note.Substring(0, 99998 + 600 - size))
+                                                 FormDriver.WriteSales(dir, "Sales2025.txt", records.ToArray())
+                                             End Sub)
+            app.Type("TextBox10", "Sales2025")
+            app.Click("MenuItem15")
+            app.Click("MenuItem9")
+            app.Type("TextBox312", "quartz")
+            app.Click("MenuItem313")
+            Assert.Equal(New String() {"^20250301090000"}, Results(app))
+
+            app.Click("MenuItem616")
+            app.Click("MenuItem9")
+            CType(app.Member("CheckBox4"), CheckBox).Checked = True
+            app.Member("m_picker3").Value = New Date(2025, 3, 1)
+            app.Member("m_picker4").Value = New Date(2025, 3, 31)
+            app.Click("MenuItem313")
+            Assert.Equal(New String() {"^20250301090000"}, Results(app))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub CalendarShowsTheMonthOfTheSelectedInvoiceAndReturnOpensTheListAtTheTappedDay()
         Using app As FormDriver = OpenSales()
