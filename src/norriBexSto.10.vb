@@ -136,6 +136,7 @@ Partial Public Class norriBexSto
                 MyBufferLong = 0
                 Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
                 MyBufferLong = Sr23.BaseStream.Length
+                Sr23.Close()
                 SearchTextWord = DirS0.ToUpper
                 i8mb = (Encoding.UTF8.GetBytes(SearchTextWord)).Length
                 ReDim Dirs5bytea(i8mb)
@@ -160,6 +161,8 @@ Partial Public Class norriBexSto
             Sw5 = New StreamWriter(OpenDataDirData & "\DalderixProductDataTemp.txt", False, System.Text.Encoding.UTF8)
             ' Its lines end in CRLF as the sales file's do: ComputeLength counts the CRs.
             Sw5.NewLine = vbCrLf
+            ' Each path below opens a reader of its own.
+            Sr23.Close()
             ' There are four paths: text only with case folding, text only with exact bytes, text
             ' and date range where text hits are then filtered by date, and date range only, read
             ' line by line.

@@ -243,9 +243,11 @@ Partial Public Class norriBexSto
                     Ix = Ix + 1
                 End If
             Loop
+            Sr23.Close()
             Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
             Sr23.BaseStream.Position = Ptr8 + Ix
             FillerSeq = Sr23.ReadLine.ToString
+            Sr23.Close()
             Seq1 = FillerSeq.Substring(0, EditFillerNo.Length)
             ' The comparison is case-insensitive over the key's length. A midpoint record greater
             ' than the key means the key lies in the first half, so scanning restarts at the first
@@ -268,6 +270,8 @@ Partial Public Class norriBexSto
             Array.Clear(BytesRead, 0, 100000)
             Sr23.BaseStream.Read(BytesRead, 0, 100000)
             Ptr9 = FindSequence(BytesRead, EditFillerNo1)
+            ' A window without the key is done with; the one holding it is closed below.
+            If Ptr9 < 0 Then Sr23.Close()
             ' Each pass moves on 99950 bytes but reads 100000, so consecutive windows overlap by
             ' 50 bytes. A key of up to 50 bytes that straddles a window edge is still found whole
             ' in the next window.

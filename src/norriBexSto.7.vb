@@ -304,9 +304,11 @@ End Sub
                     Exit Do
                 End If
             Loop
+            Sr23.Close()
             Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
             Sr23.BaseStream.Position = Count7 + COMSEARCH
             FillerSeq = Sr23.ReadLine().ToString
+            Sr23.Close()
             Tab5 = FillerSeq.Substring(0, Socuno1.Length)
             ' The probe is compared case-insensitively. If it sorts after the key, the key must
             ' lie in the first half and the scan restarts at offset 3. Otherwise the scan starts
@@ -325,6 +327,8 @@ End Sub
             Array.Clear(byteData2, 0, 100000)
             Sr23.BaseStream.Read(byteData2, 0, 100000)
             Count6 = FindSequence(byteData2, byteData)
+            ' A chunk without the key is done with; the one holding it is closed below.
+            If Count6 < 0 Then Sr23.Close()
             ' Chunks are 100000 bytes long but the start advances by 99950, so each read overlaps
             ' the last by 50 bytes and a key up to 50 bytes long that straddles a chunk boundary
             ' is still found. The loop stops at the first match or once the start passes LGrid1.

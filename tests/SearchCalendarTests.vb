@@ -195,6 +195,32 @@ Public Class SearchCalendarTests
     End Sub
 
     <Fact>
+    Public Sub DoneOnAReportOnLargeSearchResultsLeavesTheResultsFileClosed()
+        Using app As New FormDriver(prepare:=Sub(dir) FormDriver.WriteSales(dir, "Sales2025.txt", LongNotes(String.Concat(Enumerable.Repeat("Deliver to the back door. ", 650))).ToArray()))
+            app.Type("TextBox10", "Sales2025")
+            app.Click("MenuItem15")
+            app.Click("MenuItem9")
+            app.Type("TextBox312", "acme")
+            app.Click("MenuItem313")
+            ' Over 500000 bytes of results: Done probes the middle, then scans 100000-byte windows.
+            Dim results As String = Path.Combine(app.DataDir, "Data", "DalderixProductDataTemp.txt")
+            Assert.True(New FileInfo(results).Length > 500000)
+            For Each row As Integer In {0, 9}
+                app.Click("MenuItem626")
+                app.Member("m_picker1").Value = New Date(2025, 3, 1)
+                app.Member("m_picker2").Value = New Date(2025, 3, 31)
+                app.Click("MenuItem64")
+                CType(app.Member("VScrollBar4"), VScrollBar).Value = row
+                app.Click("MenuItem24")
+                Assert.Equal("Invoice" & (row + 1) & "/30", app.Form.Text)
+                ' No reader is left on the file: it opens for writing alone.
+                Using New FileStream(results, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                End Using
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ReportsOnTheSearchResultsListOnlyTheInvoicesFoundAndDoneGoesBackAStepAtATime()
         Using app As FormDriver = OpenSales()
             app.Click("MenuItem9")
