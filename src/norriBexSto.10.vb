@@ -99,7 +99,7 @@ Partial Public Class norriBexSto
                 Else
                     Filler = "," & TextBox312.Text & Filler
                     If Filler.Length > 10000 Then
-                        Seti = Filler.IndexOf(",", Filler.Length - 2)
+                        Seti = Filler.LastIndexOf(",", Filler.Length - 2)
                         Filler = Filler.Substring(0, Seti + 1)
                     End If
                 End If
@@ -136,6 +136,7 @@ Partial Public Class norriBexSto
                 MyBufferLong = 0
                 Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
                 MyBufferLong = Sr23.BaseStream.Length
+                Sr23.Close()
                 SearchTextWord = DirS0.ToUpper
                 i8mb = (Encoding.UTF8.GetBytes(SearchTextWord)).Length
                 ReDim Dirs5bytea(i8mb)
@@ -160,6 +161,8 @@ Partial Public Class norriBexSto
             Sw5 = New StreamWriter(OpenDataDirData & "\DalderixProductDataTemp.txt", False, System.Text.Encoding.UTF8)
             ' Its lines end in CRLF as the sales file's do: ComputeLength counts the CRs.
             Sw5.NewLine = vbCrLf
+            ' Each path below opens a reader of its own.
+            Sr23.Close()
             ' There are four paths: text only with case folding, text only with exact bytes, text
             ' and date range where text hits are then filtered by date, and date range only, read
             ' line by line.
@@ -180,6 +183,8 @@ Partial Public Class norriBexSto
                     LineStart = 0
                     Do
                         Sr23.BaseStream.Seek(i8mb, SeekOrigin.Begin)
+                        ' Cleared, a last and shorter window keeps no bytes of the window before.
+                        Array.Clear(B0Byte, 0, 100000)
                         Sr23.BaseStream.Read(B0Byte, 0, 100000)
                         LFinD5 = 0
                         For Seti = 0 To 100000
@@ -265,6 +270,7 @@ Partial Public Class norriBexSto
                     LineStart = 0
                     Do
                         Sr23.BaseStream.Seek(i8mb, SeekOrigin.Begin)
+                        Array.Clear(B0Byte, 0, 100000)
                         Sr23.BaseStream.Read(B0Byte, 0, 100000)
                         LFinD5 = 0
                         For Seti = 0 To 100000
@@ -338,6 +344,7 @@ Partial Public Class norriBexSto
                         LineStart = 0
                         Do
                             Sr23.BaseStream.Seek(i8mb, SeekOrigin.Begin)
+                            Array.Clear(B0Byte, 0, 100000)
                             Sr23.BaseStream.Read(B0Byte, 0, 100000)
                             LFinD5 = 0
                             For Seti = 0 To 100000
@@ -419,6 +426,7 @@ Partial Public Class norriBexSto
                         LineStart = 0
                         Do
                             Sr23.BaseStream.Seek(i8mb, SeekOrigin.Begin)
+                            Array.Clear(B0Byte, 0, 100000)
                             Sr23.BaseStream.Read(B0Byte, 0, 100000)
                             LFinD5 = 0
                             For Seti = 0 To 100000

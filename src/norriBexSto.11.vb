@@ -243,9 +243,11 @@ Partial Public Class norriBexSto
                     Ix = Ix + 1
                 End If
             Loop
+            Sr23.Close()
             Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
             Sr23.BaseStream.Position = Ptr8 + Ix
             FillerSeq = Sr23.ReadLine.ToString
+            Sr23.Close()
             Seq1 = FillerSeq.Substring(0, EditFillerNo.Length)
             ' The comparison is case-insensitive over the key's length. A midpoint record greater
             ' than the key means the key lies in the first half, so scanning restarts at the first
@@ -264,8 +266,12 @@ Partial Public Class norriBexSto
         Do
             Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
             Sr23.BaseStream.Seek(Ptr8, SeekOrigin.Begin)
+            ' Cleared, a last and shorter window keeps no bytes of the window before.
+            Array.Clear(BytesRead, 0, 100000)
             Sr23.BaseStream.Read(BytesRead, 0, 100000)
             Ptr9 = FindSequence(BytesRead, EditFillerNo1)
+            ' A window without the key is done with; the one holding it is closed below.
+            If Ptr9 < 0 Then Sr23.Close()
             ' Each pass moves on 99950 bytes but reads 100000, so consecutive windows overlap by
             ' 50 bytes. A key of up to 50 bytes that straddles a window edge is still found whole
             ' in the next window.
@@ -440,10 +446,14 @@ Partial Public Class norriBexSto
                 gr.DrawLine(myPen20b, 5, 62, 15, 67)
                 gr.DrawLine(myPen20b, 5, 62, 15, 68)
                 gr.DrawLine(myPen20b, 5, 62, 15, 69)
+                myPen20b.Dispose()
 
             End If
         Next X0
         gr.Dispose()
+        myFont11.Dispose()
+        myBrush11.Dispose()
+        myPen20.Dispose()
         ' Return the bitmap.
         Return bm
 
@@ -484,15 +494,15 @@ Partial Public Class norriBexSto
         If Label90.Text = "" Then
             Label90.Text = "0"
         End If
-        ' CInt drops leading zeros from the whole part only, so "05" becomes "5" and "0" then "."
+        ' CDec drops leading zeros from the whole part only, so "05" becomes "5" and "0" then "."
         ' stays "0.". Digits after the point are kept as typed.
         If Label90.Text.IndexOf(".") >= 0 Then
             KeyPad1 = Label90.Text.Substring(0, Label90.Text.IndexOf("."))
             KeyPad2 = Label90.Text.Substring(Label90.Text.IndexOf(".") + 1)
-            KeyPad1 = CInt(KeyPad1)
+            KeyPad1 = CDec(KeyPad1)
             Label90.Text = KeyPad1 & "." & KeyPad2
         Else
-            Label90.Text = CInt(Label90.Text)
+            Label90.Text = CDec(Label90.Text)
         End If
 
 
@@ -534,10 +544,10 @@ Partial Public Class norriBexSto
         If Label100.Text.IndexOf(".") >= 0 Then
             KeyPad1 = Label100.Text.Substring(0, Label100.Text.IndexOf("."))
             KeyPad2 = Label100.Text.Substring(Label100.Text.IndexOf(".") + 1)
-            KeyPad1 = CInt(KeyPad1)
+            KeyPad1 = CDec(KeyPad1)
             Label100.Text = KeyPad1 & "." & KeyPad2
         Else
-            Label100.Text = CInt(Label100.Text)
+            Label100.Text = CDec(Label100.Text)
         End If
     End Sub
 
