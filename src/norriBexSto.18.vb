@@ -78,6 +78,9 @@ Partial Public Class norriBexSto
         ElseIf (TextBox9.Text <> "" And Not IsNumeric(TextBox9.Text)) Or (TextBox11.Text <> "" And Not IsNumeric(TextBox11.Text)) Or (TextBox17.Text <> "" And Not IsNumeric(TextBox17.Text)) Then
             ' WriteItem converts these three boxes, which the LostFocus check only warns about.
             Filler = FillerSeqNoAdd("Only numeric character", ThisYear)
+        ElseIf (ProductNo & TextBox8.Text & TextBox13.Text & TextBox14.Text).IndexOfAny((Chr(34) & Chr(42) & Chr(124) & Chr(126)).ToCharArray()) >= 0 Then
+            ' As on Save: "|" starts an item and "~" ends each of its text fields.
+            Filler = FillerSeqNoAdd("Don't including characters.", ThisYear) & "(" & Chr(34) & " and " & Chr(42) & " and " & Chr(124) & " and " & Chr(126) & ")"
         Else
             Return 0
         End If

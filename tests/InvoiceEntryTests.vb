@@ -341,7 +341,12 @@ Public Class InvoiceEntryTests
                 app.Click(menuItem)
                 Assert.Equal(before, Items(app))
             Next
-            Assert.Equal({"Only numeric character", "Only numeric character"}, app.Messages)
+            EnterItem(app, "R001", "1", "1", "0")
+            app.Type("TextBox14", "a|b")
+            app.Click("MenuItem29")
+            Assert.Equal(before, Items(app))
+            app.Type("TextBox14", "")
+            Assert.Equal({"Only numeric character", "Only numeric character", "Don't including characters.(" & Chr(34) & " and * and | and ~)"}, app.Messages)
             EnterItem(app, "R001", "1", "1", "0")
             app.Click("MenuItem29")
             Assert.Equal({"|R001", "|P002", "|P003"}, Items(app).Select(Function(l) l.Substring(0, 5)).ToArray())
