@@ -172,8 +172,9 @@ Public Class InvoiceEntryToolTests
         Using app As FormDriver = InvoiceEntryTests.Open(FormDriver.SalesRecord(InvoiceEntryTests.Key(1, "090000"), "C001", "Acme", 100, 0, FormDriver.Item("P001", 2, 50)),
                                                          FormDriver.SalesRecord(InvoiceEntryTests.Key(2, "090000"), "C002", "Beta", 60, 0, FormDriver.Item("P001", 1, 60)))
             app.Click("MenuItem11")
-            app.Type("TextBox3", "C001")
-            app.Type("TextBox7", "P001")
+            ' Typed in another case than the file holds.
+            app.Type("TextBox3", "c001")
+            app.Type("TextBox7", "p001")
             app.Click("MenuItem89")
             Assert.Equal(1, app.Member("ADataLong"))
             app.Click("MenuItem18")
@@ -190,23 +191,6 @@ Public Class InvoiceEntryToolTests
             Assert.Equal("60.00", app.Text("TextBox11"))
             app.Click("MenuItem86")
             Assert.Equal(1, app.Member("ADataLong"))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub PriceHistoryFindsAProductTypedInAnotherCase()
-        Using app As FormDriver = InvoiceEntryTests.Open(FormDriver.SalesRecord(InvoiceEntryTests.Key(1, "090000"), "C001", "Acme", 100, 0, FormDriver.Item("P001", 2, 50)),
-                                                         FormDriver.SalesRecord(InvoiceEntryTests.Key(2, "090000"), "C002", "Beta", 60, 0, FormDriver.Item("P001", 1, 60)))
-            app.Click("MenuItem11")
-            app.Type("TextBox3", "c001")
-            app.Type("TextBox7", "p001")
-            app.Click("MenuItem89")
-            Assert.Equal(1, app.Member("ADataLong"))
-            app.Click("MenuItem18")
-            Assert.Equal("50.00", app.Text("TextBox11"))
-            app.Click("MenuItem90")
-            Assert.Equal(2, app.Member("ADataLong"))
-            Assert.Empty(app.Messages)
         End Using
     End Sub
 
