@@ -49,8 +49,7 @@ Partial Public Class norriBexSto
             Dim LastPosX, ii As Integer
             Dim d As System.IO.DirectoryInfo = New System.IO.DirectoryInfo(OpenDataDirStock)
             Dim Files As System.IO.FileInfo() = d.GetFiles("*.txt")
-            Dim fz As System.Drawing.Font = New System.Drawing.Font("Arial", 10, System.Drawing.FontStyle.Regular)
-            Me.ListView2.Font = fz
+            Me.ListView2.Font = New System.Drawing.Font("Arial", 10, System.Drawing.FontStyle.Regular)
             Me.ListView2.Items.Clear()
             Me.ListView2.Columns.Clear()
             Me.ListView2.FullRowSelect = True
@@ -66,8 +65,7 @@ Partial Public Class norriBexSto
             End If
             Me.ListView2.Columns.Add(New norriBexSto.ColHeader(Filler, 360, HorizontalAlignment.Left, True))
             For Each file In Files
-                Dim arr() As String = New String() {file.Name.ToString()}
-                al.Add(file.Name.ToString())
+                al.Add(file.Name)
             Next
             al.Sort()
             Dim BBLine As String = ""
@@ -328,7 +326,6 @@ Partial Public Class norriBexSto
     ''' </summary>
     Function ComputeLength()
         Dim Filler As String
-        Dim Sz As Integer = 0
         ' A VB array bound is the upper index, so this buffer holds 100001 bytes. The extra byte
         ' stays 0, which is never counted as a CR.
         Dim TempCopy(100000) As Byte
@@ -403,7 +400,6 @@ Partial Public Class norriBexSto
     Function ComputeLengthA()
         'return length and position
         Dim Filler As String
-        Dim Sz As Integer = 0
         Filler = "000000000"
         Dim TempCopy(100000) As Byte
         ADataLong = 0
@@ -478,9 +474,7 @@ Partial Public Class norriBexSto
             End If
         Next
         If UpLo = 1 Then
-            Dim strU1 As String
-            strU1 = DirS0.ToUpper()
-            value1 = System.Text.Encoding.UTF8.GetBytes(strU1)
+            value1 = System.Text.Encoding.UTF8.GetBytes(DirS0.ToUpper())
             For ix1 = 0 To list.Length - 1
                 If list(ix1) = value(0) Or list(ix1) = value1(0) Then
                     start_ix = ix1
@@ -555,8 +549,6 @@ Partial Public Class norriBexSto
         Dim start_ix As Int32 = -1
         Dim ix1 As Int32
         Dim ix2 As Int32
-        Dim length As Integer = value.Length
-        Dim value1(length) As Byte
         For ix1 = 0 To list.Length - 1
             If list(ix1) = value(0) Then
                 start_ix = ix1

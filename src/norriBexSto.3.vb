@@ -12,11 +12,9 @@ Partial Public Class norriBexSto
 	Private Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem4.Click, MenuItem26.Click
 		Dim recNo As Integer
 		Dim DrawFlag As Integer
-		Dim EmptyText As Object
 		Dim CustomerDiscount As Double
 		Dim CustomerBalance As Double
 		DrawFlag = 0
-		EmptyText = ""
 		If NoReg = 1 And DataLong >= 30 Then
 			Filler = FillerSeqNoAdd("The trail version is limited to 30 records", ThisYear)
 			MsgBox(Filler, 0, Smes1)
@@ -31,7 +29,7 @@ Partial Public Class norriBexSto
 		If CustomerNo.Length > 10 Then
 			Filler = FillerSeqNoAdd("CustomerNo", ThisYear)
 			Filler = Filler & " " & FillerSeqNoAdd("Up to 10 characters", ThisYear)
-			MsgBox(Filler, 0, Smes1)
+			MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
 			Exit Sub
 		End If
 
@@ -57,7 +55,7 @@ Partial Public Class norriBexSto
 			sendTime = m_picker.Value
 		Catch s As Exception
 			Filler = FillerSeqNoAdd("Date error", ThisYear)
-			MsgBox(Filler, 0, Smes1)
+			MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
 			Exit Sub
 		End Try
 		' All six fields are joined here only so the character check below can scan them at once.
@@ -74,7 +72,7 @@ Partial Public Class norriBexSto
 		' refused in any input along with the double quote and the asterisk.
 		If CustomerNo.IndexOf(Chr(34)) >= 0 Or CustomerNo.IndexOf(Chr(42)) >= 0 Or CustomerNo.IndexOf(Chr(126)) >= 0 Or CustomerNo.IndexOf(Chr(124)) >= 0 Then
 			Filler = FillerSeqNoAdd("Don't including characters.", ThisYear)
-			MsgBox(Filler & "(" & Chr(34) & " and " & Chr(42) & " and " & Chr(124) & " and " & Chr(126) & ")", 0, Smes1)
+			MsgBox(Filler & "(" & Chr(34) & " and " & Chr(42) & " and " & Chr(124) & " and " & Chr(126) & ")", MsgBoxStyle.OkOnly, Smes1)
 			Exit Sub
 		End If
 		SeqNoText = ""
@@ -96,7 +94,7 @@ Partial Public Class norriBexSto
 				CustomerDiscount = CDbl(TextBox6.Text)
 			Catch s As Exception
 				Filler = FillerSeqNoAdd("Only numeric character", ThisYear)
-				MsgBox(Filler, 0, Smes1)
+				MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
 				Exit Sub
 			End Try
 		End If
@@ -219,12 +217,12 @@ Partial Public Class norriBexSto
 			recNo = FillerWriteFile22(SeqNoKey, FillerSeqF)
 			If recNo = -2 Then
 				ShowWaitCursor1()
-				MsgBox(FillerSeqNoAdd("Data repeat", ThisYear), 0, Smes1)
+				MsgBox(FillerSeqNoAdd("Data repeat", ThisYear), MsgBoxStyle.OkOnly, Smes1)
 				Exit Sub
 			End If
 			FillerWriteFile1(recNo)
 			ShowWaitCursor1()
-			If MsgBox(FillerSeqNoAdd("Do you want to save?", ThisYear), 4, Smes1) = 7 Then Exit Sub
+			If MsgBox(FillerSeqNoAdd("Do you want to save?", ThisYear), MsgBoxStyle.YesNo, Smes1) = MsgBoxResult.No Then Exit Sub
 		ElseIf SeqNoKey.Substring(0, 9) = FillerSeqNotext.Substring(0, 9) Then
 			CustomerNo = ""
 			' The sales file is updated, also from a list of search results, whose file is put
@@ -240,16 +238,16 @@ Partial Public Class norriBexSto
 				OpenTextDir1 = ListFile
 				ShowWaitCursor1()
 				Filler = FillerSeqNoAdd("Data not found.", ThisYear)
-				MsgBox(Filler, 0, Smes1)
+				MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
 				Exit Sub
 			End If
 			FillerWriteFile3(LView3)
 			Sr23.Close()
 			ShowWaitCursor1()
 			Filler = FillerSeqNoAdd("Do you want to update?", ThisYear)
-			recNo = MsgBox(Filler, 4, Smes1)
+			recNo = MsgBox(Filler, MsgBoxStyle.YesNo, Smes1)
 			' MsgBox style 4 asks Yes/No, and a result of 7 means No.
-			If recNo = 7 Then
+			If recNo = MsgBoxResult.No Then
 				OpenTextDir1 = ListFile
 				Exit Sub
 			End If
@@ -271,7 +269,7 @@ Partial Public Class norriBexSto
 				OpenTextDir1 = OpenTextDir1c
 				OpenTextDir1b = OpenDataDirData & "\TempProductData.txt"
 				Filler = FillerSeqNoAdd("Data not found.", ThisYear)
-				MsgBox(Filler, 0, Smes1)
+				MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
 				Exit Sub
 			Else
 				FillerWriteFile3(LView3)
@@ -296,15 +294,15 @@ Partial Public Class norriBexSto
 					OpenTextDir1b = OpenDataDirData & "\TempProductData.txt"
 
 					Filler = FillerSeqNoAdd("Data repeat", ThisYear)
-					recNo = MsgBox(Filler, 0, Smes1)
+					recNo = MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
 
 					Exit Sub
 				End If
 				FillerWriteFile1(recNo)
 				ShowWaitCursor1()
 				Filler = FillerSeqNoAdd("Do you want to update?", ThisYear)
-				recNo = MsgBox(Filler, 4, Smes1)
-				If recNo = 7 Then
+				recNo = MsgBox(Filler, MsgBoxStyle.YesNo, Smes1)
+				If recNo = MsgBoxResult.No Then
 					Sr23.Close()
 					OpenTextDir1 = OpenTextDir1c
 					OpenTextDir1b = OpenDataDirData & "\TempProductData.txt"
@@ -340,8 +338,7 @@ Partial Public Class norriBexSto
 		If File.Exists(OpenDataDirData & "\TempProductData1.txt") Then
 			File.Delete(OpenDataDirData & "\TempProductData1.txt")
 		End If
-		Dim PanLoc As New Point(0, 0)
-		Panelp2.Location = PanLoc
+		Panelp2.Location = New Point(0, 0)
 		Panelp2.Visible = True
 
 		UpButtom = 0
@@ -426,7 +423,7 @@ Partial Public Class norriBexSto
 			ShowWaitCursor1()
 		Catch s As Exception
 			ShowWaitCursor1()
-			MsgBox(s.Message, 0, Smes1)
+			MsgBox(s.Message, MsgBoxStyle.OkOnly, Smes1)
 		End Try
 	End Sub
 
@@ -481,12 +478,12 @@ Partial Public Class norriBexSto
 		Dim QT2 As Point
 		If ButtomRecord = 0 Then
 			Filler = FillerSeqNoAdd("Data not found.", ThisYear)
-			MsgBox(Filler, 0, Smes1)
+			MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
 			Exit Sub
 		End If
 		If FillerSeqNotext = "" Then
 			Filler = FillerSeqNoAdd("Data not found.", ThisYear)
-			MsgBox(Filler, 0, Smes1)
+			MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
 			Exit Sub
 		End If
 
@@ -498,7 +495,7 @@ Partial Public Class norriBexSto
 		If recNo <> -2 Then
 			ShowWaitCursor1()
 			Filler = FillerSeqNoAdd("Data not found.", ThisYear)
-			MsgBox(Filler, 0, Smes1)
+			MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
 			Exit Sub
 		End If
 		FillerWriteFile3(LView3)
@@ -506,14 +503,14 @@ Partial Public Class norriBexSto
 		ShowWaitCursor1()
 		' Deletion needs two separate Yes answers.
 		Filler = FillerSeqNoAdd("Do you want to delete?", ThisYear)
-		recNo = MsgBox(Filler, 4, Smes1)
-		If recNo = 7 Then
+		recNo = MsgBox(Filler, MsgBoxStyle.YesNo, Smes1)
+		If recNo = MsgBoxResult.No Then
 			Exit Sub
 		End If
 
 		Filler = FillerSeqNoAdd("Do you want to delete again?", ThisYear)
-		recNo = MsgBox(Filler, 4, Smes1)
-		If recNo = 7 Then
+		recNo = MsgBox(Filler, MsgBoxStyle.YesNo, Smes1)
+		If recNo = MsgBoxResult.No Then
 			Exit Sub
 		End If
 
@@ -570,7 +567,6 @@ Partial Public Class norriBexSto
 			End If
 			Dim Play3() As Byte
 			Dim StrCp As String
-			Dim SpA10 As String
 			ReDim Play3(buttomR)
 			Sr23 = New System.IO.StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
 			Sr23.BaseStream.Seek(nextL, System.IO.SeekOrigin.Begin)
@@ -596,8 +592,7 @@ Partial Public Class norriBexSto
 			Else
 				' The UTF-8 byte length of the text after that CR LF, taken back from DgId1, gives
 				' the byte offset of the line to show next.
-				SpA10 = StrCp.Substring(buttomR + 2)
-				buttomR = System.Text.Encoding.UTF8.GetBytes(SpA10).Length
+				buttomR = System.Text.Encoding.UTF8.GetBytes(StrCp.Substring(buttomR + 2)).Length
 				buttomL = buttomL - buttomR - 1
 				Sr23 = New System.IO.StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
 				Sr23.BaseStream.Position = buttomL + 1
@@ -624,7 +619,7 @@ Partial Public Class norriBexSto
 			ShowWaitCursor1()
 		Catch s As Exception
 			ShowWaitCursor1()
-			MsgBox(s.Message, 0)
+			MsgBox(s.Message, MsgBoxStyle.OkOnly)
 		End Try
 	End Sub
 

@@ -18,14 +18,6 @@ Partial Public Class norriBexSto
         Dim ItemDate As String
         Dim ItemRef1 As String
         Dim ItemRef2 As String
-        Dim ItemRef3 As String
-        Dim ItemRef4 As String
-        Dim ItemRef5 As String
-        Dim ItemRef6 As String
-        Dim ItemRef7 As String
-        Dim ItemRef8 As String
-        Dim ItemSupplier As String
-        Dim ItemSoS As String
         Dim X1 As Long
         Dim Sstring As String
         Dim Sstring0 As String
@@ -39,13 +31,6 @@ Partial Public Class norriBexSto
         ItemDate = ""
         ItemRef1 = ""
         ItemRef2 = ""
-        ItemRef3 = ""
-        ItemRef4 = ""
-        ItemRef5 = ""
-        ItemRef6 = ""
-        ItemRef7 = ""
-        ItemRef8 = ""
-        ItemSupplier = ""
         Sstring = ""
         Sstring0 = ""
 
@@ -68,7 +53,7 @@ Partial Public Class norriBexSto
             Fs1 = Fs1.Substring(0, Result)
         End If
 
-        ' Header fields are split on "~". Only fields 0-4 are kept, and text after the last "~" is
+        ' Header fields are split on "~". Only fields 0-3 are kept, and text after the last "~" is
         ' dropped.
         Do
             Result = Fs1.IndexOf("~", St)
@@ -83,8 +68,6 @@ Partial Public Class norriBexSto
                             ItemRef1 = Fs1.Substring(St, Result - St)
                         Case 3
                             ItemRef2 = Fs1.Substring(St, Result - St)
-                        Case 4
-                            ItemRef3 = Fs1.Substring(St, Result - St)
                     End Select
                 End If
                 Cnt = Cnt + 1
@@ -114,7 +97,7 @@ Partial Public Class norriBexSto
         ' A 12-digit amount in hundredths, e.g. "000000012345" gives 123.45.
         ItemDate = ItemCode.Substring(73, 12)
         X1 = CLng(ItemDate)
-        TextBox6.Text = FormatNumber(X1 / 100.0R, 2, -1, -1, -1)
+        TextBox6.Text = FormatNumber(X1 / 100.0R, 2, TriState.True, TriState.True, TriState.True)
         BUpButtom = 0
         BCountd1 = 0
         ' -1 marks "no item lines". ComputeLengthB replaces it with the line count, and only then
@@ -167,12 +150,9 @@ Partial Public Class norriBexSto
         Dim FlData As String
         Dim Dedu As Double
         Dim Flength As Integer
-        Dim FlData1 As String
         Dim FlData2 As String
 
         BDataLong = 0
-
-        Dim Fl3 As Integer = 0
 
         Sr34 = New StreamReader(OpenTextDir3, System.Text.Encoding.UTF8)
         Flength = CInt(Sr34.BaseStream.Length)
@@ -204,18 +184,18 @@ Partial Public Class norriBexSto
         Loop
 
         Sr34.Close()
-        ItemTotal = CDbl(FormatNumber(ItemTotal, DDot2, -1, -1, -1))
-        ItemEarn = CDbl(FormatNumber(ItemEarn, DDot2, -1, -1, -1))
+        ItemTotal = CDbl(FormatNumber(ItemTotal, DDot2, TriState.True, TriState.True, TriState.True))
+        ItemEarn = CDbl(FormatNumber(ItemEarn, DDot2, TriState.True, TriState.True, TriState.True))
         ItemTax = 0
         ' ItemDiscount is not reset here, so the grand total keeps whatever discount was last set.
         ItemGrand = (ItemTotal) - ItemDiscount + ItemTax
-        DisPlayNo(86) = FormatNumber(ItemTotal, 2, -1, -1, -1)
-        DisPlayNo(87) = FormatNumber(ItemTax, 2, -1, -1, -1)
-        DisPlayNo(88) = FormatNumber(ItemGrand, 2, -1, -1, -1)
-        DisPlayNo(89) = FormatNumber(ItemQuantity, 2, -1, -1, -1)
+        DisPlayNo(86) = FormatNumber(ItemTotal, 2, TriState.True, TriState.True, TriState.True)
+        DisPlayNo(87) = FormatNumber(ItemTax, 2, TriState.True, TriState.True, TriState.True)
+        DisPlayNo(88) = FormatNumber(ItemGrand, 2, TriState.True, TriState.True, TriState.True)
+        DisPlayNo(89) = FormatNumber(ItemQuantity, 2, TriState.True, TriState.True, TriState.True)
         ' Double division: a zero total quantity yields Infinity or NaN instead of an exception.
-        DisPlayNo(90) = FormatNumber(ItemTotal / ItemQuantity, 2, -1, -1, -1)
-        DisPlayNo(91) = FormatNumber(ItemEarn, 2, -1, -1, -1)
+        DisPlayNo(90) = FormatNumber(ItemTotal / ItemQuantity, 2, TriState.True, TriState.True, TriState.True)
+        DisPlayNo(91) = FormatNumber(ItemEarn, 2, TriState.True, TriState.True, TriState.True)
 
         BButtomRecord = BDataLong
         ' One past the last item line.
@@ -224,7 +204,7 @@ Partial Public Class norriBexSto
 
     End Function
     Private Sub TreeView1_AfterSelect(ByVal sender As Object, ByVal e As TreeViewEventArgs) Handles TreeView1.AfterSelect
-        FullDir = e.Node.FullPath.ToString
+        FullDir = e.Node.FullPath
         ' Paths under "My Documents" are rooted at the user's documents folder, all others at
         ' FillerDir0.
         If FullDir.IndexOf("My Documents") >= 0 Then

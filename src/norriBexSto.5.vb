@@ -16,18 +16,12 @@ Partial Public Class norriBexSto
     ''' as "Save Error".
     ''' </summary>
     Private Sub MenuItem108_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem108.Click
-        Dim tring, Dir, DirF, FileNM As String
-        Dim i, j, k, l, m, n, findcomma, field, ptr, pFil, pLen As Integer
-        Dim fFil1, j1, j2, j3, j4, j5, j6, fld1, fld2, fld3, fld4, wksh, FilNam, SavNam, TempNam, T1 As String
-        Dim k1, setconact, y1, y2, FileNM1, strngTemp, Itm, Detn, Code, Dist, DistA, GroupNam As String
-        Dim modeWork, issueNo As String
+        Dim tring As String
+        Dim findcomma, field, pFil, pLen As Integer
+        Dim j1, fld1 As String
+        Dim strngTemp, Itm, Code, Dist As String
         Dim ws2 As Integer
-        Dim INum, qty, PerLbl, Departr, SLNo, SlCd, IssNo, RefNo, JbOd, catvl, JoInNo, CatCode, codeSLB, ItemNam As String
-        Dim DistC, NoPg, PgLe, JcMcq, BinNo, Batch, NewVh, Slnoe, Shelf As String
-        Dim MA9, Acor3, NewV, classdata, cuFORmDT, NewAdd, OldAdd As String
-        Dim cFreedata, issuFreeP, delQtyV, issuInstN, issuInstr, NewVS, PriceUnit, PriceNm1, PriceNm2, SaleAc, PriceNm3, costVal, Acor2 As String
-        Dim costVal2, Limt, ItemName, WaaLi, codeSL As String
-        Dim Lev, canc, r1, EqSp, TbTy As Integer
+        Dim ItemName As String
         Dim TempDir, str5 As String
         Dim V25 As Integer
         Dim V, V1 As Object
@@ -35,7 +29,7 @@ Partial Public Class norriBexSto
         Dim Dam7 As Double
         Dim fldArray(20) As String
 
-        Dim delSQuant, Acor1 As String
+        Dim Acor1 As String
 
 
         Filler = FillerSeqNoAdd("Do you want to save file?", ThisYear)
@@ -130,7 +124,6 @@ Partial Public Class norriBexSto
                                     ' field=3.
                                     str5 = tring.Substring(1)
                                     findcomma = 0
-                                    ptr = 0
                                     field = 1
                                     Do
                                         pFil = str5.IndexOf("~", findcomma)
@@ -207,7 +200,6 @@ Partial Public Class norriBexSto
                                     tring = Trim(builder2.ReadLine().ToString)
                                     str5 = tring.Substring(1)
                                     findcomma = 0
-                                    ptr = 0
                                     field = 1
                                     Do
                                         pFil = str5.IndexOf("~", findcomma)
@@ -278,7 +270,6 @@ Partial Public Class norriBexSto
                                     tring = Trim(builder2.ReadLine().ToString)
                                     str5 = tring.Substring(1)
                                     findcomma = 0
-                                    ptr = 0
                                     field = 1
                                     Do
                                         pFil = str5.IndexOf("~", findcomma)
@@ -355,7 +346,6 @@ Partial Public Class norriBexSto
                                 tring = CType(ArList.Item(V1), String)
                                 str5 = tring
                                 findcomma = 0
-                                ptr = 0
                                 field = 1
                                 ReDim fldArray(20)
                                 Do
@@ -410,7 +400,7 @@ Partial Public Class norriBexSto
                                                 ' text throws in CDbl.
                                                 Case Else
                                                     Dam7 = CDbl(Itm)
-                                                    Itm = FormatNumber(Dam7 / 100, 2, -1, -1, -1)
+                                                    Itm = FormatNumber(Dam7 / 100, 2, TriState.True, TriState.True, TriState.True)
                                             End Select
                                         Else
                                             ' For "S" entries the two-character code replaces the
@@ -479,7 +469,6 @@ Partial Public Class norriBexSto
                                 tring = CType(ArList.Item(V1), String)
                                 str5 = tring
                                 findcomma = 0
-                                ptr = 0
                                 field = 1
                                 ReDim fldArray(20)
                                 Do
@@ -516,7 +505,7 @@ Partial Public Class norriBexSto
                                                 Case "P", "C", "T", "N"
                                                 Case Else
                                                     Dam7 = CDbl(Itm)
-                                                    Itm = FormatNumber(Dam7 / 100, 2, -1, -1, -1)
+                                                    Itm = FormatNumber(Dam7 / 100, 2, TriState.True, TriState.True, TriState.True)
                                             End Select
                                         Else
                                             Acor1 = fld1.Substring(3, 2)
@@ -579,7 +568,6 @@ Partial Public Class norriBexSto
                                 tring = CType(ArList.Item(V1), String)
                                 str5 = tring
                                 findcomma = 0
-                                ptr = 0
                                 field = 1
                                 ReDim fldArray(20)
                                 Do
@@ -618,7 +606,7 @@ Partial Public Class norriBexSto
                                                 Case "P", "C", "T", "N"
                                                 Case Else
                                                     Dam7 = CDbl(Itm)
-                                                    Itm = FormatNumber(Dam7 / 100, 2, -1, -1, -1)
+                                                    Itm = FormatNumber(Dam7 / 100, 2, TriState.True, TriState.True, TriState.True)
                                             End Select
                                         Else
                                             Acor1 = fld1.Substring(3, 2)
