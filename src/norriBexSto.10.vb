@@ -11,27 +11,20 @@ Partial Public Class norriBexSto
         Dim LFinD5 As Integer, LineStart As Integer
         Dim SeachTextFiler As String
         Dim SearchTextY As String
-        Dim StartSearchFiler As String = "                          "
-        Dim FileStore4 As String()
-        FileStore4 = New String(1024) {}
         Dim D5byte(1) As Byte
         D5byte = Encoding.UTF8.GetBytes("^")
-        Dim D5byte2(1) As Byte
-        D5byte2 = Encoding.UTF8.GetBytes("^")
         Dim Dirs5bytea() As Byte
         Dim PStateSeq As Integer
         Dim PStateSeq2 As Integer
         Dim Sr5 As StreamReader
         Dim Sr As StreamReader
         Dim MyBufferLong As Integer
-        Dim StartBytes5(1) As Byte
-        Dim FiledataTemp5a, FiledataTemp5b As Integer
         Dim FiledataTemp5c As Integer
         Dim SearchfileLength As Integer
         Dim SearchTextWord As String
         Dim SearchOn1 As Integer
         Dim Sw5 As StreamWriter, Sw6 As StreamWriter
-        Dim i8mb, Filemb1 As Integer, Search1, Seti As Integer
+        Dim i8mb, Filemb1 As Integer, Seti As Integer
         Dim SearchB() As Byte, B0Byte() As Byte
         Dim StartDate, EndDate As String
         Try
@@ -132,7 +125,6 @@ Partial Public Class norriBexSto
                 ReDim SearchB(SearchfileLength)
                 SearchB = Encoding.UTF8.GetBytes(DirS0)
                 ReDim B0Byte(100001)
-                FiledataTemp5a = 0
                 MyBufferLong = 0
                 Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
                 MyBufferLong = Sr23.BaseStream.Length
@@ -153,7 +145,6 @@ Partial Public Class norriBexSto
                 Next
             End If
             ShowWaitCursor()
-            FiledataTemp5b = 0
             SearchOn1 = 0
             Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
             ' The temporary file is overwritten on every search and gets one line per matching
@@ -175,7 +166,6 @@ Partial Public Class norriBexSto
                     ' holds absolute file offsets, so the window start is added to every index
                     ' inside B0Byte.
                     i8mb = 3
-                    Search1 = 0
                     ' Each new window starts SearchB.Length - 1 bytes before the end of the
                     ' previous one, so a term split across a window boundary is still seen whole.
                     ' With a 5-byte term the step is 99996 bytes.
@@ -265,7 +255,6 @@ Partial Public Class norriBexSto
                 Else
                     Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
                     i8mb = 3
-                    Search1 = 0
                     SearchfileLength = 100000 - SearchB.Length + 1
                     LineStart = 0
                     Do
@@ -339,7 +328,6 @@ Partial Public Class norriBexSto
                         SearchTextWord = DirS0.ToUpper
                         Dirs5bytea = Encoding.UTF8.GetBytes(SearchTextWord)
                         i8mb = 3
-                        Search1 = 0
                         SearchfileLength = 100000 - SearchB.Length + 1
                         LineStart = 0
                         Do
@@ -421,7 +409,6 @@ Partial Public Class norriBexSto
                     Else
                         Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
                         i8mb = 3
-                        Search1 = 0
                         SearchfileLength = 100000 - SearchB.Length + 1
                         LineStart = 0
                         Do
@@ -516,7 +503,6 @@ Partial Public Class norriBexSto
                 End If
             End If
             Sw5.Close()
-            FileStore4 = Nothing
             B0Byte = Nothing
             ShowWaitCursor1()
             ' SearchOn1 counts the records written, so zero means none matched.
@@ -569,20 +555,16 @@ Partial Public Class norriBexSto
         End If
     End Sub
     Private Sub ListView1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.SelectedIndexChanged
-        Dim Li1 As Integer
-        Li1 = ListView1.SelectedIndices.Count
-        If Li1 > 0 Then
+        If ListView1.SelectedIndices.Count > 0 Then
             ' LView1 keeps the focused row so the Enter handler knows which entry was picked.
             LView1 = ListView1.FocusedItem.Index
         End If
     End Sub
     Private Sub ListView2_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView2.SelectedIndexChanged
-        Dim Li1 As Integer
         Dim Filer1 As String
         Dim Flen1, Flen2, Remainder1 As Integer
         Dim File1 As StreamReader
-        Li1 = ListView2.SelectedIndices.Count
-        If Li1 > 0 Then
+        If ListView2.SelectedIndices.Count > 0 Then
             LView1 = ListView2.FocusedItem.Index
             TextBox10.Text = ListView2.Items.Item(LView1).SubItems(0).Text
             ' The picked name also names the file in the stock directory whose details are shown.

@@ -23,9 +23,7 @@ Partial Public Class norriBexSto
             Case "T"
             Case "N"
             Case Else
-                Dim amount As Double
-                amount = CDbl(Sr2)
-                Sr2 = FormatNumber(amount, 2, True, True, True)
+                Sr2 = FormatNumber(CDbl(Sr2), 2, True, True, True)
         End Select
         Return Sr2
     End Function
@@ -129,8 +127,6 @@ Partial Public Class norriBexSto
         Dim i As Integer
         Dim Dim1(0) As Byte
         Dim1 = System.Text.Encoding.Default.GetBytes(Ses1)
-        Dim Poschk As Integer
-        Poschk = 0
         For i = 0 To list.Length - 1
             If list(i) = Dim1(0) Then
                 DataLong = DataLong + 1
@@ -184,8 +180,6 @@ Partial Public Class norriBexSto
         Dim i As Integer
         Dim Dim1(0) As Byte
         Dim1 = System.Text.Encoding.Default.GetBytes("^")
-        Dim Poschk As Integer
-        Poschk = 0
         For i = 0 To list.Length - 1
             If list(i) = Dim1(0) Then
                 DataLong = DataLong + 1
@@ -204,7 +198,6 @@ Partial Public Class norriBexSto
     Private Sub InitDraw3()
         Dim i, j As Integer
         Dim g As Graphics
-        Dim Rand1 As New Random
         Dim LinearGtop As String
         Dim TrimSeq As String
         For i = 0 To 5
@@ -339,10 +332,9 @@ Partial Public Class norriBexSto
         Else
             Countd1 = VScrollBar1.Value
             Dim i As Integer
-            Dim j, k, BackPos, CBackPos, NowView, BackNowView As Integer
+            Dim k, BackPos, NowView, BackNowView As Integer
             k = 0
             BackPos = 0
-            CBackPos = 0
             BackNowView = 0
             ' FillerPos is read as fixed-width 7-character separator counts, one per 100000-byte
             ' chunk, in ascending order. The first count above Countd1 selects chunk i, whose scan
@@ -421,8 +413,7 @@ Partial Public Class norriBexSto
     ''' LGrid1 in 100000-byte chunks for the fifth separator from the end.
     ''' </summary>
     Public Function EndPos()
-        Dim i, PopI, j As Integer
-        Dim Ends As String = "                            "
+        Dim PopI, j As Integer
         Dim BytesList1() As Byte
         Dim Dim1(1) As Byte
         Dim TotalLines, ArrayLen, EndPosition, CountBack As Integer
@@ -553,7 +544,6 @@ Partial Public Class norriBexSto
     ''' mark.
     ''' </summary>
     Public Function ReadTimeData(ByVal Strt1 As String, ByVal Strt2 As String)
-        Dim i As Integer
         Dim filrs2 As String
         Dim Sw As System.IO.StreamWriter
         Dim Sr As System.IO.StreamReader
@@ -577,8 +567,7 @@ Partial Public Class norriBexSto
         ' two items.
         Filler = Filler.Substring(1)
         ListView1.Columns.Clear()
-        Dim ListFont As New Font("Arial", 10, FontStyle.Regular)
-        ListView1.Font = ListFont
+        ListView1.Font = New Font("Arial", 10, FontStyle.Regular)
         ListView1.FullRowSelect = True
 
         filrs2 = FillerSeqNoAdd(Strt2, ThisYear)
@@ -597,10 +586,7 @@ Partial Public Class norriBexSto
                     If index > i2 Then
                         ReDim rowLength(0)
                         rowLength(0) = Filler.Substring(i2, index - i2)
-                        Dim row As String() = rowLength
-
-                        Dim item As New ListViewItem(row)
-                        ListView1.Items.Add(item)
+                        ListView1.Items.Add(New ListViewItem(rowLength))
                     End If
                     i2 = index + 1
                 End If
@@ -634,45 +620,33 @@ Partial Public Class norriBexSto
         If e.KeyCode = Keys.Enter Then
             ' Tab6 also selects the defaults written when the pick-list file does not exist yet.
             Tab6 = 103
-            Dim Strt1 As String
-            Strt1 = OpenDataDirTemp & "\SalesDeleveryData.txt"
-            ReadTimeData(Strt1, "Delevery")
+            ReadTimeData(OpenDataDirTemp & "\SalesDeleveryData.txt", "Delevery")
         End If
     End Sub
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Tab6 = 103
-        Dim Strt1 As String
-        Strt1 = OpenDataDirTemp & "\SalesDeleveryData.txt"
-        ReadTimeData(Strt1, "Delevery")
+        ReadTimeData(OpenDataDirTemp & "\SalesDeleveryData.txt", "Delevery")
     End Sub
     Private Sub TextBox2_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox2.KeyDown
         If e.KeyCode = Keys.Enter Then
             Tab6 = 107
-            Dim Strt1 As String
-            Strt1 = OpenDataDirTemp & "\SalesremarkData.txt"
-            ReadTimeData(Strt1, "Remark")
+            ReadTimeData(OpenDataDirTemp & "\SalesremarkData.txt", "Remark")
         End If
     End Sub
 
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
         Tab6 = 107
-        Dim Strt1 As String
-        Strt1 = OpenDataDirTemp & "\SalesremarkData.txt"
-        ReadTimeData(Strt1, "Remark")
+        ReadTimeData(OpenDataDirTemp & "\SalesremarkData.txt", "Remark")
     End Sub
     Private Sub TextBox14_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox14.KeyDown
         If e.KeyCode = Keys.Enter Then
             Tab6 = 108
-            Dim Strt1 As String
-            Strt1 = OpenDataDirTemp & "\SalespromarkData.txt"
-            ReadTimeData(Strt1, "ItemMark")
+            ReadTimeData(OpenDataDirTemp & "\SalespromarkData.txt", "ItemMark")
         End If
     End Sub
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         Tab6 = 108
-        Dim Strt1 As String
-        Strt1 = OpenDataDirTemp & "\SalespromarkData.txt"
-        ReadTimeData(Strt1, "ItemMark")
+        ReadTimeData(OpenDataDirTemp & "\SalespromarkData.txt", "ItemMark")
     End Sub
 
 End Class

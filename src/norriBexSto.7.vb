@@ -72,10 +72,8 @@ Partial Public Class norriBexSto
         ' that the last path segment can be taken as the folder name; "/" is written as "\".
         FillerDir0 = OpenDataDir.Substring(0, OpenDataDir.Length - 1).Replace("/", "\")
         FillerDirName = FillerDir0.Substring(FillerDir0.LastIndexOf("\") + 1)
-        Dim Dir1 As DirectoryInfo = New DirectoryInfo(FillerDir0)
         FillerDir = FillerDir0
-        Dim Font33 As New Font("Arial", 10, FontStyle.Regular)
-        TreeView1.Font = Font33
+        TreeView1.Font = New Font("Arial", 10, FontStyle.Regular)
 
         Dim Dir As New DirectoryInfo(FillerDir)
         Dim listDirectory As DirectoryInfo() = Dir.GetDirectories("*")
@@ -85,17 +83,16 @@ Partial Public Class norriBexSto
         ' listed.
         TreeView1.Nodes.Add(New System.Windows.Forms.TreeNode(FillerDirName))
         TreeView1.Nodes.Add("My Documents")
-        Dim I4 As Integer = 0
         Dim DirectorySt As DirectoryInfo
         For Each DirectorySt In listDirectory
-            TreeView1.Nodes.Item(0).Nodes.Add(DirectorySt.Name.ToString())
+            TreeView1.Nodes.Item(0).Nodes.Add(DirectorySt.Name)
         Next
         FillerDir2 = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
         Dim Dir2 As New DirectoryInfo(FillerDir2)
         Dim listDirectory2 As DirectoryInfo() = Dir2.GetDirectories("*")
         Dim DirectorySt2 As DirectoryInfo
         For Each DirectorySt2 In listDirectory2
-            TreeView1.Nodes.Item(1).Nodes.Add(DirectorySt2.Name.ToString())
+            TreeView1.Nodes.Item(1).Nodes.Add(DirectorySt2.Name)
         Next
         FillerDir2 = ""
         ' After the tree is built, FillerDir0 holds the parent of the data folder.
@@ -290,7 +287,7 @@ End Sub
             byteData3 = System.Text.Encoding.UTF8.GetBytes("^")
             Count7 = Count4 / 2
             Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
-            Sr23.BaseStream.Seek(Count7, 0)
+            Sr23.BaseStream.Seek(Count7, SeekOrigin.Begin)
             Sr23.BaseStream.Read(byteData2, 0, 100000)
             COMSEARCH = 0
             ' Looks for the first "^" within 10000 bytes of the midpoint so that the probe line
@@ -322,7 +319,7 @@ End Sub
         Count6 = -1
         Do
             Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
-            Sr23.BaseStream.Seek(Count7, 0)
+            Sr23.BaseStream.Seek(Count7, SeekOrigin.Begin)
             ' Cleared, a last and shorter chunk keeps no bytes of the chunk before.
             Array.Clear(byteData2, 0, 100000)
             Sr23.BaseStream.Read(byteData2, 0, 100000)
@@ -416,7 +413,6 @@ End Sub
     Private Sub InitDraw33()
         Dim W1 As Integer
         Dim I As Integer
-        Dim rand1 As New Random
         W1 = 0
         If PictureBox7.Image IsNot Nothing Then PictureBox7.Image.Dispose()
         Bmp1 = Nothing
@@ -440,8 +436,6 @@ End Sub
         GotNo1 = 0
         Dim Tab5 As String
         Dim Tab6 As String
-        Dim Tab7 As String
-        Dim Tab10 As String
         Dim Taba1 As String
         Dim COMSEARCH As Integer
         Dim COMSEARCH0 As Integer
@@ -510,10 +504,8 @@ End Sub
             If Me.ACountd1 + W1 < ArList.Count Then
                 Tab5 = ""
                 Tab6 = ""
-                Tab7 = ""
                 DisPlayNo(W1) = ""
-                Tab10 = ArList.Item(Me.ACountd1 + W1)
-                Tab5 = Tab10
+                Tab5 = ArList.Item(Me.ACountd1 + W1)
                 If W1 = AUpButtom Then
                     DisPlayNo(W1) = "B~" & Tab5
                     Me.Text = FillerS4 & Me.ACountd1 + W1 + 1 & "/" & ArList.Count
@@ -581,23 +573,19 @@ End Sub
 Private Sub MenuItem64_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem64.Click
     ' The ComStartdate argument selects the report kind: 1 for Date-Customer, 2 for Customer-Date,
     ' 0 for Unreceived and 3 for Customer-Monthly.
-    Dim O As Short
-    O = ComStartdate(1)
+    ComStartdate(1)
 End Sub
 
 Private Sub MenuItem66_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem66.Click
-    Dim O As Short
-    O = ComStartdate(2)
+    ComStartdate(2)
 End Sub
 
 Private Sub MenuItem95_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem95.Click
-    Dim O As Short
-    O = ComStartdate(0)
+    ComStartdate(0)
 End Sub
 
 Private Sub MenuItem96_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem96.Click
-    Dim O As Short
-    O = ComStartdate(3)
+    ComStartdate(3)
 End Sub
 
 End Class

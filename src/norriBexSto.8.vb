@@ -8,53 +8,43 @@ Partial Public Class norriBexSto
     Inherits System.Windows.Forms.Form
 
     Private Sub MenuItem99_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem99.Click
-        Dim Sht4 As Short
-        Sht4 = ComStartdate(4)
+        ComStartdate(4)
     End Sub
 
     Private Sub MenuItem70_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem70.Click
-        Dim Sht5 As Short
-        Sht5 = ComStartdate(5)
+        ComStartdate(5)
     End Sub
 
     Private Sub MenuItem72_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem72.Click
-        Dim Sht6 As Short
-        Sht6 = ComStartdate(6)
+        ComStartdate(6)
     End Sub
 
     Private Sub MenuItem73_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem73.Click
-        Dim Sht7 As Short
-        Sht7 = ComStartdate(7)
+        ComStartdate(7)
     End Sub
 
     Private Sub MenuItem78_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem78.Click
-        Dim Sht9 As Short
-        Sht9 = ComStartdate(9)
+        ComStartdate(9)
     End Sub
 
     Private Sub MenuItem79_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem79.Click
-        Dim Sht10 As Short
-        Sht10 = ComStartdate(10)
+        ComStartdate(10)
     End Sub
 
     Private Sub MenuItem75_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem75.Click
-        Dim Sht8 As Short
-        Sht8 = ComStartdate(8)
+        ComStartdate(8)
     End Sub
 
     Private Sub MenuItem97_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem97.Click
-        Dim Sht11 As Short
-        Sht11 = ComStartdate(11)
+        ComStartdate(11)
     End Sub
 
     Private Sub MenuItem98_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem98.Click
-        Dim Sht12 As Short
-        Sht12 = ComStartdate(12)
+        ComStartdate(12)
     End Sub
 
     Private Sub MenuItem100_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem100.Click
-        Dim Sht13 As Short
-        Sht13 = ComStartdate(13)
+        ComStartdate(13)
     End Sub
 ''' <summary>
 ''' Fills the layout for view number Sht2 (0 to 13): captions for the three sort menus,

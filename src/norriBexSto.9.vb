@@ -25,7 +25,6 @@ Partial Public Class norriBexSto
         Dim a2 As Integer
         Dim a3 As Integer
         Dim a4 As Double
-        Dim a5 As Integer
         Dim Count1 As Integer
         Dim Count2 As Integer
         Dim TotalAmount1 As Double
@@ -63,7 +62,7 @@ Partial Public Class norriBexSto
 
         Catch Exp As System.Exception
             Filler = FillerSeqNoAdd("Date error", ThisYear)
-            MsgBox(Filler, 0, Smes1)
+            MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
             ComStartdate = 1
             Exit Function
         End Try
@@ -73,7 +72,7 @@ Partial Public Class norriBexSto
 
         Catch Exp As System.Exception
             Filler = FillerSeqNoAdd("Date error", ThisYear)
-            MsgBox(Filler, 0, Smes1)
+            MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
             ComStartdate = 1
             Exit Function
         End Try
@@ -121,13 +120,13 @@ Partial Public Class norriBexSto
         ShowWaitCursor()
 
         ReDim FilterAry(1)
-        FilterAry = System.Text.Encoding.UTF8.GetBytes(Chr(Asc("^")))
+        FilterAry = System.Text.Encoding.UTF8.GetBytes("^")
 
         ReDim BufferAry(100000)
 
         ' The search key is "^" plus the start date as yyyyMMdd, 9 bytes in UTF-8. FilterAry holds
         ' only the '^' byte, used as a first-byte check.
-        StartPosition1 = Chr(Asc("^")) & SStartDate1
+        StartPosition1 = "^" & SStartDate1
         Filterlen = System.Text.Encoding.UTF8.GetBytes(StartPosition1).Length
         ReDim FilterAry1(Filterlen)
         FilterAry1 = System.Text.Encoding.UTF8.GetBytes(StartPosition1)
@@ -144,7 +143,7 @@ Partial Public Class norriBexSto
             ForestFiles = ForestDirectory1.GetFiles("*.txt")
 
             For Each ForestFilek1 In ForestFiles
-                LastDir2 = LastDir2 & ForestFilek1.FullName.ToString & ","
+                LastDir2 = LastDir2 & ForestFilek1.FullName & ","
             Next
         Else
             LastDir2 = OpenTextDir1 & ","
@@ -447,7 +446,6 @@ Partial Public Class norriBexSto
                                     ' For Sht1 = 0 only records whose amount at 85 is positive are
                                     ' listed.
                                     a4 = CLng(NSr1.Substring(85, 12)) / 100
-                                    a5 = Mysta2.Length
 
 
                                     If a4 > 0 Then
@@ -495,15 +493,15 @@ Partial Public Class norriBexSto
 
         ' Totals are rounded to DDot2 decimal places first and then formatted with two decimals
         ' into display slots 15 to 18.
-        TotalAmount1 = FormatNumber(TotalAmount1, DDot2, -1, -1, -1)
-        TotalAmount2 = FormatNumber(TotalAmount2, DDot2, -1, -1, -1)
-        TotalAmount3 = FormatNumber(TotalAmount3, DDot2, -1, -1, -1)
-        TotalAmount4 = FormatNumber(TotalAmount4, DDot2, -1, -1, -1)
+        TotalAmount1 = FormatNumber(TotalAmount1, DDot2, TriState.True, TriState.True, TriState.True)
+        TotalAmount2 = FormatNumber(TotalAmount2, DDot2, TriState.True, TriState.True, TriState.True)
+        TotalAmount3 = FormatNumber(TotalAmount3, DDot2, TriState.True, TriState.True, TriState.True)
+        TotalAmount4 = FormatNumber(TotalAmount4, DDot2, TriState.True, TriState.True, TriState.True)
 
-        DisPlayNo(15) = FormatNumber(TotalAmount1, 2, -1, -1, -1)
-        DisPlayNo(16) = FormatNumber(TotalAmount2, 2, -1, -1, -1)
-        DisPlayNo(17) = FormatNumber(TotalAmount3, 2, -1, -1, -1)
-        DisPlayNo(18) = FormatNumber(TotalAmount4, 2, -1, -1, -1)
+        DisPlayNo(15) = FormatNumber(TotalAmount1, 2, TriState.True, TriState.True, TriState.True)
+        DisPlayNo(16) = FormatNumber(TotalAmount2, 2, TriState.True, TriState.True, TriState.True)
+        DisPlayNo(17) = FormatNumber(TotalAmount3, 2, TriState.True, TriState.True, TriState.True)
+        DisPlayNo(18) = FormatNumber(TotalAmount4, 2, TriState.True, TriState.True, TriState.True)
 
         ArList.Sort()
 
@@ -530,7 +528,7 @@ Partial Public Class norriBexSto
         Else
             ShowWaitCursor1()
             Filler = FillerSeqNoAdd("Data not found", ThisYear)
-            MsgBox(Filler, 0, Smes1)
+            MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
             ' The function returns here without assigning ComStartdate, so it returns 0, the same
             ' as on success. An empty ArList tells the two cases apart.
             Exit Function
