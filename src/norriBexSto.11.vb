@@ -393,7 +393,6 @@ Partial Public Class norriBexSto
 
         ' Draw the key labels.
         Dim X0 As Short
-        Dim Y0 As Short
         Dim X1 As Short
         Dim Y1 As Short
         ' Keys 1-12 fill rows left to right. Key 10 has no text and is drawn as a red back arrow,

@@ -5,13 +5,9 @@ Partial Public Class norriBexSto
 
     Public Function ReadProCust(ByVal SFname As String, ByVal Stile As String, ByVal SearchText As String) As Object
         Dim B1 As Int32
-        Dim AfindNo As Int32
-        Dim A1, Bb, c1, D1, E1, F1, G1, h1, i1, J1, k1, L1 As Int32
-        Dim FData(1024) As String
+        Dim Bb, c1, G1, h1, i1, J1, L1 As Int32
         Dim ToFileSearch As String
-        Dim FillerData1 As String = "                          "
-        Dim Filesize1 As Int32, CountTabb As Int16
-        Dim Filesize2 As Int64
+        Dim Filesize1 As Int32
         Dim D1567(0) As Byte
 
 
@@ -118,7 +114,6 @@ Partial Public Class norriBexSto
             ReDim Ccc1(h1)
             Ccc1 = System.Text.Encoding.UTF8.GetBytes(DirS0)
             ReDim D1567(100001)
-            A1 = 0
             Filesize1 = 0
             ' A missing file holds nothing to find: the search says so, as it does for no match.
             If File.Exists(OpenTextDir2) = False Then
@@ -155,7 +150,6 @@ Partial Public Class norriBexSto
                 ToFileSearch = DirS0.ToUpper
                 FindText1 = System.Text.Encoding.UTF8.GetBytes(ToFileSearch)
                 i1 = 3
-                F1 = 0
                 ' Each 100000-byte read advances by 100000 - (search length) + 1, so neighbouring
                 ' chunks overlap by one byte less than the search text and a match crossing a
                 ' chunk edge is still seen. Example: a 4-byte search text gives a step of 99997
@@ -164,7 +158,7 @@ Partial Public Class norriBexSto
                 G1 = 0
                 Do
                     Sr24 = New StreamReader(OpenTextDir2, System.Text.Encoding.UTF8)
-                    Sr24.BaseStream.Seek(i1, 0)
+                    Sr24.BaseStream.Seek(i1, SeekOrigin.Begin)
                     ' Cleared, a last and shorter chunk keeps no bytes of the chunk before.
                     Array.Clear(D1567, 0, 100000)
                     Sr24.BaseStream.Read(D1567, 0, 100000)
@@ -210,13 +204,11 @@ Partial Public Class norriBexSto
                                 Sw.WriteLine(FillerSeq)
                                 J1 += 1
                             End If
-                            Dim CountSeek As Int32
-                            CountSeek = c1 + 1
                             ' G1 is cleared after a hit. The next candidate is accepted only after
                             ' a new '^', so a record containing the text several times is written
                             ' once.
                             G1 = 0
-                            For B1 = CountSeek To 100000
+                            For B1 = c1 + 1 To 100000
                                 If D1567(B1) = DelimByte(0) Then
                                     G1 = i1 + B1
                                 End If
@@ -228,9 +220,7 @@ Partial Public Class norriBexSto
                             Next
                             c1 = B1
                         Else
-                            Dim CountSeek As Int32
-                            CountSeek = c1 + 1
-                            For B1 = CountSeek To 100000
+                            For B1 = c1 + 1 To 100000
                                 If D1567(B1) = DelimByte(0) Then
                                     G1 = i1 + B1
                                 End If
@@ -247,12 +237,11 @@ Partial Public Class norriBexSto
                 Loop Until i1 >= Filesize1
             Else
                 i1 = 3
-                F1 = 0
                 h1 = 100000 - Ccc1.Length + 1
                 G1 = 0
                 Do
                     Sr24 = New StreamReader(OpenTextDir2, System.Text.Encoding.UTF8)
-                    Sr24.BaseStream.Seek(i1, 0)
+                    Sr24.BaseStream.Seek(i1, SeekOrigin.Begin)
                     Array.Clear(D1567, 0, 100000)
                     Sr24.BaseStream.Read(D1567, 0, 100000)
                     Sr24.Close()
@@ -290,10 +279,8 @@ Partial Public Class norriBexSto
 
                                 J1 += 1
                             End If
-                            Dim CountSeek As Int32
-                            CountSeek = c1 + 1
                             G1 = 0
-                            For B1 = CountSeek To 100000
+                            For B1 = c1 + 1 To 100000
                                 If D1567(B1) = DelimByte(0) Then
                                     G1 = i1 + B1
                                 End If
@@ -305,9 +292,7 @@ Partial Public Class norriBexSto
                             Next
                             c1 = B1
                         Else
-                            Dim CountSeek As Int32
-                            CountSeek = c1 + 1
-                            For B1 = CountSeek To 100000
+                            For B1 = c1 + 1 To 100000
                                 If D1567(B1) = DelimByte(0) Then
                                     G1 = i1 + B1
                                 End If
@@ -324,7 +309,6 @@ Partial Public Class norriBexSto
             Sw.Close()
 
             ' Erase drops the 100002-byte buffer once the scan is over.
-            Erase FData
             Erase D1567
             ShowWaitCursor1()
             If J1 = 0 Then
@@ -398,8 +382,7 @@ Partial Public Class norriBexSto
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles Button3.Click
         Tab3 = 1
-        Dim atp5 As Object
-        atp5 = ReadProCust("DalderixProductData.txt", "Product", Trim(TextBox7.Text))
+        ReadProCust("DalderixProductData.txt", "Product", Trim(TextBox7.Text))
 
     End Sub
 
@@ -408,10 +391,9 @@ Partial Public Class norriBexSto
     End Sub
 
     Private Sub TextBox7_KeyDown(ByVal sender As System.Object, ByVal e As KeyEventArgs) Handles TextBox7.KeyDown
-        Dim atp5 As Object
         Tab3 = 1
         If e.KeyCode = Keys.Enter Then
-            atp5 = ReadProCust("DalderixProductData.txt", "Product", Trim(TextBox7.Text))
+            ReadProCust("DalderixProductData.txt", "Product", Trim(TextBox7.Text))
         End If
 
     End Sub
@@ -510,18 +492,16 @@ Partial Public Class norriBexSto
     End Sub
 
     Private Sub TextBox3_KeyDown(ByVal sender As System.Object, ByVal e As KeyEventArgs) Handles TextBox3.KeyDown
-        Dim atp5 As Object
         Tab3 = 3
         If e.KeyCode = Keys.Enter Then
-            atp5 = ReadProCust("DalderixCustomerData.txt", "Customer", Trim(TextBox3.Text))
+            ReadProCust("DalderixCustomerData.txt", "Customer", Trim(TextBox3.Text))
 
         End If
     End Sub
 
     Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As EventArgs) Handles Button1.Click
-        Dim atp5 As Object
         Tab3 = 3
-        atp5 = ReadProCust("DalderixCustomerData.txt", "Customer", Trim(TextBox3.Text))
+        ReadProCust("DalderixCustomerData.txt", "Customer", Trim(TextBox3.Text))
     End Sub
 
     Private Sub MenuItem17_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles MenuItem17.Click
@@ -601,7 +581,7 @@ Partial Public Class norriBexSto
     End Sub
 
     Private Sub VScrollBar2_ValueChanged(ByVal sender As System.Object, ByVal e As EventArgs) Handles VScrollBar2.ValueChanged
-        Dim tb1, mC1, tb2 As Int32
+        Dim tb1, tb2 As Int32
         ' Runs only for a user scroll. InitDraw31 sets GotNo1 to 1 while it moves the bar.
         If GotNo1 = 0 Then
             If FillerPos1 = "" Then
@@ -610,7 +590,7 @@ Partial Public Class norriBexSto
             Else
                 ACountd1 = VScrollBar2.Value
                 Dim tbS1 As Int32 = 0
-                Dim El1, Bb As Int32
+                Dim El1 As Int32
                 Dim tb3 As Int32 = 0
                 Dim tb4 As Int32 = 0
                 ' FillerPos1 is read as 7-digit record counts. tbS1 counts the entries not above
@@ -645,10 +625,7 @@ Partial Public Class norriBexSto
     End Sub
     Private Sub InitDraw31()
         Dim Y As Integer
-        Dim E As System.Random
         Dim G As System.Drawing.Graphics
-
-        E = New Random()
 
         For Y = 0 To 5
             DisPlayNo(Y) = ""
@@ -677,9 +654,6 @@ Partial Public Class norriBexSto
         GotNo1 = 0
 
         Dim Test1 As String
-        Dim Test2 As String
-        Dim Test3 As String
-        Dim Test4 As String
         Dim HoldSeq As String = FillerSeq
         Test1 = HoldSeq
         Dim Holdtext As String
@@ -688,7 +662,7 @@ Partial Public Class norriBexSto
         If AUpButtom = 0 Then
             DisPlayNo(Y) = "B~" & Test1 & "~"
             ' The key kept in AFillerSeqNoText is the text up to and including the first '~'.
-            AFillerSeqNoText = Trim(HoldSeq.Substring(0, CInt(HoldSeq.IndexOf("~")) + 1))
+            AFillerSeqNoText = Trim(HoldSeq.Substring(0, HoldSeq.IndexOf("~") + 1))
             AEditFillerText = HoldSeq
             ' Title positions are 1-based. Example: ACountd1 = 10 and AUpButtom = 2 give "13/"
             ' followed by ADataLong.
@@ -708,20 +682,15 @@ Partial Public Class norriBexSto
             ' here.
             If ACountd1 + Y < ADataLong Then
                 Test1 = ""
-                Test2 = ""
-                Test3 = ""
                 DisPlayNo(Y) = ""
                 ' Reads on from the reader left positioned right after FillerSeq, so the caller
                 ' must open Sr24 at ADgId1 and read one line first.
                 HoldSeq = Sr24.ReadLine.ToString
-                Dim D1, D2 As Integer
-                D1 = CInt(HoldSeq.IndexOf("~"))
                 Holdtext = Trim(HoldSeq.Substring(0, HoldSeq.IndexOf("~")))
-                Test3 = Trim(HoldSeq.Substring(0, HoldSeq.IndexOf("~")))
                 Test1 = HoldSeq
                 If Y = AUpButtom Then
                     DisPlayNo(Y) = "B~" & Test1 & "~"
-                    AFillerSeqNoText = Trim(HoldSeq.Substring(0, CInt(HoldSeq.IndexOf("~")) + 1))
+                    AFillerSeqNoText = Trim(HoldSeq.Substring(0, HoldSeq.IndexOf("~") + 1))
                     AEditFillerText = HoldSeq
                     Me.Text = FillerS4 & CStr(ACountd1 + 1 + AUpButtom) & "/" & CStr(ADataLong)
                     FillerMeText1 = Me.Text
@@ -738,8 +707,6 @@ Partial Public Class norriBexSto
         Sr24.Close()
 
 
-        Dim X As Integer
-        X = 0
         Y = 0
         DataDrawNo1(Y) = New DataDraw1(Y)
 
@@ -756,20 +723,9 @@ Partial Public Class norriBexSto
     ''' last '~' is not a field. Example: "P1~Pen~a~b~1.50~" gives "1.50", and "A~B~C" gives "0.00".
     ''' </summary>
     Function AReadDataA1(ByVal Fs1 As String) As String
-        Dim Dp1, ColSeq As Integer
+        Dim Dp1 As Integer
 
-        Dim F1 As String = ""
-        Dim NameData As String
-        NameData = ""
-        Dim NameData1 As String = ""
-        Dim NameData2 As String = ""
-        Dim NameData3 As String = ""
         Dim NameData4 As String = ""
-        Dim NameData5 As String = ""
-        Dim NameData6 As String = ""
-        Dim NameData7 As String = ""
-        Dim NameData8 As String = ""
-        F1 = ""
         Dim d1, d2 As Int32
         d1 = 0
         d2 = 0
@@ -779,24 +735,8 @@ Partial Public Class norriBexSto
             If Dp1 >= 0 Then
                 If Dp1 > 0 Then
                     Select Case d2
-                        Case 0
-                            NameData = Fs1.Substring(d1, Dp1 - d1)
-                        Case 1
-                            NameData1 = Fs1.Substring(d1, Dp1 - d1)
-                        Case 2
-                            NameData2 = Fs1.Substring(d1, Dp1 - d1)
-                        Case 3
-                            NameData3 = Fs1.Substring(d1, Dp1 - d1)
                         Case 4
                             NameData4 = Fs1.Substring(d1, Dp1 - d1)
-                        Case 5
-                            NameData5 = Fs1.Substring(d1, Dp1 - d1)
-                        Case 6
-                            NameData6 = Fs1.Substring(d1, Dp1 - d1)
-                        Case 7
-                            NameData7 = Fs1.Substring(d1, Dp1 - d1)
-                        Case 8
-                            NameData8 = Fs1.Substring(d1, Dp1 - d1)
                     End Select
                 End If
 

@@ -15,18 +15,15 @@ Partial Public Class norriBexSto
     Private Sub InitDraw32()
         'text draw
         Dim CNum As Integer
-        Dim Rnd1 As New Random()
         Dim ps As String 'process all
-        Dim ephh As String
         Dim tex As String 'process all
         Dim texperiod As String
         Dim g As System.Drawing.Graphics
         Dim KEKAL As Double
         Dim reReplace0 As String
         Dim reReplace As Integer
-        Dim reInt As Integer
         Dim reCount As Integer
-        Dim l2, u2, p2 As String
+        Dim l2 As String
         CNum = 0
 
         Bmp3 = Nothing
@@ -131,8 +128,6 @@ Partial Public Class norriBexSto
             If BCountd1 + CNum < BDataLong Then
 
 
-                u2 = ""
-                p2 = ""
                 tex = ""
                 DisPlayNo(CNum) = ""
                 ps = Sr34.ReadLine.ToString()
@@ -206,7 +201,6 @@ Partial Public Class norriBexSto
         ' The next draw needs a newly opened and positioned Sr34.
         Sr34.Close()
 
-        reInt = 0
         CNum = 0
         DataDrawNo2(CNum) = New DataDraw2(CNum)
 
@@ -229,7 +223,7 @@ Partial Public Class norriBexSto
     ''' being open.
     ''' </summary>
     Function ShowSipFlags(ByVal flags As Integer) As Short
-        If ((flags And 1) = 1) Then
+        If ((flags And SIPF_ON) = SIPF_ON) Then
             ShowSipFlags = 1
         Else
             ShowSipFlags = 0
@@ -238,7 +232,6 @@ Partial Public Class norriBexSto
 
     Private Sub PictureBox4_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox4.MouseDown
         Dim pressY, pressX As Integer
-        Dim dg2 As Integer
         Dim ad1 As Integer 'ad1 Input Keyboard up  star at 1000 over 2000
         ' Rows are 16 px and columns 224 px after a 1.06 scale. A tap at y = 50 gives Int(53 / 16)
         ' = 3, which is row 2 after the header row is taken off.
@@ -305,14 +298,12 @@ Ok:
     Public Function AReadData(ByVal Fs1 As String) As Object
 
         Dim KEKAL As Double
-        Dim a0, a1, a2, a3, a4, reReplace, reInt, reCount As Integer
+        Dim reReplace, reInt, reCount As Integer
         Dim reReplace0, reReplace1, reReplace2 As String
         Dim reReplace3, reReplace4, reReplace5 As String
-        Dim reReplace6, reReplace7, reReplace8 As String
-        Dim reReplace9 As String
+        Dim reReplace7 As String
         reReplace0 = "" : reReplace1 = "" : reReplace2 = "" : reReplace3 = "" : reReplace4 = ""
-        reReplace5 = "" : reReplace6 = "" : reReplace7 = "" : reReplace8 = ""
-        reReplace9 = ""
+        reReplace5 = "" : reReplace7 = ""
         reInt = 0
 
         reCount = 0
@@ -334,12 +325,8 @@ Ok:
                             reReplace4 = Fs1.Substring(reCount, reReplace - reCount)
                         Case 5
                             reReplace5 = Fs1.Substring(reCount, reReplace - reCount)
-                        Case 6
-                            reReplace6 = Fs1.Substring(reCount, reReplace - reCount)
                         Case 7
                             reReplace7 = Fs1.Substring(reCount, reReplace - reCount)
-                        Case 8
-                            reReplace8 = Fs1.Substring(reCount, reReplace - reCount)
                     End Select
 
                 End If
@@ -385,10 +372,7 @@ Ok:
     Public Function AEndPos() As Object
         Dim Countid As Integer
         Dim spt, ps As String
-        Dim Sr As StreamReader
         Dim reCount, reInt, FSeq As Integer
-        Dim tex1 As String
-        tex1 = "                            "
         AUpButtom = 0
         If AButtomRecord > 4 Then
 
@@ -460,10 +444,7 @@ Ok:
     Public Function BendPos() As Object
         Dim Countid As Integer
         Dim spt, ps As String
-        Dim Sr As StreamReader
         Dim reCount, reInt, FSeq As Integer
-        Dim tex1 As String
-        tex1 = "                            "
         BUpButtom = 0
         If BButtomRecord > 3 Then
             BCountd1 = BButtomRecord - 4
@@ -551,10 +532,9 @@ Ok:
     ''' field order must not change.
     ''' </summary>
     Function WriteItem(ByVal St1 As String) As String
-        Dim AA As Double
         Dim ps As String
 
-        Dim KEKAL, KEKAL1, KEKAL2, KEKAL3, KEKAL4 As Double 'KEKAL, KEKAL1 Profit percent   KEKAL2 Profit percent  KEKAL3 Qty  KEKAL4 Qty each
+        Dim KEKAL, KEKAL1, KEKAL3, KEKAL4 As Double 'KEKAL, KEKAL1 Profit percent  KEKAL3 Qty  KEKAL4 Qty each
         Dim KEKAL0, KEKAL8 As Double ' KEKAL Profit value   KEKAL8  Qty value
         If TextBox9.Text = "" Then
             KEKAL = 0
@@ -701,7 +681,7 @@ Ok:
     Public Function ItemUpdate(ByVal Dit As Short) As Object 'erase/modify item record    sed3
         Dim Rstr, Rstr1, ps As String
         Dim Sw As StreamWriter
-        Dim Port1, pd0, pd1, reReplace, reInt, FSeq As Integer
+        Dim Port1, pd0, pd1, reInt, FSeq As Integer
         Dim textfill As String
         'logic
         'delete or modify current file        
@@ -846,7 +826,6 @@ Ok:
     End Function
 
     Private Sub MenuItem29_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem29.Click
-        Dim Rstr As String = ""
         Dim WriteP As Short
         WriteP = WritePro(0)
         If WriteP <> 0 Then Exit Sub
@@ -854,7 +833,6 @@ Ok:
         Call ItemUpdate(1)
     End Sub
     Private Sub MenuItem36_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem36.Click
-        Dim Rstr As String = ""
         Dim WriteP As Short
         WriteP = WritePro(0)
         If WriteP <> 0 Then Exit Sub
@@ -863,7 +841,6 @@ Ok:
     End Sub
 
     Private Sub MenuItem30_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem30.Click
-        Dim Rstr As String = ""
         Dim WriteP As Short
         WriteP = WritePro(0)
         If WriteP <> 0 Then Exit Sub
@@ -872,7 +849,6 @@ Ok:
 
     End Sub
     Private Sub MenuItem47_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem47.Click
-        Dim Rstr As String = ""
         Dim WriteP As Short
         WriteP = WritePro(0)
         If WriteP <> 0 Then Exit Sub
@@ -881,26 +857,20 @@ Ok:
     End Sub
 
     Private Sub MenuItem33_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem33.Click
-        Dim Rstr As String = ""
-
         ItemUpdate(3)
 
     End Sub
 
     Private Sub MenuItem48_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem48.Click
-        Dim Rstr As String = ""
-
         ItemUpdate(3)
 
     End Sub
 
 
     Private Sub PictureBox8_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox8.MouseDown
-        Dim pressY As Integer
         Dim pressX As Integer
 
         ' Buttons are 59 px wide after the 1.06 scale; a tap at x = 130 gives Int(137.8 / 59) = 2.
-        pressY = Int((e.Y * 1.06) / 16)
         pressX = Int((e.X * 1.06) / (59))
 
         PictureBox8.Image = MakeBitmap7(PictureBox8.Image, pressX)
@@ -933,21 +903,18 @@ Ok:
                 TextBox7.Text = ""
 
             Case 1
-                Dim Rstr As String = ""
                 Dim WriteP As Short
                 WriteP = WritePro(0)
                 If WriteP <> 0 Then Exit Sub
 
                 Call ItemUpdate(1) 'erase/modify item record    sed2
             Case 2
-                Dim Rstr As String = ""
                 Dim WriteP As Short
                 WriteP = WritePro(0)
                 If WriteP <> 0 Then Exit Sub
 
                 Call ItemUpdate(2)  'erase/modify item record    sed2
             Case 3
-                Dim Rstr As String = ""
                 ItemUpdate(3)  'erase/modify item record    sed2
 
         End Select

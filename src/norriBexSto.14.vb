@@ -90,7 +90,6 @@ Partial Public Class norriBexSto
         Dim BtSize As Integer
         Dim OpenTextDir11 As String
         Dim fsW2 As IO.FileStream
-        Dim LByte As Integer
         Dim ListRowByte() As Byte
         Dim DataByte() As Byte
         Dim Pi2 As Integer 'Starting Address
@@ -115,12 +114,10 @@ Partial Public Class norriBexSto
             ' Copies bytes 0 to pg3 in 100000-byte blocks. For pg3 = 250000 it copies 0–100000,
             ' then 100000–200000, then the last 50000 bytes from 200000.
             If pg3 > 100000 Then 'OpenTextDir2
-                Dim Pi22 As Integer
-                Pi22 = 0
                 ' Only BaseStream is used, so bytes are copied unchanged and the UTF8 setting on
                 ' the reader has no effect.
                 Sr24 = New System.IO.StreamReader(OpenTextDir2, System.Text.Encoding.UTF8)
-                Sr24.BaseStream.Seek(0, 0)
+                Sr24.BaseStream.Seek(0, IO.SeekOrigin.Begin)
                 ReDim DataByte(100000)
                 Sr24.BaseStream.Read(DataByte, 0, 100000) 'Reading string
                 Sr24.Close()
@@ -133,7 +130,7 @@ Partial Public Class norriBexSto
 
                     If Pi5 > pg3 Then 'final
                         Sr24 = New System.IO.StreamReader(OpenTextDir2, System.Text.Encoding.UTF8)
-                        Sr24.BaseStream.Seek(Pi5 - 100000, 0)
+                        Sr24.BaseStream.Seek(Pi5 - 100000, IO.SeekOrigin.Begin)
                         Pi3 = pg3 - Pi5 + 100000
                         ReDim DataByte(Pi3) 'Length
                         Sr24.BaseStream.Read(DataByte, 0, Pi3) 'Reading string
@@ -144,7 +141,7 @@ Partial Public Class norriBexSto
 
                     Else
                         Sr24 = New System.IO.StreamReader(OpenTextDir2, System.Text.Encoding.UTF8)
-                        Sr24.BaseStream.Seek(Pi5 - 100000, 0)
+                        Sr24.BaseStream.Seek(Pi5 - 100000, IO.SeekOrigin.Begin)
                         ReDim DataByte(100000)
                         Sr24.BaseStream.Read(DataByte, 0, 100000) 'Reading string
                         Sr24.Close()
@@ -155,7 +152,7 @@ Partial Public Class norriBexSto
                 Loop Until Pi5 > pg3
             Else
                 Sr24 = New System.IO.StreamReader(OpenTextDir2, System.Text.Encoding.UTF8)
-                Sr24.BaseStream.Seek(0, 0)
+                Sr24.BaseStream.Seek(0, IO.SeekOrigin.Begin)
                 ReDim DataByte(pg3)
                 Sr24.BaseStream.Read(DataByte, 0, pg3) 'Reading string
                 Sr24.Close()
@@ -174,12 +171,9 @@ Partial Public Class norriBexSto
             ' after the new row.
             Pi3 = (Pi2 - pg3)
             If Pi3 > 100000 Then 'OpenTextDir2.
-                Dim Pi22 As Integer
-
-                Pi22 = 0
                 Pi4 = pg3   'Seek All length
                 Sr24 = New System.IO.StreamReader(OpenTextDir2, System.Text.Encoding.UTF8)
-                Sr24.BaseStream.Seek(Pi4, 0)
+                Sr24.BaseStream.Seek(Pi4, IO.SeekOrigin.Begin)
                 ReDim DataByte(100000)
                 Sr24.BaseStream.Read(DataByte, 0, 100000) 'Reading string
                 Sr24.Close()
@@ -194,7 +188,7 @@ Partial Public Class norriBexSto
 
                     If Pi5 > Pi2 Then 'final
                         Sr24 = New System.IO.StreamReader(OpenTextDir2, System.Text.Encoding.UTF8)
-                        Sr24.BaseStream.Seek(Pi5 - 100000, 0)
+                        Sr24.BaseStream.Seek(Pi5 - 100000, IO.SeekOrigin.Begin)
                         Pi3 = Pi2 - Pi5 + 100000
                         ReDim DataByte(Pi3) 'Length
                         Sr24.BaseStream.Read(DataByte, 0, Pi3) 'Reading string
@@ -205,7 +199,7 @@ Partial Public Class norriBexSto
 
                     Else
                         Sr24 = New System.IO.StreamReader(OpenTextDir2, System.Text.Encoding.UTF8)
-                        Sr24.BaseStream.Seek(Pi5 - 100000, 0)
+                        Sr24.BaseStream.Seek(Pi5 - 100000, IO.SeekOrigin.Begin)
                         ReDim DataByte(100000)
                         Sr24.BaseStream.Read(DataByte, 0, 100000) 'Reading string
                         Sr24.Close()
@@ -216,7 +210,7 @@ Partial Public Class norriBexSto
                 Loop Until Pi5 > Pi2
             Else
                 Sr24 = New System.IO.StreamReader(OpenTextDir2, System.Text.Encoding.UTF8)
-                Sr24.BaseStream.Seek(pg3, 0)
+                Sr24.BaseStream.Seek(pg3, IO.SeekOrigin.Begin)
                 ReDim DataByte(Pi3)
                 Sr24.BaseStream.Read(DataByte, 0, Pi3) 'Reading string
                 fsW2 = New IO.FileStream(OpenTextDir1b, IO.FileMode.Append, IO.FileAccess.Write)
@@ -243,10 +237,8 @@ Partial Public Class norriBexSto
 
 
             If pg3 > 100000 Then 'OpenTextDir2
-                Dim Pi22 As Integer
-                Pi22 = 0
                 Sr24 = New System.IO.StreamReader(OpenTextDir2, System.Text.Encoding.UTF8)
-                Sr24.BaseStream.Seek(0, 0)
+                Sr24.BaseStream.Seek(0, IO.SeekOrigin.Begin)
                 ReDim DataByte(100000)
                 Sr24.BaseStream.Read(DataByte, 0, 100000) 'Reading string
                 Sr24.Close()
@@ -259,7 +251,7 @@ Partial Public Class norriBexSto
 
                     If Pi5 > pg3 Then 'final
                         Sr24 = New System.IO.StreamReader(OpenTextDir2, System.Text.Encoding.UTF8)
-                        Sr24.BaseStream.Seek(Pi5 - 100000, 0)
+                        Sr24.BaseStream.Seek(Pi5 - 100000, IO.SeekOrigin.Begin)
                         Pi3 = pg3 - Pi5 + 100000
                         ReDim DataByte(Pi3) 'Length
                         Sr24.BaseStream.Read(DataByte, 0, Pi3) 'Reading string
@@ -270,7 +262,7 @@ Partial Public Class norriBexSto
 
                     Else
                         Sr24 = New System.IO.StreamReader(OpenTextDir2, System.Text.Encoding.UTF8)
-                        Sr24.BaseStream.Seek(Pi5 - 100000, 0)
+                        Sr24.BaseStream.Seek(Pi5 - 100000, IO.SeekOrigin.Begin)
                         ReDim DataByte(100000)
                         Sr24.BaseStream.Read(DataByte, 0, 100000) 'Reading string
                         Sr24.Close()
@@ -281,7 +273,7 @@ Partial Public Class norriBexSto
                 Loop Until Pi5 > pg3
             ElseIf pg3 > 0 Then
                 Sr24 = New System.IO.StreamReader(OpenTextDir2, System.Text.Encoding.UTF8)
-                Sr24.BaseStream.Seek(0, 0)
+                Sr24.BaseStream.Seek(0, IO.SeekOrigin.Begin)
                 ReDim DataByte(pg3)
                 Sr24.BaseStream.Read(DataByte, 0, pg3) 'Reading string
                 Sr24.Close()
@@ -307,28 +299,16 @@ Partial Public Class norriBexSto
 
 
     Function ProFillerWriteFile2(ByVal FSno As String) As Integer
-        Dim FSno2 As String
         Dim Fi As String
-        Dim Fi2 As String
-        Dim TmpFiller As String
-        Dim TmpFiller2 As String
         Dim FpText As String
         Dim DotM1 As String
-        Dim Fh, Fm, Fs As Integer
-        Dim i1, i2 As Integer
+        Dim i2 As Integer
         Dim Pi As Integer, Pi2 As Object
-        Dim Pi3 As Integer 'Reaing Length
         Dim DataByte() As Byte
         Dim Fv1 As Double
-        Dim ListRowByte1() As Byte = New Byte(1) {}
-        Dim ListRowByte2() As Byte = New Byte(1) {}
-        ListRowByte1 = System.Text.Encoding.UTF8.GetBytes(vbCr)
-        ListRowByte2 = System.Text.Encoding.UTF8.GetBytes(vbLf)
         Dim ListRowByte3() As Byte = New Byte(1) {}
-        Dim Pi4 As Object, Pi5, Ti22 As Integer
+        Dim Pi4 As Object
 
-        TmpFiller = ""
-        TmpFiller2 = ""
         Fi = "|~"
         Fi = Fi & Trim(TextBox8.Text) & "~"
         Fi = Fi & Trim(TextBox13.Text) & "~"
@@ -358,16 +338,14 @@ Partial Public Class norriBexSto
         ' overwritten.
         FSno = "^" & TextBox7.Text & " ~"
 
-        Fi2 = FSno & Fi & FpText & "~"
         ' DirS0 is the row that ProFillerWriteFile1 writes, so this function has to run first.
-        DirS0 = Fi2
+        DirS0 = FSno & Fi & FpText & "~"
 
         Pi2 = System.Text.Encoding.UTF8.GetBytes(FSno).Length
         ListRowByte3 = New Byte(Pi2) {}
         ListRowByte3 = System.Text.Encoding.UTF8.GetBytes(FSno)
 
         ReDim DataByte(100000)
-        i1 = 0
         i2 = 0
         Pi = -1
         ShowWaitCursor()
@@ -384,7 +362,7 @@ Partial Public Class norriBexSto
             ' key of up to 50 bytes that crosses a window boundary still lies whole in one window.
             Do
                 Sr24 = New System.IO.StreamReader(OpenTextDir2, System.Text.Encoding.UTF8)
-                Sr24.BaseStream.Seek(Pi4, 0)
+                Sr24.BaseStream.Seek(Pi4, IO.SeekOrigin.Begin)
                 Sr24.BaseStream.Read(DataByte, 0, 100000) 'Reading string
                 Sr24.Close()
                 Pi = FindSequence(DataByte, ListRowByte3) 'ListRowByte3: FSno
@@ -406,7 +384,7 @@ Partial Public Class norriBexSto
                 Pi = -1
                 Do
                     Sr24 = New System.IO.StreamReader(OpenTextDir2, System.Text.Encoding.UTF8)
-                    Sr24.BaseStream.Seek(Pi4, 0)
+                    Sr24.BaseStream.Seek(Pi4, IO.SeekOrigin.Begin)
                     Sr24.BaseStream.Read(DataByte, 0, 100000) 'Reading string
                     Pi = FindSequence1(DataByte, ListRowByte3) 'ListRowByte3: FSno
                     Sr24.Close()
@@ -531,7 +509,7 @@ Partial Public Class norriBexSto
 
     Private Sub MenuItem84_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem84.Click
         Dim F1 As String
-        Dim F2, F3 As String
+        Dim F2 As String
         Dim Fi As Short
 
 
@@ -547,7 +525,7 @@ Partial Public Class norriBexSto
         End If
         If Fi = 0 Then
             Filler = FillerSeqNoAdd("Data not found.", ThisYear)
-            MsgBox(Filler, 0, Smes1)
+            MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
             Exit Sub
         End If
 
@@ -565,8 +543,7 @@ Partial Public Class norriBexSto
             F2 = F2 & "0" & Tdate1.Day
         End If
 
-        F3 = "^" & F2
-        FillerSeqNotext = F3
+        FillerSeqNotext = "^" & F2
         Panel7.Visible = False
         UpbotBoolen = 0
         Com316616()
@@ -580,8 +557,6 @@ Partial Public Class norriBexSto
     ''' </summary>
     Function Tdate1Wr(ByVal CI1 As Integer)
         Dim FpText As String
-        Dim FpText1 As String
-        Dim FpText2 As String
         Dim Fd1 As Integer
         Dim Fd2, Fd3 As Integer
         FpText = DisPlayNo(CI1)
