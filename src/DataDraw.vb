@@ -33,7 +33,7 @@ Public Class DataDraw
       Dim J As Short
       Dim P As Integer
       Dim W As Double
-      Dim l2, L1, Lt, Count1, StartPos, FieldNo As Integer
+      Dim l2, L1, Lt, StartPos, FieldNo As Integer
       Dim LineW, Chosendata As String
       Dim PhotoKey, PhotoN As String
       Dim H As Integer
@@ -90,7 +90,6 @@ Public Class DataDraw
          If DisPlayNo(J) <> "" Then
             Chosendata = DisPlayNo(J)
             StartPos = 0
-            Count1 = 0
             FieldNo = 0
 
             ' Each field ends at a "~". Text after the last "~" is dropped, so "B~x~y" yields
@@ -141,7 +140,6 @@ Public Class DataDraw
                End If
 
 
-               Dim SizeF1 As SizeF = g.MeasureString(Chosendata, f)
                blueBrush = New SolidBrush(Drawing.Color.Red)
                g.DrawString(LineW, f, blueBrush, 0, Y * I + 1)
 
@@ -238,7 +236,6 @@ Public Class DataDraw
                   g.FillEllipse(blackBrush, 0, Y * I + 1, CInt(SizeF2.Width), 12)
                End If
 
-               Dim SizeF1 As SizeF = g.MeasureString(Chosendata, f)
                blueBrush = New SolidBrush(Drawing.Color.DarkBlue)
                g.DrawString(LineW, f, blueBrush, 0, Y * I + 1)
 
@@ -351,7 +348,6 @@ Public Class DataDraw
                End If
 
 
-               Dim SizeF1 As SizeF = g.MeasureString(Chosendata, f)
                blueBrush = New SolidBrush(Drawing.Color.DarkRed)
                g.DrawString(LineW, f, blueBrush, 0, Y * I + 1)
 
@@ -427,7 +423,6 @@ Public Class DataDraw
                End If
 
 
-               Dim SizeF1 As SizeF = g.MeasureString(Chosendata, f)
                blueBrush = New SolidBrush(Drawing.Color.Red)
                g.DrawString(LineW, f, blueBrush, 0, Y * I + 1)
 

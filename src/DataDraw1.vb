@@ -101,7 +101,6 @@ Public Class DataDraw1
                         Bru2 = New SolidBrush(Color.LightYellow)
                         gra1.FillRectangle(Bru2, 0, (a * d) + 1, WideNO, a - 1)
                     End If
-                    Dim sz2 As SizeF = gra1.MeasureString(ZZ, f)
                     Bru1 = New SolidBrush(Color.DarkBlue)
                     x1 = 0
                     w2 = 0
@@ -307,7 +306,6 @@ Public Class DataDraw1
                         Bru2 = New SolidBrush(Color.LightSeaGreen)
                         gra1.FillRectangle(Bru2, 0, (a * d) + 1, WideNO, a - 1)
                     End If
-                    Dim sz2 As SizeF = gra1.MeasureString(ZZ, f)
                     Bru1 = New SolidBrush(Color.DarkBlue)
                     x1 = 0
                     w2 = 0
@@ -715,7 +713,6 @@ Public Class DataDraw1
                             gra1.FillEllipse(Bru2, 0, (a * d) + 1, CInt(sz4.Width), 16)
                         End If
                     End If
-                    Dim sz1 As SizeF = gra1.MeasureString(ZZ, f)
                     Bru1 = New SolidBrush(Color.Red)
                     gra1.DrawString(WW3, f, Bru1, 0, (a * d) + 1)
                     Bru1 = New SolidBrush(Color.DarkGreen)

@@ -27,23 +27,15 @@ Public Class DataDraw2
 	''' </summary>
 	Public Sub New(ByVal thisnumber As Integer)
 		Dim rowNo As Short
-		Dim Readstr, Tempstr, Tempstr2, Fillerstr As String
 		Dim featureStrs(20) As String
-		Dim I, j, k2, CurrentLine, CurrentRow As Short
+		Dim I, j, CurrentLine, CurrentRow As Short
 		Dim k1 As Integer
-		Dim thestr As String
-		Dim imagesAliasName() As String
-		Dim imagePaths() As String
 		Dim num As Integer
-		Dim F1, f5 As Font
+		Dim F1 As Font
 		Dim a As SolidBrush
 		Dim E As Pen
 		Dim g As Graphics
-		Dim SurfaceSize As Integer
-		Dim SoldQty As Long
-		Dim MaxSoldQty As Long
 		Dim Frame As Integer
-        Dim Framex As Integer
 		Dim p1 As SizeF
 		Dim p2 As SizeF
 		Dim p3 As SizeF
@@ -52,21 +44,11 @@ Public Class DataDraw2
 		Dim MaxWidth As Integer
 		Dim LineNumber1 As Integer
 		Dim LineNumber2 As Integer
-		Dim NeedGreyed As Boolean
 		Dim PrintOutStr As String
 		Dim TotalAmountStr As String
 		Dim marginstr As String
 		Dim TotalAmount As Long
-		Dim DoubleAmount As Double
 		Dim TotalNumStr As String
-		Dim TotalNum As Long
-		Dim TotalCostStr As String
-		Dim TotalCost As Long
-		Dim barcodeStr As String
-		Dim RetCode As Integer
-		Dim BoxNo As Short
-		Dim BoxStrNo As Integer
-		Dim Tempint As Integer
         Dim ptr As SolidBrush
 
 		g = Graphics.FromImage(Bmp3)
@@ -110,18 +92,15 @@ Public Class DataDraw2
         ' is the band height in pixels.
         CurrentLine = 1
         CurrentRow = 15
-        BoxNo = 0
 
 		Dim ihh As Integer
 		Dim inn As Integer
-		Dim startnum As Short
 		Dim iii As Short
 
 		For iii = thisnumber To thisnumber + 3
 			g.DrawLine(E, 0, CurrentRow * CurrentLine, WideNO, CurrentRow * CurrentLine)
 			ptr = New SolidBrush(Color.Black)
 			If DisPlayNo(iii) <> "" Then
-				BoxNo = BoxNo + 1
 				PrintOutStr = DisPlayNo(iii)
 				LineNumber1 = 0				' LineNumber1 -- Starting Position
 				LineNumber2 = 0				' LineNumber2 -- Ending Position
@@ -217,11 +196,11 @@ Public Class DataDraw2
                 TotalAmountStr = featureStrs(1)
                 TotalAmountStr = TotalAmountStr.Substring(5)
                 marginstr = TotalAmountStr.Substring(16, 12)
-                ' Amounts are whole hundredths, so "000000123456" prints as 1,234.56. The -1
-                ' arguments are TriState.True, so a negative amount prints in parentheses, e.g.
+                ' Amounts are whole hundredths, so "000000123456" prints as 1,234.56. The
+                ' TriState.True arguments make a negative amount print in parentheses, e.g.
                 ' (5.00).
                 TotalAmount = CLng(marginstr)
-                marginstr = FormatNumber(TotalAmount / 100, 2, -1, -1, -1)
+                marginstr = FormatNumber(TotalAmount / 100, 2, TriState.True, TriState.True, TriState.True)
                 a = New SolidBrush(Color.DarkGreen)
                 p4 = g.MeasureString(marginstr, f)
                 ' Each amount is right-aligned against the grid line at its column's right edge.
@@ -229,21 +208,21 @@ Public Class DataDraw2
                 g.DrawString(marginstr, f, a, ihh, (CurrentRow * CurrentLine) + 1)
 
                 TotalAmount = CLng(TotalAmountStr.Substring(28, 12))
-                marginstr = FormatNumber(TotalAmount / 100, 2, -1, -1, -1)
+                marginstr = FormatNumber(TotalAmount / 100, 2, TriState.True, TriState.True, TriState.True)
                 a = New SolidBrush(Color.DarkBlue)
                 p3 = g.MeasureString(marginstr, f)
                 ihh = CInt((550 - p3.Width))
                 g.DrawString(marginstr, f, a, ihh, (CurrentRow * CurrentLine) + 1)
 
                 TotalAmount = CLng(TotalAmountStr.Substring(40, 12))
-                marginstr = FormatNumber(TotalAmount / 100, 2, -1, -1, -1)
+                marginstr = FormatNumber(TotalAmount / 100, 2, TriState.True, TriState.True, TriState.True)
                 a = New SolidBrush(Color.DarkGreen)
                 p2 = g.MeasureString(marginstr, f)
                 ihh = CInt(660 - p2.Width)
                 g.DrawString(marginstr, f, a, ihh, (CurrentRow * CurrentLine) + 1)
 
                 TotalAmount = CLng(TotalAmountStr.Substring(52, 12))
-                marginstr = FormatNumber(TotalAmount / 100, 2, -1, -1, -1)
+                marginstr = FormatNumber(TotalAmount / 100, 2, TriState.True, TriState.True, TriState.True)
                 a = New SolidBrush(Color.DarkGreen)
                 p1 = g.MeasureString(marginstr, f)
                 ihh = CInt(770 - p1.Width)
@@ -251,7 +230,7 @@ Public Class DataDraw2
 
                 marginstr = TotalAmountStr.Substring(64, 12)
                 TotalAmount = CLng(TotalAmountStr.Substring(64, 12))
-                marginstr = FormatNumber(TotalAmount / 100, 2, -1, -1, -1)
+                marginstr = FormatNumber(TotalAmount / 100, 2, TriState.True, TriState.True, TriState.True)
                 ' A negative profit is drawn in red.
                 If TotalAmount >= 0 Then
                     a = New SolidBrush(Color.DarkBlue)

@@ -4,7 +4,7 @@
 ''' table of a caption column, a day column and a month column over WideNO by SubWideNO.
 ''' </summary>
 Public Class MTotDraw
-    Dim image As System.Drawing.Bitmap = New Bitmap(CInt(WideNO), CInt(SubWideNO))
+    Dim image As System.Drawing.Bitmap = New Bitmap(WideNO, SubWideNO)
     Dim chords As Point = New System.Drawing.Point()
     Public position As Integer = 0
     Public number As Integer

@@ -2,11 +2,11 @@ Partial Public Class norriBexSto
     Inherits System.Windows.Forms.Form
 
     Private Sub Label16_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Label16.KeyDown
-        Dim BeforeSubSeqNo, AfterSubSeqNo As Integer
+        Dim AfterSubSeqNo As Integer
 
         If e.KeyCode = Keys.Left Then
-            ColS1 = CInt(ColS1) - 1
-            AfterSubSeqNo = CInt(RowS1) * 7 + CInt(ColS1)
+            ColS1 = ColS1 - 1
+            AfterSubSeqNo = RowS1 * 7 + ColS1
             StartSeqNo = AfterSubSeqNo
             ' An index of 13 or less is a header cell, so it is moved back into the first day row
             ' and marked "^", the marker a tap reads as the previous month.
@@ -23,9 +23,8 @@ Partial Public Class norriBexSto
         End If
 
         If e.KeyCode = Keys.Right Then
-            BeforeSubSeqNo = CInt(RowS1) * 7 + CInt(ColS1)
-            ColS1 = CInt(ColS1) + 1
-            AfterSubSeqNo = CInt(RowS1) * 7 + CInt(ColS1)
+            ColS1 = ColS1 + 1
+            AfterSubSeqNo = RowS1 * 7 + ColS1
             StartSeqNo = AfterSubSeqNo
             ' Cell 56 or above is past the grid, so the index steps back and "!" marks it as the
             ' next month.
@@ -42,9 +41,8 @@ Partial Public Class norriBexSto
         End If
 
         If e.KeyCode = Keys.Up Then
-            BeforeSubSeqNo = CInt(RowS1) * LineNO + CInt(ColS1)
-            RowS1 = CInt(RowS1) - 1
-            AfterSubSeqNo = CInt(RowS1) * 7 + CInt(ColS1)
+            RowS1 = RowS1 - 1
+            AfterSubSeqNo = RowS1 * 7 + ColS1
             StartSeqNo = AfterSubSeqNo
             If AfterSubSeqNo > 13 Then
                 Tdate1Wr(AfterSubSeqNo)
@@ -58,12 +56,9 @@ Partial Public Class norriBexSto
         End If
 
         If e.KeyCode = Keys.Down Then
-            BeforeSubSeqNo = CInt(RowS1) * LineNO + CInt(ColS1)
-            RowS1 = CInt(RowS1) + 1
-            AfterSubSeqNo = CInt(RowS1) * 7 + CInt(ColS1)
+            RowS1 = RowS1 + 1
+            AfterSubSeqNo = RowS1 * 7 + ColS1
             StartSeqNo = AfterSubSeqNo
-            Dim call123 As String
-            call123 = DisPlayNo(AfterSubSeqNo)
 
             If AfterSubSeqNo < 56 Then
                 Tdate1Wr(AfterSubSeqNo)
@@ -121,17 +116,16 @@ Partial Public Class norriBexSto
     Private Sub ComYearMonth(ByVal Cyear As Integer, ByVal Cmonth As Integer, ByVal Cday As Integer)
         Dim Num1, DayNum, MonthDay, ThisMonthDay1, ThisWeek1 As Long
         Dim ThisYear4, ThisYear100, ThisYear400 As Long
-        Dim WeekNumPoint, MonthAddNum, Num2, Num3 As Integer
-        Dim MonthYear, MonthYear1, DayNum1 As String
-        Dim DecisionChar, Readable_file_path_read, SaveDataBuf As String
-        Dim ReadBuf, BufByte, ReadBuf3, BufByte1, len_readBuf1 As Byte()
+        Dim Num2, Num3 As Integer
+        Dim MonthYear As String
+        Dim DecisionChar, SaveDataBuf As String
+        Dim ReadBuf, BufByte, ReadBuf3 As Byte()
         Dim j, MonthPoint1, TokenPoint3, TokenPoint4, reset_file_path_Start, len_readBuf As Integer
-        Dim Tdate01 As Date
-        Dim ReadSales, ReadSales1, ReadSaleOrder, ReadSaleTmp, ReadSaleTime As String
+        Dim ReadSales, ReadSales1, ReadSaleOrder As String
         Dim ReadSales2, ReadSales3, ReadSales4, ReadSales5, ReadSales6 As Double
         Dim reset_file_path_Size, Num6 As Integer
         Dim ReadSales7, ReadSales8, ReadSales9, ReadSales10, ReadSales11 As Double
-        Dim ThisMonthNo, ThisDayNo, ThisWeekNo As Short
+        Dim ThisMonthNo, ThisDayNo As Short
 
         ThisYear4 = Cyear Mod 4
         ThisYear100 = Cyear Mod 100
@@ -239,7 +233,7 @@ innter141:
             len_readBuf = 100000 - ReadBuf3.Length + 1
 
 vbot2:
-            Sr34.BaseStream.Seek(reset_file_path_Start, 0)
+            Sr34.BaseStream.Seek(reset_file_path_Start, System.IO.SeekOrigin.Begin)
             Sr34.BaseStream.Read(BufByte, 0, 100000)
             TokenPoint3 = 0
             j = 0
@@ -359,28 +353,28 @@ vbot5:
             MonthPoint = TokenPoint4
 
             ' Rounds to DDot2 places by formatting to text and converting back to Double.
-            ReadSales2 = FormatNumber(ReadSales2, DDot2, -1, -1, -1)
-            ReadSales3 = FormatNumber(ReadSales3, DDot2, -1, -1, -1)
-            ReadSales4 = FormatNumber(ReadSales4, DDot2, -1, -1, -1)
-            ReadSales5 = FormatNumber(ReadSales5, DDot2, -1, -1, -1)
-            ReadSales6 = FormatNumber(ReadSales6, DDot2, -1, -1, -1)
-            ReadSales7 = FormatNumber(ReadSales7, DDot2, -1, -1, -1)
-            ReadSales8 = FormatNumber(ReadSales8, DDot2, -1, -1, -1)
-            ReadSales11 = FormatNumber(ReadSales11, DDot2, -1, -1, -1)
+            ReadSales2 = FormatNumber(ReadSales2, DDot2, TriState.True, TriState.True, TriState.True)
+            ReadSales3 = FormatNumber(ReadSales3, DDot2, TriState.True, TriState.True, TriState.True)
+            ReadSales4 = FormatNumber(ReadSales4, DDot2, TriState.True, TriState.True, TriState.True)
+            ReadSales5 = FormatNumber(ReadSales5, DDot2, TriState.True, TriState.True, TriState.True)
+            ReadSales6 = FormatNumber(ReadSales6, DDot2, TriState.True, TriState.True, TriState.True)
+            ReadSales7 = FormatNumber(ReadSales7, DDot2, TriState.True, TriState.True, TriState.True)
+            ReadSales8 = FormatNumber(ReadSales8, DDot2, TriState.True, TriState.True, TriState.True)
+            ReadSales11 = FormatNumber(ReadSales11, DDot2, TriState.True, TriState.True, TriState.True)
 
             ' DisPlayNo(100) holds ten "~"-terminated fields. The first five are day totals: the
             ' amounts at 61, 73 and 85, then the count, then the amount at 97. The next five are
             ' the same for the month. The day part is rebuilt alone later.
-            ReadSaleOrder = FormatNumber(ReadSales2, 2, -1, -1, -1) & "~"
-            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales3, 2, -1, -1, -1) & "~"
-            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales4, 2, -1, -1, -1) & "~"
-            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales10, 0, -1, -1, -1) & "~"
-            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales11, 2, -1, -1, -1) & "~"
-            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales5, 2, -1, -1, -1) & "~"
-            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales7, 2, -1, -1, -1) & "~"
-            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales8, 2, -1, -1, -1) & "~"
-            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales9, 0, -1, -1, -1) & "~"
-            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales6, 2, -1, -1, -1) & "~"
+            ReadSaleOrder = FormatNumber(ReadSales2, 2, TriState.True, TriState.True, TriState.True) & "~"
+            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales3, 2, TriState.True, TriState.True, TriState.True) & "~"
+            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales4, 2, TriState.True, TriState.True, TriState.True) & "~"
+            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales10, 0, TriState.True, TriState.True, TriState.True) & "~"
+            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales11, 2, TriState.True, TriState.True, TriState.True) & "~"
+            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales5, 2, TriState.True, TriState.True, TriState.True) & "~"
+            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales7, 2, TriState.True, TriState.True, TriState.True) & "~"
+            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales8, 2, TriState.True, TriState.True, TriState.True) & "~"
+            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales9, 0, TriState.True, TriState.True, TriState.True) & "~"
+            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales6, 2, TriState.True, TriState.True, TriState.True) & "~"
             DisPlayNo(100) = ReadSaleOrder
             ' MonthDay still holds the last day's cell. Cells after it up to 55 get next-month
             ' days 1, 2, ... marked "!". A 31-day month starting Friday ends at cell 49, so cells
@@ -431,9 +425,7 @@ vbot5:
             ReadSales8 = 0
             ReadSales11 = 0
             ReadSales6 = 0
-            Dim datess As Date = DateAndTime.Now
 
-            ReadSaleTime = datess.Second
             MonthPoint1 = MonthPoint
             If MonthPoint1 >= 0 Then
                 ' reset_file_path_Start is a fresh local on this call and is still 0 here, so this
@@ -460,7 +452,6 @@ vbot5:
                 Sr34.Close()
             End If
 
-            ReadSaleTime = ReadSaleTime & "/" & DateAndTime.Now.Second.ToString()
             ' Five IndexOf calls find the 5th "~", which ends the day section. What follows is the
             ' month section built when this month was loaded, reused unchanged.
             MonthYear = DisPlayNo(100)
@@ -471,16 +462,16 @@ vbot5:
             TokenPoint4 = MonthYear.IndexOf("~", TokenPoint4 + 1)
             MonthYear = MonthYear.Substring(TokenPoint4 + 1)
 
-            ReadSales2 = FormatNumber(ReadSales2, DDot2, -1, -1, -1)
-            ReadSales3 = FormatNumber(ReadSales3, DDot2, -1, -1, -1)
-            ReadSales4 = FormatNumber(ReadSales4, DDot2, -1, -1, -1)
-            ReadSales11 = FormatNumber(ReadSales11, DDot2, -1, -1, -1)
+            ReadSales2 = FormatNumber(ReadSales2, DDot2, TriState.True, TriState.True, TriState.True)
+            ReadSales3 = FormatNumber(ReadSales3, DDot2, TriState.True, TriState.True, TriState.True)
+            ReadSales4 = FormatNumber(ReadSales4, DDot2, TriState.True, TriState.True, TriState.True)
+            ReadSales11 = FormatNumber(ReadSales11, DDot2, TriState.True, TriState.True, TriState.True)
 
-            ReadSaleOrder = FormatNumber(ReadSales2, 2, -1, -1, -1) & "~"
-            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales3, 2, -1, -1, -1) & "~"
-            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales4, 2, -1, -1, -1) & "~"
-            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales10, 0, -1, -1, -1) & "~"
-            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales11, 2, -1, -1, -1) & "~"
+            ReadSaleOrder = FormatNumber(ReadSales2, 2, TriState.True, TriState.True, TriState.True) & "~"
+            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales3, 2, TriState.True, TriState.True, TriState.True) & "~"
+            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales4, 2, TriState.True, TriState.True, TriState.True) & "~"
+            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales10, 0, TriState.True, TriState.True, TriState.True) & "~"
+            ReadSaleOrder = ReadSaleOrder & FormatNumber(ReadSales11, 2, TriState.True, TriState.True, TriState.True) & "~"
             ReadSaleOrder = ReadSaleOrder & MonthYear
 
             DisPlayNo(100) = ReadSaleOrder
@@ -491,8 +482,8 @@ vbot5:
     End Sub
     Private Sub picturebox5_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox5.MouseUp
         Dim ColPoint, RowPoint As Integer
-        Dim ReadSales2, ReadSales3, ReadSales4, ReadSales5, ReadSales6 As Integer
-        Dim ReadSales7, ReadSales8, ReadSales9 As String
+        Dim ReadSales2, ReadSales3, ReadSales4 As Integer
+        Dim ReadSales7 As String
 
         ColPoint = Int(e.X * 1.06 / (WideNO + 1))
         RowPoint = Int(e.Y * 1.06 / (SubWideNO + 1))

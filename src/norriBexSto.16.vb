@@ -20,10 +20,6 @@ Partial Public Class norriBexSto
     Private Sub InitDraw()
         Dim GraphicsNow, GraphicsB As Graphics
         Dim I As Integer
-        Dim AssiN() As Boolean
-        Dim Ramdom1 As Random
-        ReDim AssiN(OverSeqGameNo)
-        Ramdom1 = New Random()
 
         Bmp3 = New Bitmap(240, 74)
         WideNO = 240
@@ -107,26 +103,20 @@ Partial Public Class norriBexSto
     Function ReadPrice()
         Dim FillerSW1 As System.IO.StreamWriter
         Dim CurrentLen As Integer
-        Dim FirstSeqA, ProductNoLen, FileLength, SeqNo, SeqNo2, flagNo1, I As Integer
+        Dim ProductNoLen, FileLength, SeqNo2, flagNo1, I As Integer
         Dim Locationa As System.Drawing.Point
         ' These offsets are Short, so a record line longer than 32767 characters overflows when an
         ' IndexOf result is stored in them.
         Dim CurrentPos2, CurrentPos As Short
         Dim ContinueEnd, PoN, rr As Integer
-        Dim DataOne() As String
-        Dim Dstrcommand3 As String = "                          "
         Dim PosionNo As Integer
         Dim ProductNo1(), ProductNo2() As Byte
         Dim ProductNoA, ProductNodir, ProductNoC, ProductNoB As String
-        Dim CurrentPosA, CurrentPosb, SeqC As Integer
+        Dim CurrentPosb, SeqC As Integer
         Dim OneByte() As Byte
 
         Dim OpenNo() As Byte = New Byte(1) {}
-        ReDim DataOne(1024)
         OpenNo = System.Text.Encoding.UTF8.GetBytes("^")
-        Dim OpenNo7() As Byte = New Byte(1) {}
-        OpenNo7 = System.Text.Encoding.UTF8.GetBytes("|")
-        Dim OpenNo8() As Byte = New Byte(1) {}
         flagNo1 = 0
 
         If System.IO.File.Exists(OpenTextDir1) = False Then
@@ -167,7 +157,6 @@ Partial Public Class norriBexSto
         ProductNo1 = System.Text.Encoding.UTF8.GetBytes(DirS0)
         ReDim OneByte(0 To 100000 + 1)
 
-        CurrentPosA = 0
         FileLength = 0
         Sr34 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
         FileLength = Sr34.BaseStream.Length
@@ -194,7 +183,6 @@ Partial Public Class norriBexSto
             End If
         Next
 
-        SeqNo = 0
         CurrentLen = 0
         ' The temp file is overwritten on every search. StreamWriter with UTF8 writes a 3-byte
         ' preamble first, which is why reading it back starts at position 3.
@@ -209,7 +197,6 @@ Partial Public Class norriBexSto
             ProductNoA = DirS0.ToUpper
             ProductNo2 = System.Text.Encoding.UTF8.GetBytes(ProductNoA)
             PosionNo = 3
-            FirstSeqA = 0
             ' Each pass reads 100000 bytes but advances only 99975, so neighbouring windows
             ' overlap by 25 bytes. That is the 15-byte gap after '^' plus the 10-byte customer
             ' key, so a key cut at a window edge is seen whole in the next window. A '^' is looked
@@ -307,7 +294,6 @@ Partial Public Class norriBexSto
             Loop Until PosionNo >= FileLength
         Else
             PosionNo = 3
-            FirstSeqA = 0
             ProductNoLen = 99975
             SeqNo2 = 0
             Do
@@ -376,7 +362,6 @@ Partial Public Class norriBexSto
         End If
 
         FillerSW1.Close()
-        DataOne = Nothing
         OneByte = Nothing
         ShowWaitCursor1()
 
@@ -448,24 +433,20 @@ Partial Public Class norriBexSto
     Function ReadPrice1()
         Dim FillerSW1 As System.IO.StreamWriter
         Dim CurrentLen As Integer
-        Dim FirstSeqA, ProductNoLen, FileLength, SeqNo, SeqNo2, flagNo1, I As Integer
+        Dim ProductNoLen, FileLength, SeqNo2, flagNo1, I As Integer
         Dim Locationa As System.Drawing.Point
         Dim CurrentPos2, CurrentPos As Short
         Dim ContinueEnd, PoN, rr As Integer
-        Dim DataOne() As String
-        Dim Dstrcommand3 As String = "                          "
         Dim PosionNo As Integer
         Dim ProductNo1(), ProductNo2() As Byte
         Dim ProductNoA, ProductNodir, ProductNoC, ProductNoB As String
-        Dim CurrentPosA, CurrentPosb, SeqC As Integer
+        Dim CurrentPosb, SeqC As Integer
         Dim OneByte() As Byte
 
         Dim OpenNo() As Byte = New Byte(1) {}
-        ReDim DataOne(1024)
         OpenNo = System.Text.Encoding.UTF8.GetBytes("^")
         Dim OpenNo7() As Byte = New Byte(1) {}
         OpenNo7 = System.Text.Encoding.UTF8.GetBytes("|")
-        Dim OpenNo8() As Byte = New Byte(1) {}
         flagNo1 = 0
 
         If System.IO.File.Exists(OpenTextDir1) = False Then
@@ -494,7 +475,6 @@ Partial Public Class norriBexSto
         ProductNo1 = System.Text.Encoding.UTF8.GetBytes(DirS0)
         ReDim OneByte(0 To 100000 + 1)
 
-        CurrentPosA = 0
         FileLength = 0
         Sr34 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
         FileLength = Sr34.BaseStream.Length
@@ -520,7 +500,6 @@ Partial Public Class norriBexSto
             End If
         Next
 
-        SeqNo = 0
         CurrentLen = 0
         FillerSW1 = New StreamWriter(OpenDataDirData & "\DalderixProductDataTemp.txt", False, System.Text.Encoding.UTF8)
         FillerSW1.NewLine = vbCrLf
@@ -529,7 +508,6 @@ Partial Public Class norriBexSto
             ProductNoA = DirS0.ToUpper
             ProductNo2 = System.Text.Encoding.UTF8.GetBytes(ProductNoA)
             PosionNo = 3
-            FirstSeqA = 0
             ' Windows of 100000 bytes advance by 99983 and overlap by 17 bytes. That is the length
             ' of the '|' plus the 16-character product key, so a key cut at a window edge appears
             ' whole in the next window.
@@ -612,7 +590,6 @@ Partial Public Class norriBexSto
             Loop Until PosionNo >= FileLength
         Else
             PosionNo = 3
-            FirstSeqA = 0
             ProductNoLen = 99983
             SeqNo2 = 0
             Do
@@ -684,7 +661,6 @@ Partial Public Class norriBexSto
         End If
 
         FillerSW1.Close()
-        DataOne = Nothing
         OneByte = Nothing
         ShowWaitCursor1()
 

@@ -118,7 +118,7 @@ Partial Public Class norriBexSto
 
 End Class
 Public Class DailyList
-    Dim image As System.Drawing.Bitmap = New Bitmap(CInt(WideNO), CInt(SubWideNO))  '準長方形
+    Dim image As System.Drawing.Bitmap = New Bitmap(WideNO, SubWideNO)  '準長方形
     Dim f As Font = New Font("Impact", 14, FontStyle.Regular)
     Dim chords As Point = New System.Drawing.Point()
     '========================================================================================================================================
