@@ -11,27 +11,15 @@ Partial Public Class dalderixCustomerData
     ''' passed FSno, and puts EditFillerText into DirS0 as the pending record.
     ''' </summary>
     Public Function FillerWriteFile21(ByVal FSno As String) As Integer 'Update data
-        Dim subtxt As Byte() = New Byte(1) {}
-        subtxt = System.Text.Encoding.UTF8.GetBytes(vbCr)
-        Dim submax As Byte() = New Byte(1) {}
-        submax = System.Text.Encoding.UTF8.GetBytes(vbLf)
-        Dim FSeq As Byte() = New Byte(1) {}
-        Dim FillerDir1a As String
         FSno = FillerSeqNotext
-        FillerDir1a = EditFillerText
-        DirS0 = FillerDir1a
-        Dim iFillerSeq1 As Object
-        iFillerSeq1 = System.Text.Encoding.UTF8.GetBytes(FSno).Length
+        DirS0 = EditFillerText
         Dim fillerSeq1 As Byte()
-        fillerSeq1 = New Byte(iFillerSeq1) {}
         fillerSeq1 = System.Text.Encoding.UTF8.GetBytes(FSno)
         Dim Data2 As Byte()
-        Dim DataEndPos As Integer 'End-data postion
         Dim Result As Integer
         Data2 = New Byte(100000) {}
         Dim FileLength As Integer
         Dim jitabmin As Object
-        DataEndPos = 0
         FileLength = 0
         Result = -1
         ShowWaitCursor()
@@ -87,10 +75,6 @@ Partial Public Class dalderixCustomerData
     ''' FindSequence1 offset or -1.
     ''' </summary>
     Public Function FillerWriteFile2(ByVal FSno As String) As Integer 'Update data
-        Dim subtxt As Byte() = New Byte(1) {}
-        subtxt = System.Text.Encoding.UTF8.GetBytes(vbCr)
-        Dim submax As Byte() = New Byte(1) {}
-        submax = System.Text.Encoding.UTF8.GetBytes(vbLf)
         Dim CalculatorStr As Double
         Dim YMDData As String
         Try
@@ -117,9 +101,7 @@ Partial Public Class dalderixCustomerData
         ' Each record is one line, so line breaks in the note fields become "!!".
         MenoData = TextBox7.Text.Replace(vbCrLf, "!!").Replace(vbLf, "!!")
         MenoData2 = TextBox15.Text.Replace(vbCrLf, "!!").Replace(vbLf, "!!")
-        Dim FSeq As Byte() = New Byte(1) {}
         Dim writeData As String
-        Dim FillerDir1a As String
         Dim s1 As String
         writeData = ""
         ' Fields are joined with "~", which is why MenuItem68_Click rejects "~" in the fields it
@@ -158,20 +140,14 @@ Partial Public Class dalderixCustomerData
         ' the record of "123", whose key is "^123 ~".
         FSno = "^" & TextBox1.Text & " ~" 'Sequence set
         FillerSeqNotext = FSno
-        FillerDir1a = FSno + writeData ' Data set
-        DirS0 = FillerDir1a
-        Dim iFillerSeq1 As Object
-        iFillerSeq1 = System.Text.Encoding.UTF8.GetBytes(FSno).Length
+        DirS0 = FSno + writeData ' Data set
         Dim fillerSeq1 As Byte()
-        fillerSeq1 = New Byte(iFillerSeq1) {}
         fillerSeq1 = System.Text.Encoding.UTF8.GetBytes(FSno)
         Dim Data2 As Byte()
-        Dim DataEndPos As Integer 'End-data postion
         Dim Result As Integer
         Data2 = New Byte(100000) {}
         Dim FileLength As Integer
         Dim jitabmin As Object
-        DataEndPos = 0
         FileLength = 0
         Result = -1
         ShowWaitCursor()
@@ -280,7 +256,6 @@ Partial Public Class dalderixCustomerData
         Dim Data3 As Integer
         Dim Data4 As Integer
         Dim Data5 As Integer
-        Dim Data6 As Integer
         Dim Data7 As Integer
         Dim setw1 As System.IO.FileStream
         dirstr = DirS0
@@ -360,7 +335,6 @@ Partial Public Class dalderixCustomerData
             ' The tail from LView4 to the file length is copied in the same blocks. A zero or
             ' negative remainder copies nothing.
             If Data5 > 100000 Then
-                Data6 = 0
                 Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
                 Sr23.BaseStream.Seek(pg3, SeekOrigin.Begin)
                 Data1 = New Byte(100000) {}
@@ -458,9 +432,8 @@ Partial Public Class dalderixCustomerData
         ShowWaitCursor1()
         Filler = FillerSeqNoAdd("Do you want to save?", ThisYear)
         F3 = MsgBox(Filler, MsgBoxStyle.YesNo, Smes1)
-        ' 7 is the MsgBox result for No. In that case the rewritten copy stays in OpenTextDir1b
-        ' unused.
-        If F3 = 7 Then
+        ' On No the rewritten copy stays in OpenTextDir1b unused.
+        If F3 = MsgBoxResult.No Then
             Exit Sub
         End If
         ShowWaitCursor()
@@ -476,10 +449,7 @@ Partial Public Class dalderixCustomerData
         Panelp2.Visible = True
         UpButtom = 0
         DirS0 = FillerSeqNotext
-        Dim iFillerSeq1 As Object
-        iFillerSeq1 = System.Text.Encoding.UTF8.GetBytes(FillerSeqNotext).Length
         Dim fillerSeq1 As Byte()
-        fillerSeq1 = New Byte(iFillerSeq1) {}
         fillerSeq1 = System.Text.Encoding.UTF8.GetBytes(FillerSeqNotext)
         Dim Data2 As Byte()
         Dim DataEndPos As Integer

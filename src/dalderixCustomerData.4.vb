@@ -25,7 +25,7 @@ Partial Public Class dalderixCustomerData
         Dim Dte1 As DateTime
         Dim SrTemp As System.IO.StreamReader
         Dim RetV, StartPos, StartPos1, Answer As Integer
-        Dim StartVal, MyByteLen1 As Object
+        Dim StartVal As Object
         Dim MakeData1 As Double
         CountData = 0
         ' When NoReg is 1, no save is allowed once DataLong reaches 30.
@@ -240,8 +240,6 @@ Partial Public Class dalderixCustomerData
 
         UpButtom = 0
         DirS0 = KeyText
-        MyByteLen1 = System.Text.Encoding.UTF8.GetBytes(KeyText).Length
-        ReDim SearchByte(CInt(MyByteLen1))
         SearchByte = System.Text.Encoding.UTF8.GetBytes(KeyText)
 
         ReDim MyByte(100000)
@@ -328,8 +326,6 @@ L0:
     Function ComputeLength1a(ByVal Pg1 As Integer) As Object
         Dim SeekPos, ReadLen, Length0 As Integer
         Dim MyByte() As Byte
-        Dim CountData As Integer
-        CountData = 0
         ReDim MyByte(100000)
         Length0 = 0
         SeekPos = 3

@@ -97,7 +97,7 @@ NotDoRead34:
 
     End Function
     Private Sub TreeView1_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView1.AfterSelect
-        FullDir = e.Node.FullPath.ToString
+        FullDir = e.Node.FullPath
         ' A path containing "My Documents" anywhere is the documents folder FillerDir2 and what
         ' follows that node, and every other path is rooted under FillerDir0.
         If FullDir.IndexOf("My Documents") >= 0 Then
@@ -139,10 +139,9 @@ NotDoRead34:
         Filler = Filler & "(" & FillerSeqNoAdd("Folder", ThisYear)
         Filler = Filler & ":" & FillerDir & ")"
 
-        ' 4 is vbYesNo and 7 is vbNo.
-        result = MsgBox(Filler, 4, Smes1)
-        Dim DataStart1, DataStart2 As Integer
-        If result = 7 Then Exit Sub
+        result = MsgBox(Filler, MsgBoxStyle.YesNo, Smes1)
+        Dim DataStart1 As Integer
+        If result = MsgBoxResult.No Then Exit Sub
         Try
             ' This local Filler shadows the field, so messages inside the Try block leave the
             ' form's Filler unchanged.
@@ -185,8 +184,8 @@ NotDoRead34:
                     Fds55 = FillerDir & "\" & TextBox18.Text & ".txt"
                     If IO.File.Exists(Fds55) Then
                         Filler = FillerSeqNoAdd("Do you want to overwrite existing file?", ThisYear)
-                        result = MsgBox(Filler, 4, Smes1)
-                        If result = 7 Then Exit Sub
+                        result = MsgBox(Filler, MsgBoxStyle.YesNo, Smes1)
+                        If result = MsgBoxResult.No Then Exit Sub
                         IO.File.Delete(Fds55)
                     End If
 
@@ -209,7 +208,7 @@ NotDoRead34:
                             For Y1 = 0 To DataLong - 1
                                 Fds2 = Trim((SR2.ReadLine().ToString))
                                 Fds3 = Fds2
-                                DataStart1 = 0 : DataStart2 = 0
+                                DataStart1 = 0
                                 Dim Icount2 As Integer = 1
                                 Do
                                     Fnd1 = Fds3.IndexOf("~", DataStart1)
@@ -251,15 +250,15 @@ NotDoRead34:
                     SW12.Close()
                     ShowWaitCursor1()
                     Filler = FillerSeqNoAdd("Save successful", ThisYear)
-                    MsgBox(Filler, 0, Smes1)
+                    MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
 
                 Case 1
 
                     Fds55 = FillerDir & "\" & TextBox18.Text & ".csv"
                     If IO.File.Exists(Fds55) Then
                         Filler = FillerSeqNoAdd("Do you want to overwrite existing file?", ThisYear)
-                        result = MsgBox(Filler, 4, Smes1)
-                        If result = 7 Then Exit Sub
+                        result = MsgBox(Filler, MsgBoxStyle.YesNo, Smes1)
+                        If result = MsgBoxResult.No Then Exit Sub
                         IO.File.Delete(Fds55)
                     End If
 
@@ -276,7 +275,7 @@ NotDoRead34:
                             For Y1 = 0 To DataLong - 1
                                 Fds2 = Trim((SR2.ReadLine().ToString))
                                 Fds3 = Fds2
-                                DataStart1 = 0 : DataStart2 = 0
+                                DataStart1 = 0
                                 Dim Icount2 As Integer = 1
                                 Do
                                     Fnd1 = Fds3.IndexOf("~", DataStart1)
@@ -319,7 +318,7 @@ NotDoRead34:
                     SW13.Close()
                     ShowWaitCursor1()
                     Filler = FillerSeqNoAdd("Save successful", ThisYear)
-                    MsgBox(Filler, 0, Smes1)
+                    MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
                 Case 2
                     Dim XmlDoc As Xml.XmlDocument = New Xml.XmlDocument
                     Dim DumNode As Xml.XmlDeclaration = XmlDoc.CreateXmlDeclaration("1.0", Nothing, Nothing)
@@ -331,8 +330,8 @@ NotDoRead34:
                     Fds55 = FillerDir & "\" & TextBox18.Text & ".xml"
                     If IO.File.Exists(Fds55) Then
                         Filler = FillerSeqNoAdd("Do you want to overwrite existing file?", ThisYear)
-                        result = MsgBox(Filler, 4, Smes1)
-                        If result = 7 Then Exit Sub
+                        result = MsgBox(Filler, MsgBoxStyle.YesNo, Smes1)
+                        If result = MsgBoxResult.No Then Exit Sub
                         IO.File.Delete(Fds55)
                     End If
 
@@ -346,7 +345,7 @@ NotDoRead34:
                             For Y1 = 0 To DataLong - 1
                                 Fds2 = Trim((SR2.ReadLine().ToString))
                                 Fds3 = Fds2
-                                DataStart1 = 0 : DataStart2 = 0
+                                DataStart1 = 0
                                 Dim Icount2 As Integer = 1
                                 Do
                                     Fnd1 = Fds3.IndexOf("~", DataStart1)
@@ -394,7 +393,7 @@ NotDoRead34:
                     XmlDoc.Save(Fds55)
                     ShowWaitCursor1()
                     Filler = FillerSeqNoAdd("Save successful", ThisYear)
-                    MsgBox(Filler, 0, Smes1)
+                    MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
             End Select
 
 
@@ -404,7 +403,7 @@ NotDoRead34:
         Catch Ex As Exception
             ShowWaitCursor1()
             Filler = FillerSeqNoAdd("Save Error", ThisYear)
-            MsgBox(Filler, 0, Smes1)
+            MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
         End Try
 
     End Sub
@@ -415,7 +414,7 @@ NotDoRead34:
     Function MailOutfile(ByVal Os1 As String, ByVal Os2 As String)
         If IO.File.Exists(Os1) = False Then
             Filler = FillerSeqNoAdd("File not found.", ThisYear)
-            MsgBox(Filler, 0, Smes1)
+            MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
             Exit Function
         End If
         Dim SR3 As IO.StreamReader, SW3 As IO.StreamWriter
@@ -453,10 +452,8 @@ NotDoRead34:
     End Function
 
     Private Sub MenuItem53_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem53.Click
-        Dim Fds53 As String
         If TimeOutFile = "" Then Exit Sub
-        Fds53 = OpenDataDirData & "\" & "MailAddressCust.txt"
-        MailOutfile(TimeOutFile, Fds53)
+        MailOutfile(TimeOutFile, OpenDataDirData & "\" & "MailAddressCust.txt")
     End Sub
 
     ''' <summary>
