@@ -10,7 +10,7 @@ Public Class DataDraw
    Public Position As Integer = 0
    Public number As Integer
    Dim f As Font = New Font("Arial", 14, FontStyle.Regular)
-   Dim chords As Point = New Point()
+   Dim origin As Point = New Point()
    ''' <summary>
    ''' Dividing by one leaves Y equal to loc and X always 0, so loc 3 places the block at (0, 3 *
    ''' SubWideNO).
@@ -20,7 +20,7 @@ Public Class DataDraw
       Dim X As Object = loc - (Y * 1)
       Y = Y * SubWideNO
       X = X * WideNO
-      chords = New Point(X, Y)
+      origin = New Point(X, Y)
       Position = loc
    End Sub
    ''' <summary>
@@ -329,7 +329,7 @@ Public Class DataDraw
 
                If Da(3) = "1" Then
                   blueBrush = New SolidBrush(Drawing.Color.DarkBlue)
-                  LineW = FillerSeqNoAdd("Received Up", ThisYear)
+                  LineW = Translate("Received Up", Language)
                   g.DrawString(LineW, f, blueBrush, 234, Y * I + 33)
                End If
 
@@ -503,7 +503,7 @@ Public Class DataDraw
       End If
 
       number = thisnumber
-      ' draw uses only Bmp2 and chords, so neither the font nor the graphics object is needed
+      ' draw uses only Bmp2 and origin, so neither the font nor the graphics object is needed
       ' after this.
       f.Dispose()
       Htitle.Dispose()
@@ -519,7 +519,7 @@ Public Class DataDraw
    ''' </summary>
    Public Sub draw(ByVal g As System.Drawing.Graphics)
 
-      g.DrawImage(Bmp2, chords.X, chords.Y)
+      g.DrawImage(Bmp2, origin.X, origin.Y)
 
    End Sub
 

@@ -9,7 +9,7 @@ Public Class DataDraw1
 
     Dim f As Font = New Font("Impact", 14, FontStyle.Regular)
 
-    Private chords As Point = New Point
+    Private origin As Point = New Point
     Public Position As Integer = 0
     ''' <summary>
     ''' thisnumber is the DisPlayNo index of the first record on the page. Table modes read ten
@@ -764,7 +764,7 @@ Public Class DataDraw1
         Dim col As Object = loc - row * 1
         row = row * SubWideNO
         col = col * WideNO
-        chords = New Point(col, row)
+        origin = New Point(col, row)
         Position = loc
     End Sub
 
@@ -774,7 +774,7 @@ Public Class DataDraw1
     ''' Bmp1 is drawn at the position from setLocation, which is (0, 0) until setLocation is called.
     ''' </summary>
     Public Sub draw(ByVal g As Graphics)
-        g.DrawImage(Bmp1, chords.X, chords.Y)
+        g.DrawImage(Bmp1, origin.X, origin.Y)
     End Sub
 
 End Class

@@ -4,7 +4,7 @@ Public Class DataDraw2
     Public Position As Integer = 0
     Public number As Integer
     Private f As New Font("Impact", 14, FontStyle.Regular)
-    Private chords As New Point
+    Private origin As New Point
     ''' <summary>
     ''' Sets where draw paints this page and stores loc in Position.
     ''' </summary>
@@ -12,12 +12,12 @@ Public Class DataDraw2
         Dim Cntr, x, y As Integer
         Dim line As Integer
         ' The divisor is 1, so Cntr always equals loc and line is always 0. Pages stack in one
-        ' column: loc 3 gives chords (0, 3 * SubWideNO).
+        ' column: loc 3 gives origin (0, 3 * SubWideNO).
         Cntr = Int(loc / 1)
         line = loc - (Cntr * 1)
         y = Cntr * SubWideNO
         x = line * WideNO
-        chords = New Point(x, y)
+        origin = New Point(x, y)
 
         Position = loc
     End Sub
@@ -61,7 +61,7 @@ Public Class DataDraw2
 		' The whole page is cleared first, because Bmp3 still holds the previously drawn page.
 		g.FillRectangle(aLBSIZE, 0, 0, WideNO, SubWideNO)
 		' to get the longest text[Product No]
-		TotalAmountStr = FillerSeqNoAdd("ProductNo", ThisYear)
+		TotalAmountStr = Translate("ProductNo", Language)
 		p5 = g.MeasureString(TotalAmountStr, f)
 		MaxWidth = CInt(p5.Width + 4)
 		' MaxWidth becomes the widest of the caption and these rows' product numbers, plus 4 px.
@@ -266,45 +266,45 @@ Public Class DataDraw2
         ' this is for header display
         a = New SolidBrush(Color.Red)
 
-		TotalAmountStr = FillerSeqNoAdd("ProductNo", ThisYear)
+		TotalAmountStr = Translate("ProductNo", Language)
 		p5 = g.MeasureString(TotalAmountStr, f)
 		ihh = CInt((MaxWidth - p5.Width) / 2)
 		g.DrawString(TotalAmountStr, f, a, 30 + ihh, (0 * CurrentRow) + 1)
 
-		TotalAmountStr = FillerSeqNoAdd("ProductName", ThisYear)
+		TotalAmountStr = Translate("ProductName", Language)
 		g.DrawString(TotalAmountStr, f, a, (MaxWidth + 35), (0 * CurrentRow) + 1)
 
-		TotalAmountStr = FillerSeqNoAdd("Unit", ThisYear)
+		TotalAmountStr = Translate("Unit", Language)
 		p5 = g.MeasureString(TotalAmountStr, f)
 		ihh = CInt((40 - p5.Width) / 2)
 		g.DrawString(TotalAmountStr, f, a, 310 + ihh, (0 * CurrentRow) + 1)
 
-		TotalAmountStr = FillerSeqNoAdd("Quantity", ThisYear)
+		TotalAmountStr = Translate("Quantity", Language)
 		p5 = g.MeasureString(TotalAmountStr, f)
 		ihh = CInt((90 - p5.Width) / 2)
 		g.DrawString(TotalAmountStr, f, a, 350 + ihh, (0 * CurrentRow) + 1)
 
-		TotalAmountStr = FillerSeqNoAdd("SalePrice", ThisYear)
+		TotalAmountStr = Translate("SalePrice", Language)
 		p5 = g.MeasureString(TotalAmountStr, f)
 		ihh = CInt((110 - p5.Width) / 2)
 		g.DrawString(TotalAmountStr, f, a, 440 + ihh, (0 * CurrentRow) + 1)
 
-		TotalAmountStr = FillerSeqNoAdd("Amount", ThisYear)
+		TotalAmountStr = Translate("Amount", Language)
 		p5 = g.MeasureString(TotalAmountStr, f)
 		ihh = CInt((110 - p5.Width) / 2)
 		g.DrawString(TotalAmountStr, f, a, 550 + ihh, (0 * CurrentRow) + 1)
 
-		TotalAmountStr = FillerSeqNoAdd("CostPrice", ThisYear)
+		TotalAmountStr = Translate("CostPrice", Language)
 		p5 = g.MeasureString(TotalAmountStr, f)
 		ihh = CInt((110 - p5.Width) / 2)
 		g.DrawString(TotalAmountStr, f, a, 660 + ihh, (0 * CurrentRow) + 1)
 
-		TotalAmountStr = FillerSeqNoAdd("Profit", ThisYear)
+		TotalAmountStr = Translate("Profit", Language)
 		p5 = g.MeasureString(TotalAmountStr, f)
 		ihh = CInt((110 - p5.Width) / 2)
 		g.DrawString(TotalAmountStr, f, a, 770 + ihh, (0 * CurrentRow) + 1)
 
-		TotalAmountStr = FillerSeqNoAdd("Remark", ThisYear)
+		TotalAmountStr = Translate("Remark", Language)
 		p5 = g.MeasureString(TotalAmountStr, f)
 		ihh = CInt((220 - p5.Width) / 2)
 		g.DrawString(TotalAmountStr, f, a, 880 + ihh, (0 * CurrentRow) + 1)
@@ -348,7 +348,7 @@ Public Class DataDraw2
         g.DrawString(TotalAmountStr, f, a, CSng(ihh), (CurrentRow * CurrentLine) + 2)
 
         a = New SolidBrush(Color.Red)
-        TotalAmountStr = FillerSeqNoAdd("Total", ThisYear) + ": " + DisPlayNo(86)
+        TotalAmountStr = Translate("Total", Language) + ": " + DisPlayNo(86)
         g.DrawString(TotalAmountStr, f, a, CSng(0), (CurrentRow * CurrentLine) + 2)
 
 		'----------------------------
@@ -368,6 +368,6 @@ Public Class DataDraw2
 	Public Sub draw(ByVal g As Graphics)
 		' Paints Bmp3 as it is at call time, so the page from the most recent constructor shows,
 		' which may not be this instance's.
-		g.DrawImage(Bmp3, chords.X, chords.Y)
+		g.DrawImage(Bmp3, origin.X, origin.Y)
 	End Sub
 End Class

@@ -5,7 +5,7 @@
 ''' </summary>
 Public Class MTotDraw
     Dim image As System.Drawing.Bitmap = New Bitmap(WideNO, SubWideNO)
-    Dim chords As Point = New System.Drawing.Point()
+    Dim origin As Point = New System.Drawing.Point()
     Public position As Integer = 0
     Public number As Integer
 
@@ -18,11 +18,11 @@ Public Class MTotDraw
         Dim colWidth As Integer = WideNO \ 3
         g.FillRectangle(New SolidBrush(Color.AliceBlue), 0, 0, WideNO, SubWideNO)
         g.FillRectangle(New SolidBrush(Color.Blue), 0, 0, WideNO, rowHeight)
-        g.DrawString(FillerSeqNoAdd("Day", ThisYear), f, Brushes.White, colWidth + 2, 0)
-        g.DrawString(FillerSeqNoAdd("Month", ThisYear), f, Brushes.White, 2 * colWidth + 2, 0)
+        g.DrawString(Translate("Day", Language), f, Brushes.White, colWidth + 2, 0)
+        g.DrawString(Translate("Month", Language), f, Brushes.White, 2 * colWidth + 2, 0)
         For i As Integer = 0 To 4
             Dim y As Integer = (i + 1) * rowHeight
-            g.DrawString(FillerSeqNoAdd(captions(i), ThisYear), f, Brushes.Black, 2, y)
+            g.DrawString(Translate(captions(i), Language), f, Brushes.Black, 2, y)
             If fields.Length > i + 5 Then
                 DrawRight(g, fields(i), f, 2 * colWidth - 2, y)
                 DrawRight(g, fields(i + 5), f, WideNO - 2, y)
@@ -39,11 +39,11 @@ Public Class MTotDraw
     End Sub
 
     Public Sub draw(ByVal g As Graphics)
-        g.DrawImage(image, chords.X, chords.Y)
+        g.DrawImage(image, origin.X, origin.Y)
     End Sub
 
     Public Sub setLocation(ByVal loc As Integer)
-        Me.chords = New Point(0, loc * SubWideNO)
+        Me.origin = New Point(0, loc * SubWideNO)
         position = loc
     End Sub
 End Class

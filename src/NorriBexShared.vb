@@ -13,8 +13,8 @@ Public Module NorriBexShared
     ' 1 is the trial version; nothing registers the program.
     Public ReadOnly NoReg As Integer = 1
 
-    Public ThisYear As String = "English"
-    Public Smes1 As String = "NorriBex"
+    Public Language As String = "English"
+    Public MessageTitle As String = "NorriBex"
 
     Public Dot As Integer = 2
     Public DDot1 As Integer = 2
@@ -23,7 +23,7 @@ Public Module NorriBexShared
     Public DisPlayNo(100) As String
     Public Bmp1, Bmp2, Bmp3, Bmp4 As Bitmap
     Public WideNO, SubWideNO, LineNO, LineNOa1, LineNOB1, LineNOC1 As Integer
-    Public StartSeqNo, UpStartSeqNo, RowS1, ColS1, OverSeqGameNo, QuantityNO As Integer
+    Public StartSeqNo, UpStartSeqNo, CalendarRow, CalendarColumn, LastCellNo, QuantityNO As Integer
 
     ' CalRun names the field that waits for the calculator; CalNo is its result, 0 for none.
     Public CalRun As Integer
@@ -61,10 +61,10 @@ Public Module NorriBexShared
     End Function
 
     ''' <summary>
-    ''' The text to show for an English caption or message in the language ThisYear names. The
+    ''' The text to show for an English caption or message in the language that Language names. The
     ''' program has English texts only.
     ''' </summary>
-    Public Function FillerSeqNoAdd(ByVal text As String, ByVal language As String) As String
+    Public Function Translate(ByVal text As String, ByVal language As String) As String
         If text Is Nothing Then Return ""
         Return text
     End Function
@@ -73,7 +73,7 @@ Public Module NorriBexShared
         Cursor.Current = Cursors.WaitCursor
     End Sub
 
-    Public Sub ShowWaitCursor1()
+    Public Sub HideWaitCursor()
         Cursor.Current = Cursors.Default
     End Sub
 
@@ -91,7 +91,7 @@ Public Module NorriBexShared
     ''' Keeps a one-line, comma-delimited list of recent values, newest first, in the form
     ''' ",a,b,c,".
     ''' </summary>
-    Public Function WriteUnitData(ByVal Strt1 As String, ByVal Strt2 As String)
+    Public Function WriteHistory(ByVal Strt1 As String, ByVal Strt2 As String)
         Dim st2, Filler As String
         ' Wrapping the value in commas matches whole entries only, so "ab" is not found inside
         ' ",xab,".

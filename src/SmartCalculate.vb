@@ -12,7 +12,7 @@ Public Class SmartCalculate
 
     Public Sub New()
         MyBase.New()
-        Me.Text = FillerSeqNoAdd("Calculator", ThisYear)
+        Me.Text = Translate("Calculator", Language)
         Me.ClientSize = New Size(200, 230)
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
         TextBox1.ReadOnly = True

@@ -7,10 +7,10 @@ Partial Public Class dalderixCustomerData
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Repeats the search of FillerWriteFile2 for the key already in FillerSeqNotext, ignoring the
+    ''' Repeats the search of BuildAndLocateRecord for the key already in FillerSeqNotext, ignoring the
     ''' passed FSno, and puts EditFillerText into DirS0 as the pending record.
     ''' </summary>
-    Public Function FillerWriteFile21(ByVal FSno As String) As Integer 'Update data
+    Public Function LocateSelectedRecord(ByVal FSno As String) As Integer 'Update data
         FSno = FillerSeqNotext
         DirS0 = EditFillerText
         Dim fillerSeq1 As Byte()
@@ -45,7 +45,7 @@ Partial Public Class dalderixCustomerData
                 ' Result counts from the start of the window, which began 99950 bytes before the
                 ' already-advanced jitabmin, so this gives the key's absolute byte offset. For
                 ' example, a hit at 120 in the second window gives 3 + 99950 + 120 = 100073.
-                LView3 = jitabmin - 99950 + Result
+                FoundRecordOffset = jitabmin - 99950 + Result
                 Return -2
             Else
                 Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
@@ -66,7 +66,7 @@ Partial Public Class dalderixCustomerData
                 End If
             End If
         End If
-        FillerWriteFile21 = Result
+        LocateSelectedRecord = Result
     End Function
 
     ''' <summary>
@@ -74,7 +74,7 @@ Partial Public Class dalderixCustomerData
     ''' overwriting the passed FSno. Returns -2 for a duplicate customer number, otherwise the
     ''' FindSequence1 offset or -1.
     ''' </summary>
-    Public Function FillerWriteFile2(ByVal FSno As String) As Integer 'Update data
+    Public Function BuildAndLocateRecord(ByVal FSno As String) As Integer 'Update data
         Dim CalculatorStr As Double
         Dim YMDData As String
         Try
@@ -167,9 +167,9 @@ Partial Public Class dalderixCustomerData
                 jitabmin += 99950
             Loop Until Result >= 0 Or jitabmin >= FileLength
             ' A FindSequence hit means the customer number already exists. Its offset goes to
-            ' LView3, and -2 is returned to signal the duplicate.
+            ' FoundRecordOffset, and -2 is returned to signal the duplicate.
             If Result >= 0 Then
-                LView3 = jitabmin - 99950 + Result
+                FoundRecordOffset = jitabmin - 99950 + Result
                 Return -2
             Else
                 ' Otherwise the same windows are scanned with FindSequence1. Its hit is returned
@@ -193,15 +193,15 @@ Partial Public Class dalderixCustomerData
                 End If
             End If
         End If
-        FillerWriteFile2 = Result
+        BuildAndLocateRecord = Result
     End Function
 
 
     ''' <summary>
-    ''' Sets LView4 to the byte offset of the next "^" after pg3, which is the start of the
+    ''' Sets NextRecordOffset to the byte offset of the next "^" after pg3, which is the start of the
     ''' following record. It looks at most 100000 bytes ahead.
     ''' </summary>
-    Public Function FillerWriteFile4(ByVal pg3 As Integer) As String
+    Public Function FindNextRecord(ByVal pg3 As Integer) As String
         Dim Data2 As Byte()
         Dim Data3 As Integer
         Dim Data4 As Integer
@@ -236,21 +236,21 @@ Partial Public Class dalderixCustomerData
                 Exit For
             End If
         Next
-        ' When no "^" is found, the loop leaves Data5 at Data1.Length, so LView4 lands past the
-        ' end of the window. If that is also past the file end, FillerWriteFile3 copies no tail.
+        ' When no "^" is found, the loop leaves Data5 at Data1.Length, so NextRecordOffset lands past the
+        ' end of the window. If that is also past the file end, WriteReplacingRecord copies no tail.
         If Data4 = 0 Then
             iPos2 += 1
             iPos2 += Data5
         End If
-        LView4 = iPos2
+        NextRecordOffset = iPos2
     End Function
 
     ''' <summary>
     ''' Writes OpenTextDir1b in three parts: bytes 0 to pg3 of OpenTextDir1, then the DirS0 record
-    ''' plus CRLF when LView2 is 1, then the bytes from LView4 to the end. Whatever lay between pg3
-    ''' and LView4 is left out. A negative pg3 writes nothing.
+    ''' plus CRLF when LView2 is 1, then the bytes from NextRecordOffset to the end. Whatever lay between pg3
+    ''' and NextRecordOffset is left out. A negative pg3 writes nothing.
     ''' </summary>
-    Public Function FillerWriteFile3(ByVal pg3 As Integer) As String
+    Public Function WriteReplacingRecord(ByVal pg3 As Integer) As String
         Dim dirstr As String
         Dim Data1 As Byte()
         Dim Data3 As Integer
@@ -330,9 +330,9 @@ Partial Public Class dalderixCustomerData
             Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
             Data4 = Sr23.BaseStream.Length
             Sr23.Close()
-            pg3 = LView4 ' Next-data position 
+            pg3 = NextRecordOffset ' Next-data position 
             Data5 = Data4 - pg3
-            ' The tail from LView4 to the file length is copied in the same blocks. A zero or
+            ' The tail from NextRecordOffset to the file length is copied in the same blocks. A zero or
             ' negative remainder copies nothing.
             If Data5 > 100000 Then
                 Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
@@ -383,8 +383,8 @@ Partial Public Class dalderixCustomerData
     Private Sub MenuItem68_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem68.Click, MenuItem16.Click
         ' While NoReg is 1, adding is refused once DataLong reaches 30.
         If NoReg = 1 And DataLong >= 30 Then
-            Filler = FillerSeqNoAdd("The trail version is limited to 30 records", ThisYear)
-            MsgBox(Filler, , Smes1)
+            Filler = Translate("The trail version is limited to 30 records", Language)
+            MsgBox(Filler, , MessageTitle)
             Exit Sub
         End If
         Dim F2 As Integer
@@ -394,44 +394,44 @@ Partial Public Class dalderixCustomerData
         F2 = Trim(TextBox1.Text).Length
         ' Length is counted after Trim, and more than 10 characters is refused.
         If F2 > 10 Then
-            Filler = FillerSeqNoAdd("CustomerNo", ThisYear)
-            Filler &= " " & FillerSeqNoAdd("Up to 10 characters", ThisYear)
-            MsgBox(Filler, , Smes1)
+            Filler = Translate("CustomerNo", Language)
+            Filler &= " " & Translate("Up to 10 characters", Language)
+            MsgBox(Filler, , MessageTitle)
             Exit Sub
         ElseIf Trim(TextBox1.Text).IndexOf(".") >= 0 Or Trim(TextBox1.Text).IndexOf("\") >= 0 Or Trim(TextBox1.Text).IndexOf("/") >= 0 Or Trim(TextBox1.Text).IndexOf("*") >= 0 Or Trim(TextBox1.Text).IndexOf("&") >= 0 Then
-            Filler = FillerSeqNoAdd("CustomerNo", ThisYear)
-            Filler &= " " & FillerSeqNoAdd("Don't including characters.", ThisYear)
-            MsgBox(Filler & "(. and \ and / and * and &)", , Smes1)
+            Filler = Translate("CustomerNo", Language)
+            Filler &= " " & Translate("Don't including characters.", Language)
+            MsgBox(Filler & "(. and \ and / and * and &)", , MessageTitle)
             Exit Sub
         End If
         CheckText = TextBox1.Text + TextBox2.Text + TextBox3.Text + TextBox4.Text
         CheckText = CheckText + TextBox7.Text + TextBox5.Text + TextBox6.Text + TextBox8.Text + TextBox9.Text + TextBox10.Text + TextBox11.Text + TextBox15.Text
         If CheckText.IndexOf(""""c) >= 0 Or CheckText.IndexOf("*"c) >= 0 Or CheckText.IndexOf("~"c) >= 0 Or CheckText.IndexOf("|"c) >= 0 Or CheckText.IndexOf("^"c) >= 0 Then
-            Filler = FillerSeqNoAdd("Don't including characters.", ThisYear)
-            MsgBox(Filler & "(" & """" & " and " & "*" & " and " & "|" & " and " & "~" & " and " & "^" & ")", , Smes1)
+            Filler = Translate("Don't including characters.", Language)
+            MsgBox(Filler & "(" & """" & " and " & "*" & " and " & "|" & " and " & "~" & " and " & "^" & ")", , MessageTitle)
             Exit Sub
         End If
         If (TextBox12.Text <> "" And Not IsNumeric(TextBox12.Text)) Or (TextBox13.Text <> "" And Not IsNumeric(TextBox13.Text)) Then
-            Filler = FillerSeqNoAdd("Only numeric character", ThisYear)
-            MsgBox(Filler, , Smes1)
+            Filler = Translate("Only numeric character", Language)
+            MsgBox(Filler, , MessageTitle)
             Exit Sub
         End If
         Dim SearchSeq As String
         SearchSeq = ""
-        ' The value passed here is unused, because FillerWriteFile2 builds the key from TextBox1
+        ' The value passed here is unused, because BuildAndLocateRecord builds the key from TextBox1
         ' itself.
-        F2 = FillerWriteFile2(SearchSeq)
+        F2 = BuildAndLocateRecord(SearchSeq)
         If F2 = -2 Then
-            ShowWaitCursor1()
-            Filler = FillerSeqNoAdd("Data repeat", ThisYear)
-            F3 = MsgBox(Filler, , Smes1)
+            HideWaitCursor()
+            Filler = Translate("Data repeat", Language)
+            F3 = MsgBox(Filler, , MessageTitle)
             Exit Sub
         End If
-        FillerWriteFile1(F2)
+        WriteInsertingRecord(F2)
 
-        ShowWaitCursor1()
-        Filler = FillerSeqNoAdd("Do you want to save?", ThisYear)
-        F3 = MsgBox(Filler, MsgBoxStyle.YesNo, Smes1)
+        HideWaitCursor()
+        Filler = Translate("Do you want to save?", Language)
+        F3 = MsgBox(Filler, MsgBoxStyle.YesNo, MessageTitle)
         ' On No the rewritten copy stays in OpenTextDir1b unused.
         If F3 = MsgBoxResult.No Then
             Exit Sub
@@ -508,28 +508,28 @@ Partial Public Class dalderixCustomerData
         End If
         ' Title, payment and term-day values are remembered only when they are non-empty.
         If Trim(TextBox4.Text) <> "" Then
-            WriteUnitData(OpenDataDirTemp & "\CustomertitleData.txt", Trim(TextBox4.Text))
+            WriteHistory(OpenDataDirTemp & "\CustomertitleData.txt", Trim(TextBox4.Text))
         End If
         If Trim(TextBox10.Text) <> "" Then
-            WriteUnitData(OpenDataDirTemp & "\CustomerpaymentData.txt", Trim(TextBox10.Text))
+            WriteHistory(OpenDataDirTemp & "\CustomerpaymentData.txt", Trim(TextBox10.Text))
         End If
         If Trim(TextBox11.Text) <> "" Then
-            WriteUnitData(OpenDataDirTemp & "\CustomertermdayData.txt", Trim(TextBox11.Text))
+            WriteHistory(OpenDataDirTemp & "\CustomertermdayData.txt", Trim(TextBox11.Text))
         End If
-        ' InitDraw3 runs only when EndPos did not.
+        ' DrawListPage runs only when EndPos did not.
         If F5 = 0 Then
             Upbot = 1
             EditFillerText = FillerSeqNotext
-            InitDraw3() ' draw page 3
+            DrawListPage() ' draw page 3
         End If
         Panel1.Visible = False
         Me.Menu = MainMenu1
         Label22.Focus()
         Tab21 = 0
         Try
-            ShowWaitCursor1()
+            HideWaitCursor()
         Catch myException As Exception
-            ShowWaitCursor1()
+            HideWaitCursor()
             MsgBox(myException.Message)
             Exit Sub
         End Try

@@ -30,8 +30,8 @@ Partial Public Class dalderixCustomerData
         CountData = 0
         ' When NoReg is 1, no save is allowed once DataLong reaches 30.
         If NoReg = 1 And DataLong >= 30 Then
-            Filler = FillerSeqNoAdd("The trail version is limited to 30 records", ThisYear)
-            MsgBox(Filler, , Smes1)
+            Filler = Translate("The trail version is limited to 30 records", Language)
+            MsgBox(Filler, , MessageTitle)
             Exit Sub
         End If
         ' Records are read back with ReadLine, so line breaks in these boxes would split the
@@ -42,16 +42,16 @@ Partial Public Class dalderixCustomerData
         ' The limit applies after trimming, and the trimmed value is written back before the key
         ' is built.
         If TextWord.Length > 10 Then
-            Filler = FillerSeqNoAdd("CustomerNo", ThisYear)
-            Filler = Filler & " " & FillerSeqNoAdd("Up to 10 characters", ThisYear)
-            MsgBox(Filler, , Smes1)
+            Filler = Translate("CustomerNo", Language)
+            Filler = Filler & " " & Translate("Up to 10 characters", Language)
+            MsgBox(Filler, , MessageTitle)
             Exit Sub
         End If
         ' The customer number also becomes the photo file name.
         If TextWord.IndexOf(".") >= 0 Or TextWord.IndexOf("\") >= 0 Or TextWord.IndexOf("/") >= 0 Or TextWord.IndexOf("*") >= 0 Or TextWord.IndexOf("&") >= 0 Then
-            Filler = FillerSeqNoAdd("CustomerNo", ThisYear)
-            Filler = Filler & " " & FillerSeqNoAdd("Don't including characters.", ThisYear)
-            MsgBox(Filler & "(. and \ and / and * and &)", , Smes1)
+            Filler = Translate("CustomerNo", Language)
+            Filler = Filler & " " & Translate("Don't including characters.", Language)
+            MsgBox(Filler & "(. and \ and / and * and &)", , MessageTitle)
             Exit Sub
         End If
 
@@ -60,13 +60,13 @@ Partial Public Class dalderixCustomerData
         ' "~" ends each stored field, so a typed "~" would shift every later field, and a typed "^"
         ' would count as a record start.
         If TextWord.IndexOf(ControlChars.Quote) >= 0 Or TextWord.IndexOf("*"c) >= 0 Or TextWord.IndexOf("~"c) >= 0 Or TextWord.IndexOf("|"c) >= 0 Or TextWord.IndexOf("^"c) >= 0 Then
-            Filler = FillerSeqNoAdd("Don't including characters.", ThisYear)
-            MsgBox(Filler & "(" & ControlChars.Quote & " and " & "*" & " and " & "|" & " and " & "~" & " and " & "^" & ")", , Smes1)
+            Filler = Translate("Don't including characters.", Language)
+            MsgBox(Filler & "(" & ControlChars.Quote & " and " & "*" & " and " & "|" & " and " & "~" & " and " & "^" & ")", , MessageTitle)
             Exit Sub
         End If
         If (TextBox12.Text <> "" And Not IsNumeric(TextBox12.Text)) Or (TextBox13.Text <> "" And Not IsNumeric(TextBox13.Text)) Then
-            Filler = FillerSeqNoAdd("Only numeric character", ThisYear)
-            MsgBox(Filler, , Smes1)
+            Filler = Translate("Only numeric character", Language)
+            MsgBox(Filler, , MessageTitle)
             Exit Sub
         End If
         ' The date is stored as yyyyMMdd with the month and day zero-padded, so month 3 and day 7
@@ -130,22 +130,22 @@ Partial Public Class dalderixCustomerData
         RecordText = KeyText & DataLine
         ShowWaitCursor()
         ' An unchanged number updates the record in place. Only a return of -2 from
-        ' FillerWriteFile2 lets the save go on, and any other value is reported as not found.
+        ' BuildAndLocateRecord lets the save go on, and any other value is reported as not found.
         If KeyText = FillerSeqNotext Then
             TextWord = ""
-            RetV = FillerWriteFile2(TextWord)
-            FillerWriteFile4(LView3)
+            RetV = BuildAndLocateRecord(TextWord)
+            FindNextRecord(FoundRecordOffset)
             LView2 = 1
             If RetV <> -2 Then
-                ShowWaitCursor1()
-                Filler = FillerSeqNoAdd("Data not found.", ThisYear)
-                MsgBox(Filler, , Smes1)
+                HideWaitCursor()
+                Filler = Translate("Data not found.", Language)
+                MsgBox(Filler, , MessageTitle)
                 GoTo L0
             End If
-            FillerWriteFile3(LView3)
-            ShowWaitCursor1()
-            Filler = FillerSeqNoAdd("Do you want to update?", ThisYear)
-            Answer = MsgBox(Filler, vbYesNo, Smes1)
+            WriteReplacingRecord(FoundRecordOffset)
+            HideWaitCursor()
+            Filler = Translate("Do you want to update?", Language)
+            Answer = MsgBox(Filler, vbYesNo, MessageTitle)
             If Answer = vbNo Then GoTo L0
         Else
             ' The old key is kept so the photo can be renamed once the update is confirmed, and
@@ -158,21 +158,21 @@ Partial Public Class dalderixCustomerData
             End If
             OpenTextDir1 = OpenDataDirData & "\DalderixCustomerData.txt"
             OpenTextDir1b = OpenDataDirData & "\TempCustomerData1.txt"
-            RetV = FillerWriteFile21(TextWord)
-            FillerWriteFile4(LView3)
+            RetV = LocateSelectedRecord(TextWord)
+            FindNextRecord(FoundRecordOffset)
             LView2 = 2
             If RetV <> -2 Then
                 ReadData(RecordText)
-                ShowWaitCursor1()
+                HideWaitCursor()
                 ' Every early exit sets OpenTextDir1 and OpenTextDir1b back to the main file and
                 ' TempCustomerData.txt, the pair that the final swap and the delete handler use.
                 OpenTextDir1 = OpenDataDirData & "\DalderixCustomerData.txt"
                 OpenTextDir1b = OpenDataDirData & "\TempCustomerData.txt"
-                Filler = FillerSeqNoAdd("Data not found.", ThisYear)
-                MsgBox(Filler, , Smes1)
+                Filler = Translate("Data not found.", Language)
+                MsgBox(Filler, , MessageTitle)
                 GoTo L0
             End If
-            FillerWriteFile3(LView3)
+            WriteReplacingRecord(FoundRecordOffset)
             SrTemp = New System.IO.StreamReader(OpenTextDir1b, System.Text.Encoding.UTF8)
             StartPos1 = SrTemp.BaseStream.Length
             SrTemp.Close()
@@ -186,20 +186,20 @@ Partial Public Class dalderixCustomerData
             OpenTextDir1 = OpenDataDirData & "\TempCustomerData1.txt"
             OpenTextDir1b = OpenDataDirData & "\TempCustomerData.txt"
             ReadData(RecordText)
-            RetV = FillerWriteFile2(TextWord)
+            RetV = BuildAndLocateRecord(TextWord)
             FillerSeqNotext = OldKey
             If RetV = -2 Then
-                ShowWaitCursor1()
+                HideWaitCursor()
                 OpenTextDir1 = OpenDataDirData & "\DalderixCustomerData.txt"
                 OpenTextDir1b = OpenDataDirData & "\TempCustomerData.txt"
-                Filler = FillerSeqNoAdd("Data repeat", ThisYear)
-                Answer = MsgBox(Filler, , Smes1)
+                Filler = Translate("Data repeat", Language)
+                Answer = MsgBox(Filler, , MessageTitle)
                 GoTo L0
             End If
-            FillerWriteFile1(RetV)
-            ShowWaitCursor1()
-            Filler = FillerSeqNoAdd("Do you want to update?", ThisYear)
-            Answer = MsgBox(Filler, vbYesNo, Smes1)
+            WriteInsertingRecord(RetV)
+            HideWaitCursor()
+            Filler = Translate("Do you want to update?", Language)
+            Answer = MsgBox(Filler, vbYesNo, MessageTitle)
             If Answer = vbNo Then
                 OpenTextDir1 = OpenDataDirData & "\DalderixCustomerData.txt"
                 OpenTextDir1b = OpenDataDirData & "\TempCustomerData.txt"
@@ -296,25 +296,25 @@ Partial Public Class dalderixCustomerData
             End If
         End If
         ' Only non-empty title, payment and term values are remembered.
-        If Trim(TextBox4.Text) <> "" Then WriteUnitData(OpenDataDirTemp & "\CustomertitleData.txt", Trim(TextBox4.Text))
-        If Trim(TextBox10.Text) <> "" Then WriteUnitData(OpenDataDirTemp & "\CustomerpaymentData.txt", Trim(TextBox10.Text))
-        If Trim(TextBox11.Text) <> "" Then WriteUnitData(OpenDataDirTemp & "\CustomertermdayData.txt", Trim(TextBox11.Text))
+        If Trim(TextBox4.Text) <> "" Then WriteHistory(OpenDataDirTemp & "\CustomertitleData.txt", Trim(TextBox4.Text))
+        If Trim(TextBox10.Text) <> "" Then WriteHistory(OpenDataDirTemp & "\CustomerpaymentData.txt", Trim(TextBox10.Text))
+        If Trim(TextBox11.Text) <> "" Then WriteHistory(OpenDataDirTemp & "\CustomertermdayData.txt", Trim(TextBox11.Text))
         ' CountData stays 0 unless EndPos ran, and in that case the record is drawn with
-        ' InitDraw3.
+        ' DrawListPage.
         If CountData = 0 Then
             Upbot = 1
             EditFillerText = KeyText
-            InitDraw3()
+            DrawListPage()
         End If
         Panel1.Visible = False
         Menu = MainMenu1
         Label22.Focus()
         Tab21 = 0
         Try
-            ShowWaitCursor1()
+            HideWaitCursor()
         Catch ex As Exception
-            ShowWaitCursor1()
-            MsgBox(ex.Message, , Smes1)
+            HideWaitCursor()
+            MsgBox(ex.Message, , MessageTitle)
         End Try
 L0:
     End Sub
@@ -364,32 +364,32 @@ L0:
         Dim RetV, SeekPos, FileLen, GetPos, GetLength2, ReturnFlag As Integer
         Dim MyByte() As Byte
         If ButtomRecord = 0 Then
-            Filler = FillerSeqNoAdd("Data not found.", ThisYear)
-            MsgBox(Filler, , Smes1)
+            Filler = Translate("Data not found.", Language)
+            MsgBox(Filler, , MessageTitle)
         Else
             If FillerSeqNotext = "" Then
-                Filler = FillerSeqNoAdd("Data not found.", ThisYear)
-                MsgBox(Filler, , Smes1)
+                Filler = Translate("Data not found.", Language)
+                MsgBox(Filler, , MessageTitle)
                 GoTo L0
             End If
             ShowWaitCursor()
             ReadData(EditFillerText)
-            RetV = FillerWriteFile2(FileDel)
-            FillerWriteFile4(LView3)
+            RetV = BuildAndLocateRecord(FileDel)
+            FindNextRecord(FoundRecordOffset)
             LView2 = 2
             If RetV <> -2 Then
-                ShowWaitCursor1()
-                Filler = FillerSeqNoAdd("Data not found.", ThisYear)
-                MsgBox(Filler, , Smes1)
+                HideWaitCursor()
+                Filler = Translate("Data not found.", Language)
+                MsgBox(Filler, , MessageTitle)
                 GoTo L0
             End If
-            FillerWriteFile3(LView3)
-            ShowWaitCursor1()
-            Filler = FillerSeqNoAdd("Do you want to delete?", ThisYear)
-            RetV = MsgBox(Filler, vbYesNo, Smes1)
+            WriteReplacingRecord(FoundRecordOffset)
+            HideWaitCursor()
+            Filler = Translate("Do you want to delete?", Language)
+            RetV = MsgBox(Filler, vbYesNo, MessageTitle)
             If RetV = vbNo Then GoTo L0
-            Filler = FillerSeqNoAdd("Do you want to delete again?", ThisYear)
-            RetV = MsgBox(Filler, vbYesNo, Smes1)
+            Filler = Translate("Do you want to delete again?", Language)
+            RetV = MsgBox(Filler, vbYesNo, MessageTitle)
             If RetV = vbNo Then GoTo L0
             ShowWaitCursor()
             FileDel = Me.FillerSeqNotext.Substring(1, FillerSeqNotext.Length - 3)
@@ -474,7 +474,7 @@ L0:
                     Countd1 = Countd1 - 1
                 End If
                 FillerSeq = Sr23.ReadLine.ToString
-                InitDraw3()
+                DrawListPage()
             Else
                 Bmp2 = Nothing
                 Bmp2 = New Bitmap(480, 276)
@@ -486,9 +486,9 @@ L0:
             Label22.Focus()
             Tab21 = 0
             Try
-                ShowWaitCursor1()
+                HideWaitCursor()
             Catch ex As Exception
-                ShowWaitCursor1()
+                HideWaitCursor()
                 MsgBox(ex.Message)
             End Try
         End If
@@ -505,12 +505,12 @@ L0:
         FileDel = FillerSeqNotext.Substring(1, FillerSeqNotext.Length - 3)
         FileDel = OpenDataDirCustPhoto & "\" & Trim(FileDel) & ".jpg"
         If System.IO.File.Exists(FileDel) = False Then
-            Filler = FillerSeqNoAdd("Image file not found.", ThisYear)
-            MsgBox(Filler, , Smes1)
+            Filler = Translate("Image file not found.", Language)
+            MsgBox(Filler, , MessageTitle)
             GoTo L0
         End If
-        Filler = FillerSeqNoAdd("Do you want to delete?", ThisYear)
-        RetV = MsgBox(Filler, vbYesNo, Smes1)
+        Filler = Translate("Do you want to delete?", Language)
+        RetV = MsgBox(Filler, vbYesNo, MessageTitle)
         If RetV = vbNo Then GoTo L0
         FileDel = FillerSeqNotext.Substring(1, FillerSeqNotext.Length - 3)
         FileDel = OpenDataDirCustPhoto & "\" & Trim(FileDel) & ".jpg"
@@ -521,13 +521,13 @@ L0:
             End Try
         End If
         Menu = MainMenu7
-        MenuItem77.Text = FillerSeqNoAdd("Cancel", ThisYear)
-        MenuItem12.Text = FillerSeqNoAdd("Menu", ThisYear)
-        MenuItem76.Text = FillerSeqNoAdd("Update", ThisYear)
-        MenuItem13.Text = FillerSeqNoAdd("Import photograph", ThisYear)
-        MenuItem14.Text = FillerSeqNoAdd("Import image file", ThisYear)
-        MenuItem22.Text = FillerSeqNoAdd("View image", ThisYear)
-        MenuItem23.Text = FillerSeqNoAdd("Delete image", ThisYear)
+        MenuItem77.Text = Translate("Cancel", Language)
+        MenuItem12.Text = Translate("Menu", Language)
+        MenuItem76.Text = Translate("Update", Language)
+        MenuItem13.Text = Translate("Import photograph", Language)
+        MenuItem14.Text = Translate("Import image file", Language)
+        MenuItem22.Text = Translate("View image", Language)
+        MenuItem23.Text = Translate("Delete image", Language)
         Filler = FillerSeqNotext.Substring(1, FillerSeqNotext.Length - 3)
         Filler = OpenDataDirCustPhoto & "\" & Trim(Filler) & ".jpg"
         If System.IO.File.Exists(Filler) = True Then

@@ -108,7 +108,7 @@ NotDoRead34:
     End Sub
 
     Private Sub MenuItem107_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem107.Click
-        ' Tab3 = 8 returns to MainMenu1. Any other value shows the export menu, and GotNo1 = 0
+        ' Tab3 = 8 returns to MainMenu1. Any other value shows the export menu, and SuppressScroll = 0
         ' lets the scroll bar load records again.
         If Tab3 = 8 Then
             Panel5.Visible = False
@@ -118,9 +118,9 @@ NotDoRead34:
         Else
             Panel5.Visible = False
             Panelp2.Visible = True
-            GotNo1 = 0
-            MenuItem316.Text = FillerSeqNoAdd("Done", ThisYear)
-            MenuItem326.Text = FillerSeqNoAdd("Export", ThisYear)
+            SuppressScroll = 0
+            MenuItem316.Text = Translate("Done", Language)
+            MenuItem326.Text = Translate("Export", Language)
             Menu = MainMenu314
             Label22.Focus()
         End If
@@ -135,11 +135,11 @@ NotDoRead34:
         Dim Fds5(30) As String
         Dim result As Integer
         Dim Icount3 As Integer
-        Filler = FillerSeqNoAdd("Do you want to save file?", ThisYear)
-        Filler = Filler & "(" & FillerSeqNoAdd("Folder", ThisYear)
+        Filler = Translate("Do you want to save file?", Language)
+        Filler = Filler & "(" & Translate("Folder", Language)
         Filler = Filler & ":" & FillerDir & ")"
 
-        result = MsgBox(Filler, MsgBoxStyle.YesNo, Smes1)
+        result = MsgBox(Filler, MsgBoxStyle.YesNo, MessageTitle)
         Dim DataStart1 As Integer
         If result = MsgBoxResult.No Then Exit Sub
         Try
@@ -183,8 +183,8 @@ NotDoRead34:
                 Case 0
                     Fds55 = FillerDir & "\" & TextBox18.Text & ".txt"
                     If IO.File.Exists(Fds55) Then
-                        Filler = FillerSeqNoAdd("Do you want to overwrite existing file?", ThisYear)
-                        result = MsgBox(Filler, MsgBoxStyle.YesNo, Smes1)
+                        Filler = Translate("Do you want to overwrite existing file?", Language)
+                        result = MsgBox(Filler, MsgBoxStyle.YesNo, MessageTitle)
                         If result = MsgBoxResult.No Then Exit Sub
                         IO.File.Delete(Fds55)
                     End If
@@ -248,16 +248,16 @@ NotDoRead34:
                         End If
                     End If
                     SW12.Close()
-                    ShowWaitCursor1()
-                    Filler = FillerSeqNoAdd("Save successful", ThisYear)
-                    MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+                    HideWaitCursor()
+                    Filler = Translate("Save successful", Language)
+                    MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
 
                 Case 1
 
                     Fds55 = FillerDir & "\" & TextBox18.Text & ".csv"
                     If IO.File.Exists(Fds55) Then
-                        Filler = FillerSeqNoAdd("Do you want to overwrite existing file?", ThisYear)
-                        result = MsgBox(Filler, MsgBoxStyle.YesNo, Smes1)
+                        Filler = Translate("Do you want to overwrite existing file?", Language)
+                        result = MsgBox(Filler, MsgBoxStyle.YesNo, MessageTitle)
                         If result = MsgBoxResult.No Then Exit Sub
                         IO.File.Delete(Fds55)
                     End If
@@ -316,9 +316,9 @@ NotDoRead34:
                         End If
                     End If
                     SW13.Close()
-                    ShowWaitCursor1()
-                    Filler = FillerSeqNoAdd("Save successful", ThisYear)
-                    MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+                    HideWaitCursor()
+                    Filler = Translate("Save successful", Language)
+                    MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
                 Case 2
                     Dim XmlDoc As Xml.XmlDocument = New Xml.XmlDocument
                     Dim DumNode As Xml.XmlDeclaration = XmlDoc.CreateXmlDeclaration("1.0", Nothing, Nothing)
@@ -329,8 +329,8 @@ NotDoRead34:
 
                     Fds55 = FillerDir & "\" & TextBox18.Text & ".xml"
                     If IO.File.Exists(Fds55) Then
-                        Filler = FillerSeqNoAdd("Do you want to overwrite existing file?", ThisYear)
-                        result = MsgBox(Filler, MsgBoxStyle.YesNo, Smes1)
+                        Filler = Translate("Do you want to overwrite existing file?", Language)
+                        result = MsgBox(Filler, MsgBoxStyle.YesNo, MessageTitle)
                         If result = MsgBoxResult.No Then Exit Sub
                         IO.File.Delete(Fds55)
                     End If
@@ -391,19 +391,19 @@ NotDoRead34:
                     ' The document is saved even when no records were read, leaving only the root
                     ' element.
                     XmlDoc.Save(Fds55)
-                    ShowWaitCursor1()
-                    Filler = FillerSeqNoAdd("Save successful", ThisYear)
-                    MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+                    HideWaitCursor()
+                    Filler = Translate("Save successful", Language)
+                    MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
             End Select
 
 
             ' Reached only after an export finishes without error. Declining a prompt or any
             ' failure leaves the previous path, which MenuItem53 uses for mailing.
-            TimeOutFile = Fds55
+            LastExportFile = Fds55
         Catch Ex As Exception
-            ShowWaitCursor1()
-            Filler = FillerSeqNoAdd("Save Error", ThisYear)
-            MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+            HideWaitCursor()
+            Filler = Translate("Save Error", Language)
+            MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
         End Try
 
     End Sub
@@ -413,8 +413,8 @@ NotDoRead34:
     ''' </summary>
     Function MailOutfile(ByVal Os1 As String, ByVal Os2 As String)
         If IO.File.Exists(Os1) = False Then
-            Filler = FillerSeqNoAdd("File not found.", ThisYear)
-            MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+            Filler = Translate("File not found.", Language)
+            MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
             Exit Function
         End If
         Dim SR3 As IO.StreamReader, SW3 As IO.StreamWriter
@@ -452,8 +452,8 @@ NotDoRead34:
     End Function
 
     Private Sub MenuItem53_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem53.Click
-        If TimeOutFile = "" Then Exit Sub
-        MailOutfile(TimeOutFile, OpenDataDirData & "\" & "MailAddressCust.txt")
+        If LastExportFile = "" Then Exit Sub
+        MailOutfile(LastExportFile, OpenDataDirData & "\" & "MailAddressCust.txt")
     End Sub
 
     ''' <summary>
@@ -487,7 +487,7 @@ NotDoRead34:
     Private Sub VScrollBar1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles VScrollBar1.ValueChanged
         Dim DD1, DD2, DD3, DD4, DD5 As Integer
         If DataLong <= 0 Then Exit Sub
-        If GotNo1 = 0 Then
+        If SuppressScroll = 0 Then
             ' With no FillerPos, every scroll scans the file from byte 3.
             If FillerPos = "" Then
                 Countd1 = VScrollBar1.Value
@@ -529,7 +529,7 @@ NotDoRead34:
             Sr23 = New IO.StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
             Sr23.BaseStream.Position = DgId1
             FillerSeq = Sr23.ReadLine().ToString
-            InitDraw3()
+            DrawListPage()
         End If
     End Sub
 

@@ -29,7 +29,7 @@ Partial Public Class dalderixCustomerData
         UpButtom = 0
         FillerSeqNotext = ""
         EditFillerText = ""
-        TimeOutFile = ""
+        LastExportFile = ""
         DataSeqNo = 0
         OpenTextDir1 = OpenDataDirData & "\DalderixCustomerData.txt"
         OpenTextDir1b = OpenDataDirData & "\TempCustomerData.txt"
@@ -49,37 +49,37 @@ Partial Public Class dalderixCustomerData
         Panelp2.Visible = True
         Bmp2 = New Bitmap(480, 276)
 
-        MenuItem1.Text = FillerSeqNoAdd("Done", ThisYear)
-        MenuItem2.Text = FillerSeqNoAdd("Menu", ThisYear)
-        MenuItem11.Text = FillerSeqNoAdd("New", ThisYear)
-        MenuItem6.Text = FillerSeqNoAdd("New(protect)", ThisYear)
-        MenuItem3.Text = FillerSeqNoAdd("Edit", ThisYear)
-        MenuItem15.Text = FillerSeqNoAdd("Image", ThisYear)
-        MenuItem26.Text = FillerSeqNoAdd("View image", ThisYear)
-        MenuItem27.Text = FillerSeqNoAdd("Import photograph", ThisYear)
-        MenuItem29.Text = FillerSeqNoAdd("Delete image", ThisYear)
-        MenuItem30.Text = FillerSeqNoAdd("MMS to", ThisYear)
-        MenuItem9.Text = FillerSeqNoAdd("Search", ThisYear)
-        MenuItem25.Text = FillerSeqNoAdd("Delete", ThisYear)
-        MenuItem8.Text = FillerSeqNoAdd("Export", ThisYear)
-        Label9.Text = FillerSeqNoAdd("CustomerNo", ThisYear)
-        Label1.Text = FillerSeqNoAdd("CustomerName", ThisYear)
-        Label2.Text = FillerSeqNoAdd("Contact", ThisYear)
-        Label7.Text = FillerSeqNoAdd("Job title", ThisYear)
-        Label5.Text = FillerSeqNoAdd("Tel", ThisYear)
-        Label3.Text = FillerSeqNoAdd("Mobile", ThisYear)
-        Label4.Text = FillerSeqNoAdd("Address", ThisYear)
-        Label8.Text = FillerSeqNoAdd("EMail", ThisYear)
-        Label6.Text = FillerSeqNoAdd("IPphone", ThisYear)
-        Label14.Text = FillerSeqNoAdd("Payment", ThisYear)
-        Label13.Text = FillerSeqNoAdd("Term day", ThisYear)
-        Label17.Text = FillerSeqNoAdd("Capital", ThisYear)
-        Label15.Text = FillerSeqNoAdd("Credit line", ThisYear)
-        Label19.Text = FillerSeqNoAdd("Birthday", ThisYear)
-        Label18.Text = FillerSeqNoAdd("Remark", ThisYear)
+        MenuItem1.Text = Translate("Done", Language)
+        MenuItem2.Text = Translate("Menu", Language)
+        MenuItem11.Text = Translate("New", Language)
+        MenuItem6.Text = Translate("New(protect)", Language)
+        MenuItem3.Text = Translate("Edit", Language)
+        MenuItem15.Text = Translate("Image", Language)
+        MenuItem26.Text = Translate("View image", Language)
+        MenuItem27.Text = Translate("Import photograph", Language)
+        MenuItem29.Text = Translate("Delete image", Language)
+        MenuItem30.Text = Translate("MMS to", Language)
+        MenuItem9.Text = Translate("Search", Language)
+        MenuItem25.Text = Translate("Delete", Language)
+        MenuItem8.Text = Translate("Export", Language)
+        Label9.Text = Translate("CustomerNo", Language)
+        Label1.Text = Translate("CustomerName", Language)
+        Label2.Text = Translate("Contact", Language)
+        Label7.Text = Translate("Job title", Language)
+        Label5.Text = Translate("Tel", Language)
+        Label3.Text = Translate("Mobile", Language)
+        Label4.Text = Translate("Address", Language)
+        Label8.Text = Translate("EMail", Language)
+        Label6.Text = Translate("IPphone", Language)
+        Label14.Text = Translate("Payment", Language)
+        Label13.Text = Translate("Term day", Language)
+        Label17.Text = Translate("Capital", Language)
+        Label15.Text = Translate("Credit line", Language)
+        Label19.Text = Translate("Birthday", Language)
+        Label18.Text = Translate("Remark", Language)
 
         m_picker.Value = System.DateTime.Now.Date
-        FillerS3 = FillerSeqNoAdd("Customer", ThisYear)
+        FillerS3 = Translate("Customer", Language)
         Me.Text = FillerS3
         FillerMeText = Me.Text
         Me.Menu = Me.MainMenu1
@@ -88,7 +88,7 @@ Partial Public Class dalderixCustomerData
                 Sr23.Close()
                 EndPos()
             Else
-                InitDraw3()
+                DrawListPage()
             End If
         End If
         Me.Label22.Focus()
@@ -106,9 +106,9 @@ Partial Public Class dalderixCustomerData
             Box.Text = ""
         Next
         m_picker.Value = System.DateTime.Now.Date
-        MenuItem16.Text = FillerSeqNoAdd("Save", ThisYear)
-        MenuItem68.Text = FillerSeqNoAdd("Done", ThisYear)
-        FillerNew = FillerSeqNoAdd("New", ThisYear)
+        MenuItem16.Text = Translate("Save", Language)
+        MenuItem68.Text = Translate("Done", Language)
+        FillerNew = Translate("New", Language)
         Me.Text = FillerNew
         Menu = MainMenu6
         TextBox1.Focus()
@@ -120,8 +120,8 @@ Partial Public Class dalderixCustomerData
     ''' </summary>
     Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
         If FillerSeqNotext = "" Then
-            Filler = FillerSeqNoAdd("Data not found.", ThisYear)
-            MsgBox(Filler, , Smes1)
+            Filler = Translate("Data not found.", Language)
+            MsgBox(Filler, , MessageTitle)
             Exit Sub
         End If
         ReadData(EditFillerText)
@@ -129,13 +129,13 @@ Partial Public Class dalderixCustomerData
         Panel1.Visible = True
         Panelp2.Visible = False
         Menu = MainMenu7
-        MenuItem77.Text = FillerSeqNoAdd("Cancel", ThisYear)
-        MenuItem12.Text = FillerSeqNoAdd("Menu", ThisYear)
-        MenuItem76.Text = FillerSeqNoAdd("Update", ThisYear)
-        MenuItem13.Text = FillerSeqNoAdd("Import photograph", ThisYear)
-        MenuItem14.Text = FillerSeqNoAdd("Import image file", ThisYear)
-        MenuItem22.Text = FillerSeqNoAdd("View image", ThisYear)
-        MenuItem23.Text = FillerSeqNoAdd("Delete image", ThisYear)
+        MenuItem77.Text = Translate("Cancel", Language)
+        MenuItem12.Text = Translate("Menu", Language)
+        MenuItem76.Text = Translate("Update", Language)
+        MenuItem13.Text = Translate("Import photograph", Language)
+        MenuItem14.Text = Translate("Import image file", Language)
+        MenuItem22.Text = Translate("View image", Language)
+        MenuItem23.Text = Translate("Delete image", Language)
         ' View and Delete image are on only when the customer has a photo.
         Filler = OpenDataDirCustPhoto & "\" & Trim(FillerSeqNotext.Substring(1, FillerSeqNotext.Length - 3)) & ".jpg"
         MenuItem22.Enabled = File.Exists(Filler)
@@ -152,7 +152,7 @@ Partial Public Class dalderixCustomerData
         Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
         Sr23.BaseStream.Position = DgId1
         FillerSeq = Sr23.ReadLine().ToString
-        InitDraw3()
+        DrawListPage()
         Panelp2.Visible = True
         Panel1.Visible = False
         Menu = MainMenu1
@@ -225,15 +225,15 @@ Partial Public Class dalderixCustomerData
         Panelp2.Visible = False
         Panel1.Visible = False
         TextBox18.Focus()
-        MenuItem107.Text = FillerSeqNoAdd("Done", ThisYear)
-        MenuItem52.Text = FillerSeqNoAdd("Menu", ThisYear)
-        MenuItem108.Text = FillerSeqNoAdd("Save", ThisYear)
-        MenuItem53.Text = FillerSeqNoAdd("Email writing file", ThisYear)
-        Label26.Text = FillerSeqNoAdd("Folder", ThisYear)
-        Label25.Text = FillerSeqNoAdd("Filename", ThisYear)
-        CheckBox6.Text = FillerSeqNoAdd("*.txt (Tab)", ThisYear)
-        CheckBox7.Text = FillerSeqNoAdd("*.csv", ThisYear)
-        CheckBox8.Text = FillerSeqNoAdd("XML", ThisYear)
+        MenuItem107.Text = Translate("Done", Language)
+        MenuItem52.Text = Translate("Menu", Language)
+        MenuItem108.Text = Translate("Save", Language)
+        MenuItem53.Text = Translate("Email writing file", Language)
+        Label26.Text = Translate("Folder", Language)
+        Label25.Text = Translate("Filename", Language)
+        CheckBox6.Text = Translate("*.txt (Tab)", Language)
+        CheckBox7.Text = Translate("*.csv", Language)
+        CheckBox8.Text = Translate("XML", Language)
         Menu = MnuBar8
     End Function
 
@@ -243,7 +243,7 @@ Partial Public Class dalderixCustomerData
     ''' UpButtom, or, when Upbot is set, the row whose key (its text up to the first "~") is
     ''' EditFillerText; it gives FillerSeqNotext (the key), EditFillerText (the record) and the title.
     ''' </summary>
-    Private Sub InitDraw3()
+    Private Sub DrawListPage()
         Dim i, j As Integer
         Dim g As Graphics
         Dim TopBotStair, TrimSeq As String
@@ -251,16 +251,16 @@ Partial Public Class dalderixCustomerData
             DisPlayNo(i) = ""
         Next
         LineNOa1 = 4
-        OverSeqGameNo = 1
+        LastCellNo = 1
         QuantityNO = 1
         WideNO = 480
         SubWideNO = 276
-        ' GotNo1 stays 1 while Value is set, so VScrollBar1_ValueChanged does not redraw from here.
-        GotNo1 = 1
+        ' SuppressScroll stays 1 while Value is set, so VScrollBar1_ValueChanged does not redraw from here.
+        SuppressScroll = 1
         VScrollBar1.Maximum = ButtomRecord - 5 + 4
         VScrollBar1.Value = Countd1
         VScrollBar1.BringToFront()
-        GotNo1 = 0
+        SuppressScroll = 0
         DisPlayNo(5) = Tab6
         TopBotStair = FillerSeq
         For j = 0 To 4
@@ -310,7 +310,7 @@ Partial Public Class dalderixCustomerData
             Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
             Sr23.BaseStream.Position = DgId1
             FillerSeq = Sr23.ReadLine().ToString
-            InitDraw3()
+            DrawListPage()
             If (Morefuture = 1) And (Tab9 = 0) Then MenuItem3_Click(sender, e)
         End If
     End Sub
@@ -340,7 +340,7 @@ Partial Public Class dalderixCustomerData
         Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
         Sr23.BaseStream.Position = DgId1
         FillerSeq = Sr23.ReadLine().ToString
-        InitDraw3()
+        DrawListPage()
     End Function
 
     ''' <summary>
@@ -416,7 +416,7 @@ Partial Public Class dalderixCustomerData
     ''' Writes OpenTextDir1b as OpenTextDir1 with DirS0 and CRLF inserted at byte pg3, or appended
     ''' when pg3 is negative.
     ''' </summary>
-    Public Function FillerWriteFile1(ByVal pg3 As Integer) As String
+    Public Function WriteInsertingRecord(ByVal pg3 As Integer) As String
         SpliceFile(OpenTextDir1, OpenTextDir1b, pg3, DirS0, pg3)
     End Function
 

@@ -171,7 +171,7 @@ Partial Public Class dalderixCustomerData
     Dim FillerNow As String
     Dim FillerMeText1 As String
     Dim FillerNew, FillerMeText As String
-    Dim TimeOutFile As String
+    Dim LastExportFile As String
     Dim FillerSeq As String
     Dim FillerS3 As String
     Dim FillerSort As String
@@ -189,8 +189,8 @@ Partial Public Class dalderixCustomerData
     Dim DgId1 As Int32
     Dim LView1 As Int32
     Dim LView2 As Int32
-    Dim LView3 As Int32
-    Dim LView4 As Int32
+    Dim FoundRecordOffset As Int32
+    Dim NextRecordOffset As Int32
     Dim LGrid1 As Int32
     Dim LPos1 As Int32
     Dim Sitem3 As Int32
@@ -211,7 +211,7 @@ Partial Public Class dalderixCustomerData
     ''' YRate is typed Object while XRate is Double, so expressions that mix them are late-bound.
     ''' </summary>
     Dim YRate As Object
-    Dim GotNo1 As Int16
+    Dim SuppressScroll As Int16
     Dim SendNo As Int16
     Dim OpenTextDir1a As String
     Dim OpenTextDir1b As String

@@ -58,14 +58,14 @@ Partial Public Class norriBexSto
             End If
         Catch ex As Exception
             ' Any failure while reading the pickers stops the search before any file is opened.
-            Filler = FillerSeqNoAdd("Date error", ThisYear)
-            MsgBox(Filler, , Smes1)
+            Filler = Translate("Date error", Language)
+            MsgBox(Filler, , MessageTitle)
             Exit Sub
         End Try
         ' A search needs search text, the date filter, or both.
         If TextBox312.Text = "" And CheckBox4.Checked = False Then
-            Filler = FillerSeqNoAdd("Please input search text", ThisYear)
-            MsgBox(Filler, , Smes1)
+            Filler = Translate("Please input search text", Language)
+            MsgBox(Filler, , MessageTitle)
             Exit Sub
         Else
 
@@ -117,8 +117,8 @@ Partial Public Class norriBexSto
                 ' uppercase bytes are derived from the same text.
                 DirS0 = TextBox312.Text.ToLower
                 If DirS0 = "" Then
-                    Filler = FillerSeqNoAdd("please input search text", ThisYear)
-                    MsgBox(Filler, , Smes1)
+                    Filler = Translate("please input search text", Language)
+                    MsgBox(Filler, , MessageTitle)
                     Exit Sub
                 End If
                 SearchfileLength = (Encoding.UTF8.GetBytes(DirS0)).Length
@@ -504,12 +504,12 @@ Partial Public Class norriBexSto
             End If
             Sw5.Close()
             B0Byte = Nothing
-            ShowWaitCursor1()
+            HideWaitCursor()
             ' SearchOn1 counts the records written, so zero means none matched.
             If SearchOn1 = 0 Then
-                Filler = FillerSeqNoAdd("Search text", ThisYear)
-                FillerNow = FillerSeqNoAdd("Not found", ThisYear)
-                MsgBox(Filler & DirS0 & " " & FillerNow, , Smes1)
+                Filler = Translate("Search text", Language)
+                FillerNow = Translate("Not found", Language)
+                MsgBox(Filler & DirS0 & " " & FillerNow, , MessageTitle)
             Else
                 DirS0 = ""
                 OpenTextDir1 = OpenDataDirData & "\DalderixProductDataTemp.txt"
@@ -532,7 +532,7 @@ Partial Public Class norriBexSto
                     End If
                 End If
                 If ButtomRecord >= 0 Then
-                    InitDraw3()
+                    DrawListPage()
                 End If
                 ' The search controls are hidden and the results panel and its menu take their
                 ' place.
@@ -544,12 +544,12 @@ Partial Public Class norriBexSto
                 m_picker3.Visible = False
                 m_picker4.Visible = False
                 CheckBox4.Visible = False
-                GotNo1 = 0
+                SuppressScroll = 0
                 Menu = MainMenu614
                 TabA = 313
-                MenuItem616.Text = FillerSeqNoAdd("Done", ThisYear)
-                MenuItem626.Text = FillerSeqNoAdd("Reports", ThisYear)
-                MenuItem625.Text = FillerSeqNoAdd("Menu", ThisYear)
+                MenuItem616.Text = Translate("Done", Language)
+                MenuItem626.Text = Translate("Reports", Language)
+                MenuItem625.Text = Translate("Menu", Language)
                 Label22.Focus()
             End If
         End If

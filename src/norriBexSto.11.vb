@@ -10,7 +10,7 @@ Partial Public Class norriBexSto
     ''' <summary>
     ''' Loads the search history into ListView1 and shows it in place of the search fields.
     ''' </summary>
-    Function EnterRead()
+    Function ShowSearchHistory()
         OpenTextDir1a = OpenDataDirTemp & "\ProductSearchtext.txt"
         Dim Sr0 As New System.IO.StreamReader(OpenTextDir1a, System.Text.Encoding.Default)
         ' The first line is skipped; the history is the second line.
@@ -25,7 +25,7 @@ Partial Public Class norriBexSto
         ListView1.Font = myFont11
         ListView1.FullRowSelect = True
         Dim StringDel As String
-        StringDel = FillerSeqNoAdd("HistoryText", ThisYear)
+        StringDel = Translate("HistoryText", Language)
         ListView1.Columns.Add(New ColHeader(StringDel, 238, HorizontalAlignment.Left, True))
         StringDel = ","
         ListView1.Items.Clear()
@@ -48,9 +48,9 @@ Partial Public Class norriBexSto
                 End If
             Loop
         End If
-        MenuItem314.Text = FillerSeqNoAdd("Done", ThisYear)
-        MenuItem315.Text = FillerSeqNoAdd("Return", ThisYear)
-        Filler = FillerSeqNoAdd("HistoryText", ThisYear)
+        MenuItem314.Text = Translate("Done", Language)
+        MenuItem315.Text = Translate("Return", Language)
+        Filler = Translate("HistoryText", Language)
         Me.Menu = Me.MainMenu313
         ' The header shows the label followed by the entry count, e.g. 3 entries append "3".
         ListView1.Columns(0).Text = Filler & ListView1.Items.Count
@@ -65,11 +65,11 @@ Partial Public Class norriBexSto
         ListView1.Focus()
     End Function
     Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
-        Call EnterRead()
+        Call ShowSearchHistory()
     End Sub
     Private Sub TextBox312_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox312.KeyDown
         If e.KeyCode = Keys.Enter Then
-            Call EnterRead()
+            Call ShowSearchHistory()
         End If
 
     End Sub
@@ -193,7 +193,7 @@ Partial Public Class norriBexSto
     ''' Searches the product file for FillerSeqNotext and redraws the product list at the match, or
     ''' at the start if not found.
     ''' </summary>
-    Function Com316616()
+    Function ShowSalesFileAtKey()
         Dim EditFillerNo As String
         EditFillerNo = FillerSeqNotext
         ShowWaitCursor()
@@ -288,7 +288,7 @@ Partial Public Class norriBexSto
             InsertRec1 = Ptr8 - 99950 + Ptr9
             Countd1 = ComputeLength1a(InsertRec1)
             ' A match at or beyond 5, but within 5 of DataLong, is drawn by EndPos instead of
-            ' InitDraw3. Msg1Call stops the second draw below.
+            ' DrawListPage. Msg1Call stops the second draw below.
             If Countd1 >= 5 Then
                 If DataLong - 5 < Countd1 Then
                     DgId1 = InsertRec1
@@ -345,26 +345,26 @@ Partial Public Class norriBexSto
             End If
             UpbotBoolen = 0
             EditFillerText = FillerSeqNotext
-            Call InitDraw3()
+            Call DrawListPage()
             Upbot = 0
         End If
-        GotNo1 = 0
+        SuppressScroll = 0
         Panelp2.Visible = True
         Tab9 = 0
         Me.Menu = Me.MainMenu1
         Label22.Focus()
         Tab21 = 0
         Try
-            ShowWaitCursor1()
+            HideWaitCursor()
         Catch ex As Exception
-            ShowWaitCursor1()
-            MsgBox(ex.Message, , Smes1)
+            HideWaitCursor()
+            MsgBox(ex.Message, , MessageTitle)
             Exit Function
         End Try
     End Function
     Private Sub MenuItem616_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem616.Click
         UpbotBoolen = 1
-        Call Com316616()
+        Call ShowSalesFileAtKey()
     End Sub
 
     ''' <summary>

@@ -17,13 +17,13 @@ Partial Public Class norriBexSto
         Ccc1 = System.Text.Encoding.UTF8.GetBytes("^")
         Dim FindText1(1) As Byte
 
-        ' FillerS4 is the title prefix. InitDraw31 appends "position/total" to it.
-        FillerS4 = FillerSeqNoAdd(Stile, ThisYear)
+        ' FillerS4 is the title prefix. DrawPickList appends "position/total" to it.
+        FillerS4 = Translate(Stile, Language)
 
         ' An empty search lists the whole file. Otherwise matching records are first copied to
         ' DalderixProductDataTemp.txt and that file is listed.
         If SearchText = "" Then
-            ShowWaitCursor1()
+            HideWaitCursor()
 
             ' AButtomRecord starts at -1. The list is drawn only if it is no longer negative after
             ' loading.
@@ -50,7 +50,7 @@ Partial Public Class norriBexSto
                     ' StreamWriter with Encoding.UTF8 writes. The same offset is used for the
                     ' result file.
                     Sr24.BaseStream.Position = 3
-                    ' Sr24 is left open on purpose. InitDraw31 keeps reading the rows below
+                    ' Sr24 is left open on purpose. DrawPickList keeps reading the rows below
                     ' FillerSeq from this reader and closes it.
                     FillerSeq = Trim(Sr24.ReadLine.ToString)
                 Else
@@ -68,14 +68,14 @@ Partial Public Class norriBexSto
             aPoint.Y = 0
             PictureBox1.Location = aPoint
             Bmp1 = Nothing
-            ' 480 x 276 matches WideNO and SubWideNO set in InitDraw31.
+            ' 480 x 276 matches WideNO and SubWideNO set in DrawPickList.
             Bmp1 = New Bitmap(480, 276)
             Me.Menu = MainMenu3
 
-            MenuItem18.Text = FillerSeqNoAdd("Return", ThisYear)
-            MenuItem17.Text = FillerSeqNoAdd("Done", ThisYear)
+            MenuItem18.Text = Translate("Return", Language)
+            MenuItem17.Text = Translate("Done", Language)
             If Tab3 = 1 Then
-                MenuItem14.Text = FillerSeqNoAdd("AddItem-Undone", ThisYear)
+                MenuItem14.Text = Translate("AddItem-Undone", Language)
                 MenuItem14.Enabled = True
                 PanelA4.Visible = True
                 PanelA5.Visible = True
@@ -85,18 +85,18 @@ Partial Public Class norriBexSto
                 PanelA4.BringToFront()
                 PanelA5.BringToFront()
             Else
-                MenuItem14.Text = FillerSeqNoAdd("AddItem-Undone", ThisYear)
+                MenuItem14.Text = Translate("AddItem-Undone", Language)
                 MenuItem14.Enabled = False
                 PanelA4.Visible = False
                 PanelA5.Visible = False
             End If
             If AButtomRecord < 0 Then
             Else
-                InitDraw31()
+                DrawPickList()
             End If
             Label12.Focus()
         Else
-            ShowWaitCursor1()
+            HideWaitCursor()
 
             AButtomRecord = -1
 
@@ -117,9 +117,9 @@ Partial Public Class norriBexSto
             Filesize1 = 0
             ' A missing file holds nothing to find: the search says so, as it does for no match.
             If File.Exists(OpenTextDir2) = False Then
-                Filler = FillerSeqNoAdd("Search text", ThisYear)
-                FillerNow = FillerSeqNoAdd("Not found", ThisYear)
-                MsgBox(Filler & DirS0 & " " & FillerNow, , Smes1)
+                Filler = Translate("Search text", Language)
+                FillerNow = Translate("Not found", Language)
+                MsgBox(Filler & DirS0 & " " & FillerNow, , MessageTitle)
                 Exit Function
             End If
             ShowWaitCursor()
@@ -310,11 +310,11 @@ Partial Public Class norriBexSto
 
             ' Erase drops the 100002-byte buffer once the scan is over.
             Erase D1567
-            ShowWaitCursor1()
+            HideWaitCursor()
             If J1 = 0 Then
-                Filler = FillerSeqNoAdd("Search text", ThisYear)
-                FillerNow = FillerSeqNoAdd("Not found", ThisYear)
-                MsgBox(Filler & DirS0 & " " & FillerNow, , Smes1)
+                Filler = Translate("Search text", Language)
+                FillerNow = Translate("Not found", Language)
+                MsgBox(Filler & DirS0 & " " & FillerNow, , MessageTitle)
             Else
                 DirS0 = ""
                 ' From here on, scrolling, tapping and adding read the result file, not the source
@@ -351,10 +351,10 @@ Partial Public Class norriBexSto
                 Bmp1 = New Bitmap(480, 276)
                 Me.Menu = MainMenu3
 
-                MenuItem18.Text = FillerSeqNoAdd("Return", ThisYear)
-                MenuItem17.Text = FillerSeqNoAdd("Done", ThisYear)
+                MenuItem18.Text = Translate("Return", Language)
+                MenuItem17.Text = Translate("Done", Language)
                 If Tab3 = 1 Then
-                    MenuItem14.Text = FillerSeqNoAdd("AddItem-Undone", ThisYear)
+                    MenuItem14.Text = Translate("AddItem-Undone", Language)
                     MenuItem14.Enabled = True
                     PanelA4.Visible = True
                     PanelA5.Visible = True
@@ -364,7 +364,7 @@ Partial Public Class norriBexSto
                     PanelA4.BringToFront()
                     PanelA5.BringToFront()
                 Else
-                    MenuItem14.Text = FillerSeqNoAdd("AddItem-Undone", ThisYear)
+                    MenuItem14.Text = Translate("AddItem-Undone", Language)
                     MenuItem14.Enabled = False
                     PanelA4.Visible = False
                     PanelA5.Visible = False
@@ -372,7 +372,7 @@ Partial Public Class norriBexSto
 
                 If AButtomRecord < 0 Then
                 Else
-                    InitDraw31()
+                    DrawPickList()
                 End If
 
 
@@ -531,7 +531,7 @@ Partial Public Class norriBexSto
         ' Return loads the highlighted record through AReadData before leaving. Done (MenuItem17)
         ' leaves without doing so.
         AReadData(AEditFillerText)
-        ShowWaitCursor1()
+        HideWaitCursor()
         PanelP3.Visible = False
         aPoiint.X = 0
         aPoiint.Y = 0
@@ -565,7 +565,7 @@ Partial Public Class norriBexSto
         HoldText = AEditFillerText
         HoldFillerSeqNo = AFillerSeqNoText
         AReadData(AEditFillerText)
-        ReadFillerText = WriteItem(ReadFillerText)
+        ReadFillerText = BuildItemRecord(ReadFillerText)
 
         Dim sw1 As IO.StreamWriter
         ' True opens OpenTextDir3 for appending, so each added item goes after the existing lines.
@@ -582,8 +582,8 @@ Partial Public Class norriBexSto
 
     Private Sub VScrollBar2_ValueChanged(ByVal sender As System.Object, ByVal e As EventArgs) Handles VScrollBar2.ValueChanged
         Dim tb1, tb2 As Int32
-        ' Runs only for a user scroll. InitDraw31 sets GotNo1 to 1 while it moves the bar.
-        If GotNo1 = 0 Then
+        ' Runs only for a user scroll. DrawPickList sets SuppressScroll to 1 while it moves the bar.
+        If SuppressScroll = 0 Then
             If FillerPos1 = "" Then
                 ACountd1 = VScrollBar2.Value
                 ADgId1 = ComputeLengthBe(OpenTextDir2, ACountd1, "^")
@@ -620,10 +620,10 @@ Partial Public Class norriBexSto
             Sr24 = New StreamReader(OpenTextDir2, System.Text.Encoding.UTF8)
             Sr24.BaseStream.Position = ADgId1
             FillerSeq = Sr24.ReadLine.ToString
-            InitDraw31()
+            DrawPickList()
         End If
     End Sub
-    Private Sub InitDraw31()
+    Private Sub DrawPickList()
         Dim Y As Integer
         Dim G As System.Drawing.Graphics
 
@@ -637,11 +637,11 @@ Partial Public Class norriBexSto
         Else
             LineNOa1 = 11
         End If
-        ' GotNo1 = 1 while Maximum and Value are set, so VScrollBar2_ValueChanged ignores the
+        ' SuppressScroll = 1 while Maximum and Value are set, so VScrollBar2_ValueChanged ignores the
         ' change and does not reload the list from inside the draw.
-        GotNo1 = 1
+        SuppressScroll = 1
         Y = 0
-        OverSeqGameNo = 1
+        LastCellNo = 1
         QuantityNO = 1
 
         WideNO = 480
@@ -651,7 +651,7 @@ Partial Public Class norriBexSto
         VScrollBar2.Maximum = AButtomRecord - 5 + 4
         VScrollBar2.Value = ACountd1
         VScrollBar2.BringToFront()
-        GotNo1 = 0
+        SuppressScroll = 0
 
         Dim Test1 As String
         Dim HoldSeq As String = FillerSeq
@@ -771,7 +771,7 @@ Partial Public Class norriBexSto
                 Sr24 = New StreamReader(OpenTextDir2, System.Text.Encoding.UTF8)
                 Sr24.BaseStream.Position = ADgId1
                 FillerSeq = Sr24.ReadLine.ToString
-                InitDraw31()
+                DrawPickList()
             End If
         End If
 
@@ -779,12 +779,12 @@ Partial Public Class norriBexSto
 
 
     Private Sub VScrollBar3_ValueChanged(ByVal sender As System.Object, ByVal e As EventArgs) Handles VScrollBar3.ValueChanged
-        If GotNo1 = 0 Then
+        If SuppressScroll = 0 Then
 
             BCountd1 = VScrollBar3.Value
 
             ' Same pattern as VScrollBar2, but for the OpenTextDir3 list with '|' as the
-            ' delimiter, Sr34 as the reader and InitDraw32 for drawing.
+            ' delimiter, Sr34 as the reader and DrawItemList for drawing.
             BDgId1 = ComputeLengthBe(OpenTextDir3, BCountd1, "|")
             If BDgId1 < 3 Then
                 BDgId1 = 3
@@ -794,7 +794,7 @@ Partial Public Class norriBexSto
             Sr34.BaseStream.Position = BDgId1
 
             FillerSeq = Sr34.ReadLine.ToString
-            InitDraw32()
+            DrawItemList()
 
         End If
     End Sub

@@ -12,7 +12,7 @@ Partial Public Class norriBexSto
     ''' Sr34 is open just after it, since rows 1 to 3 are read on from Sr34. Sr34 is closed at the
     ''' end, so each call needs a freshly opened reader.
     ''' </summary>
-    Private Sub InitDraw32()
+    Private Sub DrawItemList()
         'text draw
         Dim CNum As Integer
         Dim ps As String 'process all
@@ -34,16 +34,16 @@ Partial Public Class norriBexSto
         Next
         LineNOa1 = 11 'change if
         CNum = 0
-        OverSeqGameNo = 1 '0 over order 1  one overOrder underOrder 2  either over or under 3
+        LastCellNo = 1 '0 over order 1  one overOrder underOrder 2  either over or under 3
         QuantityNO = 1  'draw actual data or blank data
         WideNO = 1112  'width of  draw data x axis
         SubWideNO = 104 'width of  draw data y axis
-        GotNo1 = 1
+        SuppressScroll = 1
 
         ' The maximum is BButtomRecord - 1; with 10 records it is 9.
         VScrollBar3.Maximum = BButtomRecord - 4 + 3
         VScrollBar3.Value = BCountd1
-        GotNo1 = 0
+        SuppressScroll = 0
         VScrollBar3.BringToFront()
         ps = FillerSeq
         tex = ps
@@ -96,7 +96,7 @@ Partial Public Class norriBexSto
                     End If
                 Loop While reReplace >= 0
 
-                ' Offsets match WriteItem: name 0-15, then 12-wide amounts at 16, 28, 40, 52 and
+                ' Offsets match BuildItemRecord: name 0-15, then 12-wide amounts at 16, 28, 40, 52 and
                 ' 64, then free text from 76. Field 0 must be at least 76 characters long.
                 TextBox7.Text = Trim(reReplace0.Substring(0, 16))
                 TextBox8.Text = Trim(reReplace0.Substring(76))
@@ -216,7 +216,7 @@ Partial Public Class norriBexSto
         g.Dispose()
 
 
-    End Sub 'InitDraw32
+    End Sub 'DrawItemList
 
     ''' <summary>
     ''' Returns 1 when bit 0 of the flags is set. The tap handler treats that as the input panel
@@ -260,8 +260,8 @@ Partial Public Class norriBexSto
         If ad1 = 1 Then
 
 
-            Filler = FillerSeqNoAdd("Select item after closing input panel", ThisYear)
-            MsgBox(Filler, , Smes1)
+            Filler = Translate("Select item after closing input panel", Language)
+            MsgBox(Filler, , MessageTitle)
             Exit Sub
         End If
 
@@ -272,7 +272,7 @@ Partial Public Class norriBexSto
         If pressY >= 5 Then
             pressY = 4
         End If
-        ' Turns the tap row 1..4 into a window row 0..3, the four rows InitDraw32 draws. Only the
+        ' Turns the tap row 1..4 into a window row 0..3, the four rows DrawItemList draws. Only the
         ' selection changes; BCountd1 stays the same.
         pressY = pressY - 1
         VScrollBar5.Value = 4
@@ -285,7 +285,7 @@ Partial Public Class norriBexSto
             Sr34.BaseStream.Position = BDgId1
             FillerSeq = Sr34.ReadLine.ToString()
 
-            InitDraw32()
+            DrawItemList()
         End If
 
 Ok:
@@ -434,7 +434,7 @@ Ok:
         End If
 
 
-        InitDraw31()
+        DrawPickList()
 
     End Function
     ''' <summary>
@@ -518,7 +518,7 @@ Ok:
 
         End If
 
-        InitDraw32()
+        DrawItemList()
 
     End Function
 
@@ -528,10 +528,10 @@ Ok:
 
     ''' <summary>
     ''' Builds one stock record: "|", the name padded to 16, five 12-wide amounts, TextBox8, then
-    ''' "~" TextBox13 "~" TextBox14 "~~". InitDraw32 reads the record back by these offsets, so the
+    ''' "~" TextBox13 "~" TextBox14 "~~". DrawItemList reads the record back by these offsets, so the
     ''' field order must not change.
     ''' </summary>
-    Function WriteItem(ByVal St1 As String) As String
+    Function BuildItemRecord(ByVal St1 As String) As String
         Dim ps As String
 
         Dim KEKAL, KEKAL1, KEKAL3, KEKAL4 As Double 'KEKAL, KEKAL1 Profit percent  KEKAL3 Qty  KEKAL4 Qty each
@@ -607,10 +607,10 @@ Ok:
     Private Sub MenuItem27_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem27.Click
         Dim Rstr As String = ""
         Dim WriteP As Short
-        WriteP = WritePro(0)
+        WriteP = CheckItemEntry(0)
         If WriteP <> 0 Then Exit Sub
         ' matikan file
-        Rstr = WriteItem(Rstr)
+        Rstr = BuildItemRecord(Rstr)
 
         Dim Sw As New StreamWriter(OpenTextDir3, True, System.Text.Encoding.UTF8)
         Sw.NewLine = vbCrLf
@@ -633,10 +633,10 @@ Ok:
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim Rstr As String = ""
         Dim WriteP As Short
-        WriteP = WritePro(0)
+        WriteP = CheckItemEntry(0)
         If WriteP <> 0 Then Exit Sub
         ' matikan file
-        Rstr = WriteItem(Rstr)
+        Rstr = BuildItemRecord(Rstr)
 
         Dim Sw As New StreamWriter(OpenTextDir3, True, System.Text.Encoding.UTF8)
         Sw.WriteLine(Rstr)
@@ -656,10 +656,10 @@ Ok:
     Private Sub MenuItem34_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem34.Click
         Dim Rstr As String = ""
         Dim WriteP As Short
-        WriteP = WritePro(0)
+        WriteP = CheckItemEntry(0)
         If WriteP <> 0 Then Exit Sub
         ' matikan file
-        Rstr = WriteItem(Rstr)
+        Rstr = BuildItemRecord(Rstr)
 
         Dim Sw As New StreamWriter(OpenTextDir3, True, System.Text.Encoding.UTF8)
         Sw.NewLine = vbCrLf
@@ -699,7 +699,7 @@ Ok:
 
         ' The form record is built before the file is moved, so a box that does not convert stops
         ' here with the file untouched.
-        If Dit <= 2 Then Rstr = WriteItem(Rstr)
+        If Dit <= 2 Then Rstr = BuildItemRecord(Rstr)
         File.Move(OpenTextDir3, textfill)
         Sw = New StreamWriter(OpenTextDir3, False, System.Text.Encoding.UTF8)
         Sw.NewLine = vbCrLf
@@ -820,21 +820,21 @@ Ok:
                 End If
             End If
             FillerSeq = Sr34.ReadLine.ToString()
-            InitDraw32()
+            DrawItemList()
         End If
 
     End Function
 
     Private Sub MenuItem29_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem29.Click
         Dim WriteP As Short
-        WriteP = WritePro(0)
+        WriteP = CheckItemEntry(0)
         If WriteP <> 0 Then Exit Sub
 
         Call ItemUpdate(1)
     End Sub
     Private Sub MenuItem36_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem36.Click
         Dim WriteP As Short
-        WriteP = WritePro(0)
+        WriteP = CheckItemEntry(0)
         If WriteP <> 0 Then Exit Sub
 
         Call ItemUpdate(1)
@@ -842,7 +842,7 @@ Ok:
 
     Private Sub MenuItem30_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem30.Click
         Dim WriteP As Short
-        WriteP = WritePro(0)
+        WriteP = CheckItemEntry(0)
         If WriteP <> 0 Then Exit Sub
 
         Call ItemUpdate(2)
@@ -850,7 +850,7 @@ Ok:
     End Sub
     Private Sub MenuItem47_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem47.Click
         Dim WriteP As Short
-        WriteP = WritePro(0)
+        WriteP = CheckItemEntry(0)
         If WriteP <> 0 Then Exit Sub
 
         Call ItemUpdate(2)
@@ -883,10 +883,10 @@ Ok:
             Case 0
                 Dim Rstr As String = ""
                 Dim WriteP As Short
-                WriteP = WritePro(0)
+                WriteP = CheckItemEntry(0)
                 If WriteP <> 0 Then Exit Sub
                 ' matikan file
-                Rstr = WriteItem(Rstr)
+                Rstr = BuildItemRecord(Rstr)
 
                 Dim Sw As New StreamWriter(OpenTextDir3, True, System.Text.Encoding.UTF8)
                 Sw.NewLine = vbCrLf
@@ -904,13 +904,13 @@ Ok:
 
             Case 1
                 Dim WriteP As Short
-                WriteP = WritePro(0)
+                WriteP = CheckItemEntry(0)
                 If WriteP <> 0 Then Exit Sub
 
                 Call ItemUpdate(1) 'erase/modify item record    sed2
             Case 2
                 Dim WriteP As Short
-                WriteP = WritePro(0)
+                WriteP = CheckItemEntry(0)
                 If WriteP <> 0 Then Exit Sub
 
                 Call ItemUpdate(2)  'erase/modify item record    sed2

@@ -371,8 +371,8 @@ Partial Public Class norriBexSto
             Loop Until Pi >= 0 Or Pi4 >= i2
             If Pi >= 0 Then
                 'SeqNo Row
-                LView3 = Pi4 - 99950 + Pi
-                ' -2 means the sequence number is already in the file, and LView3 holds its
+                FoundRecordOffset = Pi4 - 99950 + Pi
+                ' -2 means the sequence number is already in the file, and FoundRecordOffset holds its
                 ' offset.
                 ProFillerWriteFile2 = -2
                 Exit Function
@@ -422,23 +422,23 @@ Partial Public Class norriBexSto
         Bmp4 = New Bitmap(240, 192)
 
         Tdate1 = Ndate3
-        ComYearMonth(Tdate1.Year, Tdate1.Month, Tdate1.Day)
-        InitDraw()
+        FillCalendarMonth(Tdate1.Year, Tdate1.Month, Tdate1.Day)
+        DrawCalendar()
         pPoint2.X = 0
         pPoint2.Y = 0
         Panel7.Location = pPoint2
         Panel7.Visible = True
         Panelp2.Visible = False
         Menu = MainMenu9
-        MenuItem59.Text = FillerSeqNoAdd("Done", ThisYear)
-        MenuItem60.Text = FillerSeqNoAdd("Menu", ThisYear)
-        MenuItem61.Text = FillerSeqNoAdd("Last Month", ThisYear)
-        MenuItem62.Text = FillerSeqNoAdd("Next Month", ThisYear)
-        MenuItem81.Text = FillerSeqNoAdd("Last Year", ThisYear)
-        MenuItem82.Text = FillerSeqNoAdd("Next Year", ThisYear)
-        MenuItem84.Text = FillerSeqNoAdd("Return", ThisYear)
+        MenuItem59.Text = Translate("Done", Language)
+        MenuItem60.Text = Translate("Menu", Language)
+        MenuItem61.Text = Translate("Last Month", Language)
+        MenuItem62.Text = Translate("Next Month", Language)
+        MenuItem81.Text = Translate("Last Year", Language)
+        MenuItem82.Text = Translate("Next Year", Language)
+        MenuItem84.Text = Translate("Return", Language)
 
-        Me.Text = FillerSeqNoAdd("Calendar", ThisYear)
+        Me.Text = Translate("Calendar", Language)
         Label16.Focus()
     End Sub
 
@@ -458,8 +458,8 @@ Partial Public Class norriBexSto
         ' Day 1 exists in every month, so month length cannot make this date invalid. For example,
         ' 31 March moved back one month gives 1 February.
         Tdate1 = CDate(Fm1 & "/" & Fm2 & "/" & "1")
-        ComYearMonth(Tdate1.Year, Tdate1.Month, Tdate1.Day)
-        InitDraw()
+        FillCalendarMonth(Tdate1.Year, Tdate1.Month, Tdate1.Day)
+        DrawCalendar()
     End Sub
 
     Private Sub MenuItem62_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem62.Click
@@ -476,8 +476,8 @@ Partial Public Class norriBexSto
 
         Tdate1 = CDate(Fm1 & "/" & Fm2 & "/" & "1")
         UpStartSeqNo = -1
-        ComYearMonth(Tdate1.Year, Tdate1.Month, Tdate1.Day)
-        InitDraw()
+        FillCalendarMonth(Tdate1.Year, Tdate1.Month, Tdate1.Day)
+        DrawCalendar()
 
     End Sub
 
@@ -490,8 +490,8 @@ Partial Public Class norriBexSto
         ' invalid date.
         Tdate1 = CDate(Fm1 & "/" & Fm2 & "/" & "1")
         UpStartSeqNo = -1
-        ComYearMonth(Tdate1.Year, Tdate1.Month, Tdate1.Day)
-        InitDraw()
+        FillCalendarMonth(Tdate1.Year, Tdate1.Month, Tdate1.Day)
+        DrawCalendar()
 
     End Sub
 
@@ -503,8 +503,8 @@ Partial Public Class norriBexSto
         UpStartSeqNo = -1
         Tdate1 = CDate(Fm1 & "/" & Fm2 & "/" & "1")
 
-        ComYearMonth(Tdate1.Year, Tdate1.Month, Tdate1.Day)
-        InitDraw()
+        FillCalendarMonth(Tdate1.Year, Tdate1.Month, Tdate1.Day)
+        DrawCalendar()
     End Sub
 
     Private Sub MenuItem84_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem84.Click
@@ -524,8 +524,8 @@ Partial Public Class norriBexSto
             Fi = Fi + 1
         End If
         If Fi = 0 Then
-            Filler = FillerSeqNoAdd("Data not found.", ThisYear)
-            MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+            Filler = Translate("Data not found.", Language)
+            MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
             Exit Sub
         End If
 
@@ -546,7 +546,7 @@ Partial Public Class norriBexSto
         FillerSeqNotext = "^" & F2
         Panel7.Visible = False
         UpbotBoolen = 0
-        Com316616()
+        ShowSalesFileAtKey()
 
     End Sub
 
@@ -614,7 +614,7 @@ Partial Public Class norriBexSto
         End Select
 
         Tdate1 = CDate(Fd2 & "/" & Fd3 & "/" & FpText)
-        ComYearMonth(Tdate1.Year, Tdate1.Month, Tdate1.Day)
+        FillCalendarMonth(Tdate1.Year, Tdate1.Month, Tdate1.Day)
 
     End Function
 

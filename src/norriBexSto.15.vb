@@ -5,8 +5,8 @@ Partial Public Class norriBexSto
         Dim AfterSubSeqNo As Integer
 
         If e.KeyCode = Keys.Left Then
-            ColS1 = ColS1 - 1
-            AfterSubSeqNo = RowS1 * 7 + ColS1
+            CalendarColumn = CalendarColumn - 1
+            AfterSubSeqNo = CalendarRow * 7 + CalendarColumn
             StartSeqNo = AfterSubSeqNo
             ' An index of 13 or less is a header cell, so it is moved back into the first day row
             ' and marked "^", the marker a tap reads as the previous month.
@@ -19,12 +19,12 @@ Partial Public Class norriBexSto
                 Tdate1Wr(AfterSubSeqNo)
             End If
 
-            InitDraw()
+            DrawCalendar()
         End If
 
         If e.KeyCode = Keys.Right Then
-            ColS1 = ColS1 + 1
-            AfterSubSeqNo = RowS1 * 7 + ColS1
+            CalendarColumn = CalendarColumn + 1
+            AfterSubSeqNo = CalendarRow * 7 + CalendarColumn
             StartSeqNo = AfterSubSeqNo
             ' Cell 56 or above is past the grid, so the index steps back and "!" marks it as the
             ' next month.
@@ -37,12 +37,12 @@ Partial Public Class norriBexSto
                 Tdate1Wr(AfterSubSeqNo)
             End If
 
-            InitDraw()
+            DrawCalendar()
         End If
 
         If e.KeyCode = Keys.Up Then
-            RowS1 = RowS1 - 1
-            AfterSubSeqNo = RowS1 * 7 + ColS1
+            CalendarRow = CalendarRow - 1
+            AfterSubSeqNo = CalendarRow * 7 + CalendarColumn
             StartSeqNo = AfterSubSeqNo
             If AfterSubSeqNo > 13 Then
                 Tdate1Wr(AfterSubSeqNo)
@@ -52,12 +52,12 @@ Partial Public Class norriBexSto
                 DisPlayNo(AfterSubSeqNo) = DisPlayNo(AfterSubSeqNo) & "^"
                 Tdate1Wr(AfterSubSeqNo)
             End If
-            InitDraw()
+            DrawCalendar()
         End If
 
         If e.KeyCode = Keys.Down Then
-            RowS1 = RowS1 + 1
-            AfterSubSeqNo = RowS1 * 7 + ColS1
+            CalendarRow = CalendarRow + 1
+            AfterSubSeqNo = CalendarRow * 7 + CalendarColumn
             StartSeqNo = AfterSubSeqNo
 
             If AfterSubSeqNo < 56 Then
@@ -68,7 +68,7 @@ Partial Public Class norriBexSto
                 DisPlayNo(AfterSubSeqNo) = DisPlayNo(AfterSubSeqNo) & "!"
                 Tdate1Wr(AfterSubSeqNo)
             End If
-            InitDraw()
+            DrawCalendar()
         End If
 
         If e.KeyCode = Keys.Enter Then
@@ -85,8 +85,8 @@ Partial Public Class norriBexSto
             End If
 
             If DataCount = 0 Then
-                Filler = FillerSeqNoAdd("Data not found.", ThisYear)
-                MsgBox(Filler, , Smes1)
+                Filler = Translate("Data not found.", Language)
+                MsgBox(Filler, , MessageTitle)
             Else
                 If Tdate1.Month > 9 Then
                     DayLocation = Tdate1.Year & Tdate1.Month
@@ -103,7 +103,7 @@ Partial Public Class norriBexSto
                 FillerSeqNotext = "^" & DayLocation
                 Panel7.Visible = False
                 UpbotBoolen = 0
-                Com316616()
+                ShowSalesFileAtKey()
             End If
         End If
 
@@ -113,7 +113,7 @@ Partial Public Class norriBexSto
     ''' Fills DisPlayNo cells 0-55 (headers in 0-13, days from 14) and the totals in cell 100 for
     ''' the given date, then sets StartSeqNo to that day's cell.
     ''' </summary>
-    Private Sub ComYearMonth(ByVal Cyear As Integer, ByVal Cmonth As Integer, ByVal Cday As Integer)
+    Private Sub FillCalendarMonth(ByVal Cyear As Integer, ByVal Cmonth As Integer, ByVal Cday As Integer)
         Dim Num1, DayNum, MonthDay, ThisMonthDay1, ThisWeek1 As Long
         Dim ThisYear4, ThisYear100, ThisYear400 As Long
         Dim Num2, Num3 As Integer
@@ -478,7 +478,7 @@ vbot5:
             StartSeqNo = 13 + Cday + ThisWeek1
 
         End If
-        Call ShowWaitCursor1()
+        Call HideWaitCursor()
     End Sub
     Private Sub picturebox5_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox5.MouseUp
         Dim ColPoint, RowPoint As Integer
@@ -495,8 +495,8 @@ vbot5:
         ' Cells 0-13 are headers, so taps on them change nothing.
         If ReadSales2 > 13 Then
             StartSeqNo = ReadSales2
-            ColS1 = ColPoint
-            RowS1 = RowPoint
+            CalendarColumn = ColPoint
+            CalendarRow = RowPoint
             ReadSales7 = DisPlayNo(ReadSales2)
             ReadSales3 = Tdate1.Year
             ReadSales4 = Tdate1.Month
@@ -528,8 +528,8 @@ vbot5:
                 UpStartSeqNo = -1
             End If
             Tdate1 = ReadSales3 & "/" & ReadSales4 & "/" & ReadSales7
-            Call ComYearMonth(Tdate1.Year, Tdate1.Month, Tdate1.Day)
-            InitDraw()
+            Call FillCalendarMonth(Tdate1.Year, Tdate1.Month, Tdate1.Day)
+            DrawCalendar()
         End If
 
     End Sub

@@ -17,7 +17,7 @@ Imports OpenNETCF.WindowsCE.Notification
 Partial Public Class norriBexSto
 	Inherits System.Windows.Forms.Form
 
-    Private Sub InitDraw()
+    Private Sub DrawCalendar()
         Dim GraphicsNow, GraphicsB As Graphics
         Dim I As Integer
 
@@ -32,10 +32,10 @@ Partial Public Class norriBexSto
         PictureBox6.Image = Bmp3
 
         ' Bmp4 must exist at this point. MenuItem59 sets it to Nothing, so it has to be recreated
-        ' before InitDraw runs again.
+        ' before DrawCalendar runs again.
         GraphicsB = Graphics.FromImage(Bmp4)
 
-        OverSeqGameNo = 55
+        LastCellNo = 55
         QuantityNO = 56
         ' Fix truncates toward zero, giving 34.
         WideNO = Fix(34.285714285714285)
@@ -55,7 +55,7 @@ Partial Public Class norriBexSto
             DailyDrawNoB(StartSeqNo).draw(GraphicsB)
         Else
             LineNOa1 = 0
-            For I = 0 To OverSeqGameNo
+            For I = 0 To LastCellNo
                 DailyDrawNoB(I) = New DailyList(I)
                 DailyDrawNoB(I).setLocation(I)
                 DailyDrawNoB(I).draw(GraphicsB)
@@ -82,25 +82,25 @@ Partial Public Class norriBexSto
 
     Private Sub MenuItem86_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem86.Click
         ' Items 86 and 89 run the customer-limited search.
-        ReadPrice()
+        ReadCustomerPrices()
     End Sub
     Private Sub MenuItem87_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem87.Click
         ' Items 87 and 90 run the product-only search.
-        ReadPrice1()
+        ReadAllPrices()
     End Sub
 
     Private Sub MenuItem89_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem89.Click
-        ReadPrice()
+        ReadCustomerPrices()
     End Sub
     Private Sub MenuItem90_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem90.Click
-        ReadPrice1()
+        ReadAllPrices()
     End Sub
     ''' <summary>
     ''' Searches the sales file for records of the customer in TextBox3 that contain the product in
     ''' TextBox7. Each match is written to the temp file, and the result panel is shown. Both fields
     ''' must be filled in.
     ''' </summary>
-    Function ReadPrice()
+    Function ReadCustomerPrices()
         Dim FillerSW1 As System.IO.StreamWriter
         Dim CurrentLen As Integer
         Dim ProductNoLen, FileLength, SeqNo2, flagNo1, I As Integer
@@ -120,20 +120,20 @@ Partial Public Class norriBexSto
         flagNo1 = 0
 
         If System.IO.File.Exists(OpenTextDir1) = False Then
-            FillerNow = FillerSeqNoAdd("Data not found", ThisYear)
-            MsgBox(FillerNow, MsgBoxStyle.OkOnly, Smes1)
+            FillerNow = Translate("Data not found", Language)
+            MsgBox(FillerNow, MsgBoxStyle.OkOnly, MessageTitle)
             Exit Function
         End If
         If Trim(TextBox3.Text) = "" Then
-            Filler = FillerSeqNoAdd("Please input ", ThisYear)
-            Filler = Filler & FillerSeqNoAdd("CustomerNo", ThisYear)
-            MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+            Filler = Translate("Please input ", Language)
+            Filler = Filler & Translate("CustomerNo", Language)
+            MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
             Exit Function
         End If
         If Trim(TextBox7.Text) = "" Then
-            Filler = FillerSeqNoAdd("Please input ", ThisYear)
-            Filler = Filler & FillerSeqNoAdd("ProductNo", ThisYear)
-            MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+            Filler = Translate("Please input ", Language)
+            Filler = Filler & Translate("ProductNo", Language)
+            MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
             Exit Function
         End If
 
@@ -164,8 +164,8 @@ Partial Public Class norriBexSto
 
         ' A file under 100 bytes is treated as holding no data.
         If FileLength < 100 Then
-            FillerNow = FillerSeqNoAdd("Data not found", ThisYear)
-            MsgBox(FillerNow, MsgBoxStyle.OkOnly, Smes1)
+            FillerNow = Translate("Data not found", Language)
+            MsgBox(FillerNow, MsgBoxStyle.OkOnly, MessageTitle)
             Exit Function
         End If
 
@@ -363,12 +363,12 @@ Partial Public Class norriBexSto
 
         FillerSW1.Close()
         OneByte = Nothing
-        ShowWaitCursor1()
+        HideWaitCursor()
 
         ' CurrentLen counts the lines written. When it is zero, the result panel is not shown.
         If CurrentLen = 0 Then
-            FillerNow = FillerSeqNoAdd("Data not found", ThisYear)
-            MsgBox(FillerNow, MsgBoxStyle.OkOnly, Smes1)
+            FillerNow = Translate("Data not found", Language)
+            MsgBox(FillerNow, MsgBoxStyle.OkOnly, MessageTitle)
             Exit Function
         End If
 
@@ -407,9 +407,9 @@ Partial Public Class norriBexSto
         Bmp1 = Nothing
         Bmp1 = New Bitmap(480, 276)
         Menu = MainMenu3
-        MenuItem18.Text = FillerSeqNoAdd("Return", ThisYear)
-        MenuItem17.Text = FillerSeqNoAdd("Done", ThisYear)
-        MenuItem14.Text = FillerSeqNoAdd("AddItem-Undone", ThisYear)
+        MenuItem18.Text = Translate("Return", Language)
+        MenuItem17.Text = Translate("Done", Language)
+        MenuItem14.Text = Translate("AddItem-Undone", Language)
         MenuItem14.Enabled = False
         PanelA4.Visible = False
         PanelA5.Visible = False
@@ -420,17 +420,17 @@ Partial Public Class norriBexSto
                 Sr24.Close()
                 AEndPos()
             Else
-                InitDraw31()
+                DrawPickList()
             End If
         End If
         Label12.Focus()
     End Function
 
     ''' <summary>
-    ''' Works like ReadPrice but matches the product in TextBox7 in any record, with no customer
+    ''' Works like ReadCustomerPrices but matches the product in TextBox7 in any record, with no customer
     ''' filter. Only TextBox7 is required.
     ''' </summary>
-    Function ReadPrice1()
+    Function ReadAllPrices()
         Dim FillerSW1 As System.IO.StreamWriter
         Dim CurrentLen As Integer
         Dim ProductNoLen, FileLength, SeqNo2, flagNo1, I As Integer
@@ -450,14 +450,14 @@ Partial Public Class norriBexSto
         flagNo1 = 0
 
         If System.IO.File.Exists(OpenTextDir1) = False Then
-            FillerNow = FillerSeqNoAdd("Data not found", ThisYear)
-            MsgBox(FillerNow, MsgBoxStyle.OkOnly, Smes1)
+            FillerNow = Translate("Data not found", Language)
+            MsgBox(FillerNow, MsgBoxStyle.OkOnly, MessageTitle)
             Exit Function
         End If
         If Trim(TextBox7.Text) = "" Then
-            Filler = FillerSeqNoAdd("Please input ", ThisYear)
-            Filler = Filler & FillerSeqNoAdd("ProductNo", ThisYear)
-            MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+            Filler = Translate("Please input ", Language)
+            Filler = Filler & Translate("ProductNo", Language)
+            MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
             Exit Function
         End If
 
@@ -481,8 +481,8 @@ Partial Public Class norriBexSto
         Sr34.Close()
 
         If FileLength < 100 Then
-            FillerNow = FillerSeqNoAdd("Data not found", ThisYear)
-            MsgBox(FillerNow, MsgBoxStyle.OkOnly, Smes1)
+            FillerNow = Translate("Data not found", Language)
+            MsgBox(FillerNow, MsgBoxStyle.OkOnly, MessageTitle)
             Exit Function
         End If
 
@@ -662,11 +662,11 @@ Partial Public Class norriBexSto
 
         FillerSW1.Close()
         OneByte = Nothing
-        ShowWaitCursor1()
+        HideWaitCursor()
 
         If CurrentLen = 0 Then
-            FillerNow = FillerSeqNoAdd("Data not found", ThisYear)
-            MsgBox(FillerNow, MsgBoxStyle.OkOnly, Smes1)
+            FillerNow = Translate("Data not found", Language)
+            MsgBox(FillerNow, MsgBoxStyle.OkOnly, MessageTitle)
             Exit Function
         End If
 
@@ -703,9 +703,9 @@ Partial Public Class norriBexSto
         Bmp1 = Nothing
         Bmp1 = New Bitmap(480, 276)
         Menu = MainMenu3
-        MenuItem18.Text = FillerSeqNoAdd("Return", ThisYear)
-        MenuItem17.Text = FillerSeqNoAdd("Done", ThisYear)
-        MenuItem14.Text = FillerSeqNoAdd("AddItem-Undone", ThisYear)
+        MenuItem18.Text = Translate("Return", Language)
+        MenuItem17.Text = Translate("Done", Language)
+        MenuItem14.Text = Translate("AddItem-Undone", Language)
         MenuItem14.Enabled = False
         PanelA4.Visible = False
         PanelA5.Visible = False
@@ -714,7 +714,7 @@ Partial Public Class norriBexSto
                 Sr24.Close()
                 AEndPos()
             Else
-                InitDraw31()
+                DrawPickList()
             End If
         End If
         Label12.Focus()
@@ -799,8 +799,8 @@ Partial Public Class norriBexSto
             ' English-style culture.
             TextBox6.Text = FormatNumber(aSeq, Dot, TriState.True, TriState.True, TriState.True)
         Catch er As Exception
-            Filler = FillerSeqNoAdd("Only numeric character", ThisYear)
-            MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+            Filler = Translate("Only numeric character", Language)
+            MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
         End Try
 
     End Sub

@@ -13,8 +13,8 @@ Partial Public Class norriBexSto
             TextBox9.Text = FormatNumber(MyNumber, Dot, TriState.True, TriState.True, TriState.True)
         Catch ex As Exception
             ' When the parse fails, the text is left as typed and only the warning is shown.
-            Filler = FillerSeqNoAdd("Only numeric character", ThisYear)
-            MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+            Filler = Translate("Only numeric character", Language)
+            MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
         End Try
     End Sub
     Private Sub TextBox11_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox11.LostFocus
@@ -23,8 +23,8 @@ Partial Public Class norriBexSto
             Dim MyNumber As Double = CDbl(TextBox11.Text)
             TextBox11.Text = FormatNumber(MyNumber, Dot, TriState.True, TriState.True, TriState.True)
         Catch ex As Exception
-            Filler = FillerSeqNoAdd("Only numeric character", ThisYear)
-            MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+            Filler = Translate("Only numeric character", Language)
+            MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
         End Try
     End Sub
     Private Sub TextBox17_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox17.LostFocus
@@ -33,8 +33,8 @@ Partial Public Class norriBexSto
             Dim MyNumber As Double = CDbl(TextBox17.Text)
             TextBox17.Text = FormatNumber(MyNumber, Dot, TriState.True, TriState.True, TriState.True)
         Catch ex As Exception
-            Filler = FillerSeqNoAdd("Only numeric character", ThisYear)
-            MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+            Filler = Translate("Only numeric character", Language)
+            MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
         End Try
     End Sub
     Private Sub TextBox6_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox6.KeyPress
@@ -120,7 +120,7 @@ End Class
 Public Class DailyList
     Dim image As System.Drawing.Bitmap = New Bitmap(WideNO, SubWideNO)  '準長方形
     Dim f As Font = New Font("Impact", 14, FontStyle.Regular)
-    Dim chords As Point = New System.Drawing.Point()
+    Dim origin As Point = New System.Drawing.Point()
     '========================================================================================================================================
     Public position As Integer = 0
     Public number As Integer
@@ -196,8 +196,8 @@ Public Class DailyList
             ' example, 23 gives row 3, column 2.
             Dim w1 = Int(thisnumber / 7)
             Dim w2 = thisnumber - (w1 * 7)
-            ColS1 = w2
-            RowS1 = w1
+            CalendarColumn = w2
+            CalendarRow = w1
         End If
         If Blue = 1 Then
             Dim Brrr As SolidBrush = New SolidBrush(Color.Blue)
@@ -248,7 +248,7 @@ Public Class DailyList
 
     End Sub
     Public Sub draw(ByVal g As Graphics)
-        g.DrawImage(image, chords.X, chords.Y)
+        g.DrawImage(image, origin.X, origin.Y)
     End Sub
     ''' <summary>
     ''' Places the cell on the grid by the same seven-column rule. Cell 23 is drawn at (2 * WideNO,
@@ -259,7 +259,7 @@ Public Class DailyList
         Dim w11 = loc - (w1 * 7)
         w1 = w1 * SubWideNO
         w11 = w11 * WideNO
-        Me.chords = New Point(w11, w1)
+        Me.origin = New Point(w11, w1)
         position = loc
     End Sub
 End Class

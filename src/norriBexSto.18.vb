@@ -5,10 +5,10 @@ Partial Public Class norriBexSto
 
     ''' <summary>
     ''' Looks for the key in OpenTextDir1 with DirS0 set to the record. Returns -2 when the key is
-    ''' there (LView3 = its offset), else the offset of the first record that sorts after the key,
+    ''' there (FoundRecordOffset = its offset), else the offset of the first record that sorts after the key,
     ''' or -1 when none does.
     ''' </summary>
-    Public Function FillerWriteFile22(ByVal FSno As String, ByVal record As String) As Integer
+    Public Function LocateRecord(ByVal FSno As String, ByVal record As String) As Integer
         Dim Result As Integer = -1
         DirS0 = record
         ShowWaitCursor()
@@ -17,7 +17,7 @@ Partial Public Class norriBexSto
             Dim fillerSeq1 As Byte() = System.Text.Encoding.UTF8.GetBytes(FSno)
             Result = FindSequence(Data2, fillerSeq1)
             If Result >= 0 Then
-                LView3 = 3 + Result
+                FoundRecordOffset = 3 + Result
                 Return -2
             End If
             Result = FindSequence1(Data2, fillerSeq1)
@@ -27,33 +27,33 @@ Partial Public Class norriBexSto
     End Function
 
     ''' <summary>
-    ''' The search of FillerWriteFile22 for the key of the selected record, with that record as
+    ''' The search of LocateRecord for the key of the selected record, with that record as
     ''' DirS0; FSno is not used.
     ''' </summary>
-    Public Function FillerWriteFile21(ByVal FSno As String) As Integer
-        Return FillerWriteFile22(FillerSeqNotext, EditFillerText)
+    Public Function LocateSelectedRecord(ByVal FSno As String) As Integer
+        Return LocateRecord(FillerSeqNotext, EditFillerText)
     End Function
 
     ''' <summary>
-    ''' Sets LView4 to the byte offset of the next "^" after pg3, the start of the following
+    ''' Sets NextRecordOffset to the byte offset of the next "^" after pg3, the start of the following
     ''' record, or to the file length when no record follows.
     ''' </summary>
-    Public Function FillerWriteFile4(ByVal pg3 As Integer) As String
+    Public Function FindNextRecord(ByVal pg3 As Integer) As String
         Dim Data1 As Byte() = File.ReadAllBytes(OpenTextDir1)
-        LView4 = Array.IndexOf(Data1, CByte(AscW("^")), pg3 + 1)
-        If LView4 < 0 Then LView4 = Data1.Length
+        NextRecordOffset = Array.IndexOf(Data1, CByte(AscW("^")), pg3 + 1)
+        If NextRecordOffset < 0 Then NextRecordOffset = Data1.Length
     End Function
 
     ''' <summary>
     ''' Writes OpenTextDir1b as bytes 0 to pg3 of OpenTextDir1, then DirS0 and CRLF when LView2 is
-    ''' 1, then the bytes from LView4 on. A negative pg3 writes nothing.
+    ''' 1, then the bytes from NextRecordOffset on. A negative pg3 writes nothing.
     ''' </summary>
-    Public Function FillerWriteFile3(ByVal pg3 As Integer) As String
+    Public Function WriteReplacingRecord(ByVal pg3 As Integer) As String
         If File.Exists(OpenTextDir1b) Then File.Delete(OpenTextDir1b)
         If pg3 >= 0 Then
             Dim dirstr As String = Nothing
             If LView2 = 1 Then dirstr = DirS0
-            SpliceFile(OpenTextDir1, OpenTextDir1b, pg3, dirstr, LView4)
+            SpliceFile(OpenTextDir1, OpenTextDir1b, pg3, dirstr, NextRecordOffset)
         End If
     End Function
 
@@ -61,7 +61,7 @@ Partial Public Class norriBexSto
     ''' Writes OpenTextDir1b as OpenTextDir1 with DirS0 and CRLF inserted at byte pg3, or appended
     ''' when pg3 is negative.
     ''' </summary>
-    Public Function FillerWriteFile1(ByVal pg3 As Integer) As String
+    Public Function WriteInsertingRecord(ByVal pg3 As Integer) As String
         SpliceFile(OpenTextDir1, OpenTextDir1b, pg3, DirS0, pg3)
     End Function
 
@@ -69,22 +69,22 @@ Partial Public Class norriBexSto
     ''' Checks the item in the entry fields before its line is written: 0 when it can be written,
     ''' else 1 after saying why.
     ''' </summary>
-    Function WritePro(ByVal Wp As Short) As Short
+    Function CheckItemEntry(ByVal Wp As Short) As Short
         Dim ProductNo As String = Trim(TextBox7.Text)
         If ProductNo = "" Then
-            Filler = FillerSeqNoAdd("Please input ", ThisYear) & FillerSeqNoAdd("ProductNo", ThisYear)
+            Filler = Translate("Please input ", Language) & Translate("ProductNo", Language)
         ElseIf ProductNo.Length > 16 Then
-            Filler = FillerSeqNoAdd("ProductNo", ThisYear) & " " & FillerSeqNoAdd("Up to 16 characters", ThisYear)
+            Filler = Translate("ProductNo", Language) & " " & Translate("Up to 16 characters", Language)
         ElseIf (TextBox9.Text <> "" And Not IsNumeric(TextBox9.Text)) Or (TextBox11.Text <> "" And Not IsNumeric(TextBox11.Text)) Or (TextBox17.Text <> "" And Not IsNumeric(TextBox17.Text)) Then
-            ' WriteItem converts these three boxes, which the LostFocus check only warns about.
-            Filler = FillerSeqNoAdd("Only numeric character", ThisYear)
+            ' BuildItemRecord converts these three boxes, which the LostFocus check only warns about.
+            Filler = Translate("Only numeric character", Language)
         ElseIf (ProductNo & TextBox8.Text & TextBox13.Text & TextBox14.Text).IndexOfAny((Chr(34) & Chr(42) & Chr(124) & Chr(126)).ToCharArray()) >= 0 Then
             ' As on Save: "|" starts an item and "~" ends each of its text fields.
-            Filler = FillerSeqNoAdd("Don't including characters.", ThisYear) & "(" & Chr(34) & " and " & Chr(42) & " and " & Chr(124) & " and " & Chr(126) & ")"
+            Filler = Translate("Don't including characters.", Language) & "(" & Chr(34) & " and " & Chr(42) & " and " & Chr(124) & " and " & Chr(126) & ")"
         Else
             Return 0
         End If
-        MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+        MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
         Return 1
     End Function
 
@@ -98,12 +98,12 @@ Partial Public Class norriBexSto
 
     ''' <summary>
     ''' Scrolls the report: the row at the bar's value comes to the top of the page.
-    ''' InitDraw33 sets GotNo1 to 1 while it moves the bar; an empty report has no rows to show.
+    ''' DrawReportPage sets SuppressScroll to 1 while it moves the bar; an empty report has no rows to show.
     ''' </summary>
     Private Sub VScrollBar4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VScrollBar4.ValueChanged
-        If GotNo1 = 0 And VScrollBar4.Value < ArList.Count Then
+        If SuppressScroll = 0 And VScrollBar4.Value < ArList.Count Then
             ACountd1 = VScrollBar4.Value
-            InitDraw33()
+            DrawReportPage()
         End If
     End Sub
 
@@ -115,7 +115,7 @@ Partial Public Class norriBexSto
         Dim row As Integer = e.Y \ 18 - 1
         If row >= 0 And row < 10 And ACountd1 + row < ArList.Count Then
             AUpButtom = row
-            InitDraw33()
+            DrawReportPage()
         End If
     End Sub
 
@@ -138,25 +138,25 @@ Partial Public Class norriBexSto
         Tab5 = 7
         Me.Text = FillerMeText
         Menu = MainMenu7
-        MenuItem76.Text = FillerSeqNoAdd("Done", ThisYear)
-        MenuItem77.Text = FillerSeqNoAdd("Menu", ThisYear)
-        MenuItem4.Text = FillerSeqNoAdd("Update", ThisYear)
-        MenuItem34.Text = FillerSeqNoAdd("Add Item", ThisYear)
-        MenuItem36.Text = FillerSeqNoAdd("Update Item", ThisYear)
-        MenuItem47.Text = FillerSeqNoAdd("Insert Item", ThisYear)
-        MenuItem48.Text = FillerSeqNoAdd("Delete Item", ThisYear)
-        MenuItem85.Text = FillerSeqNoAdd("Image", ThisYear)
-        MenuItem10.Text = FillerSeqNoAdd("Import photograph", ThisYear)
-        MenuItem41.Text = FillerSeqNoAdd("View image", ThisYear)
-        MenuItem39.Text = FillerSeqNoAdd("Import image file", ThisYear)
-        MenuItem42.Text = FillerSeqNoAdd("Delete image", ThisYear)
-        MenuItem86.Text = FillerSeqNoAdd("Price history(customer)", ThisYear)
-        MenuItem87.Text = FillerSeqNoAdd("Price history(All)", ThisYear)
+        MenuItem76.Text = Translate("Done", Language)
+        MenuItem77.Text = Translate("Menu", Language)
+        MenuItem4.Text = Translate("Update", Language)
+        MenuItem34.Text = Translate("Add Item", Language)
+        MenuItem36.Text = Translate("Update Item", Language)
+        MenuItem47.Text = Translate("Insert Item", Language)
+        MenuItem48.Text = Translate("Delete Item", Language)
+        MenuItem85.Text = Translate("Image", Language)
+        MenuItem10.Text = Translate("Import photograph", Language)
+        MenuItem41.Text = Translate("View image", Language)
+        MenuItem39.Text = Translate("Import image file", Language)
+        MenuItem42.Text = Translate("Delete image", Language)
+        MenuItem86.Text = Translate("Price history(customer)", Language)
+        MenuItem87.Text = Translate("Price history(All)", Language)
     End Function
 
     ''' <summary>
     ''' Opens the search screen: Panel312 with the search text, its history button and the period,
-    ''' under MainMenu312. The list's counts are kept for Done (Com316616), and a missing search
+    ''' under MainMenu312. The list's counts are kept for Done (ShowSalesFileAtKey), and a missing search
     ''' history starts with the code's own default list.
     ''' </summary>
     Private Sub MenuItem9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem9.Click
@@ -183,8 +183,8 @@ Partial Public Class norriBexSto
         Panel312.Visible = True
         Panelp2.Visible = False
         Menu = MainMenu312
-        MenuItem312.Text = FillerSeqNoAdd("Done", ThisYear)
-        MenuItem313.Text = FillerSeqNoAdd("Search", ThisYear)
+        MenuItem312.Text = Translate("Done", Language)
+        MenuItem313.Text = Translate("Search", Language)
         TextBox312.Focus()
     End Sub
 

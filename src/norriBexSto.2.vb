@@ -42,7 +42,7 @@ Partial Public Class norriBexSto
         FillerSeqNotext = ""
         FillerSeqNoJpg = ""
         EditFillerText = ""
-        TimeOutfile = ""
+        LastExportFile = ""
         OpenTextDir3 = OpenDataDirTemp + "\" + "SalesItemTemp.txt"
         Ndate3 = System.DateTime.Now.Date
         Try
@@ -78,8 +78,8 @@ Partial Public Class norriBexSto
                 ' gets the BBLine suffix.
                 If ii = 2 Then
                     If NoReg = 1 And ii = 2 Then
-                        BBLine = "(" + FillerSeqNoAdd("Trail", ThisYear)
-                        BBLine = BBLine + "3" + FillerSeqNoAdd("file", ThisYear) + ")"
+                        BBLine = "(" + Translate("Trail", Language)
+                        BBLine = BBLine + "3" + Translate("file", Language) + ")"
                         Exit For
                     End If
                 End If
@@ -102,14 +102,14 @@ Partial Public Class norriBexSto
                 TextBox10.Text = ""
             End If
             Me.Menu = Me.MainMenu2
-            MenuItem12.Text = FillerSeqNoAdd("Done", ThisYear)
-            MenuItem13.Text = FillerSeqNoAdd("Menu", ThisYear)
-            MenuItem15.Text = FillerSeqNoAdd("Open", ThisYear)
-            MenuItem50.Text = FillerSeqNoAdd("Email this file", ThisYear)
-            Label11.Text = FillerSeqNoAdd("File", ThisYear)
+            MenuItem12.Text = Translate("Done", Language)
+            MenuItem13.Text = Translate("Menu", Language)
+            MenuItem15.Text = Translate("Open", Language)
+            MenuItem50.Text = Translate("Email this file", Language)
+            Label11.Text = Translate("File", Language)
             Label14.Text = ""
-            Label21.Text = FillerSeqNoAdd("Create or open Sales file", ThisYear)
-            FillerS3 = FillerSeqNoAdd("Invoice", ThisYear)
+            Label21.Text = Translate("Create or open Sales file", Language)
+            FillerS3 = Translate("Invoice", Language)
             FillerS7 = FillerS3 + BBLine
             Me.Text = FillerS7
             Dim st As Point
@@ -120,18 +120,18 @@ Partial Public Class norriBexSto
             st.X = 0
             st.Y = 160
             Me.Panel6.Location = st
-            ShowWaitCursor1()
+            HideWaitCursor()
             Me.TextBox10.Focus()
         Catch ex As Exception
-            ShowWaitCursor1()
-            Filler = FillerSeqNoAdd("Create data before run this program", ThisYear)
-            MsgBox(Filler & ex.ToString, MsgBoxStyle.OKOnly, Smes1)
+            HideWaitCursor()
+            Filler = Translate("Create data before run this program", Language)
+            MsgBox(Filler & ex.ToString, MsgBoxStyle.OKOnly, MessageTitle)
         End Try
     End Sub
     Function OpenInv()
-        ShowWaitCursor1()
+        HideWaitCursor()
         ' -1 marks "no records counted". It becomes 0 or more only when ComputeLength has run on
-        ' an existing file, which decides whether EndPos or InitDraw3 runs below.
+        ' an existing file, which decides whether EndPos or DrawListPage runs below.
         ButtomRecord = -1
         DataLong = 0
         ButtomRecord6 = 0
@@ -186,45 +186,45 @@ Partial Public Class norriBexSto
         Bmp2 = New System.Drawing.Bitmap(480, 276)
         Me.PictureBox3.Image = Nothing
 
-        MenuItem11.Text = FillerSeqNoAdd("New", ThisYear)
-        MenuItem2.Text = FillerSeqNoAdd("Menu", ThisYear)
-        MenuItem3.Text = FillerSeqNoAdd("Edit", ThisYear)
-        MenuItem1.Text = FillerSeqNoAdd("Done", ThisYear)
-        MenuItem25.Text = FillerSeqNoAdd("Delete", ThisYear)
-        MenuItem6.Text = FillerSeqNoAdd("New(protect)", ThisYear)
-        MenuItem9.Text = FillerSeqNoAdd("Search", ThisYear)
+        MenuItem11.Text = Translate("New", Language)
+        MenuItem2.Text = Translate("Menu", Language)
+        MenuItem3.Text = Translate("Edit", Language)
+        MenuItem1.Text = Translate("Done", Language)
+        MenuItem25.Text = Translate("Delete", Language)
+        MenuItem6.Text = Translate("New(protect)", Language)
+        MenuItem9.Text = Translate("Search", Language)
 
-        Filler = FillerSeqNoAdd("Reports", ThisYear)
+        Filler = Translate("Reports", Language)
         MenuItem23.Text = Filler
-        Filler = Filler & "(" & FillerSeqNoAdd("Focus of customer", ThisYear) & ")"
+        Filler = Filler & "(" & Translate("Focus of customer", Language) & ")"
         MenuItem8.Text = Filler
 
-        MenuItem58.Text = FillerSeqNoAdd("Calendar", ThisYear)
-        MenuItem117.Text = FillerSeqNoAdd("SMS to", ThisYear)
-        MenuItem37.Text = FillerSeqNoAdd("Image", ThisYear)
-        MenuItem55.Text = FillerSeqNoAdd("View image", ThisYear)
-        MenuItem56.Text = FillerSeqNoAdd("Import photograph", ThisYear)
-        MenuItem57.Text = FillerSeqNoAdd("Delete image", ThisYear)
-        MenuItem49.Text = FillerSeqNoAdd("MMS to", ThisYear)
+        MenuItem58.Text = Translate("Calendar", Language)
+        MenuItem117.Text = Translate("SMS to", Language)
+        MenuItem37.Text = Translate("Image", Language)
+        MenuItem55.Text = Translate("View image", Language)
+        MenuItem56.Text = Translate("Import photograph", Language)
+        MenuItem57.Text = Translate("Delete image", Language)
+        MenuItem49.Text = Translate("MMS to", Language)
 
-        Label9.Text = FillerSeqNoAdd("Date", ThisYear)
-        Label1.Text = FillerSeqNoAdd("Customer", ThisYear)
-        Label7.Text = FillerSeqNoAdd("Received", ThisYear)
-        Label3.Text = FillerSeqNoAdd("Memo", ThisYear)
-        Label2.Text = FillerSeqNoAdd("Delevery", ThisYear)
-        Label5.Text = FillerSeqNoAdd("Product", ThisYear)
-        Label4.Text = FillerSeqNoAdd("Quantity", ThisYear)
-        Label10.Text = FillerSeqNoAdd("Remark", ThisYear)
-        Label8.Text = FillerSeqNoAdd("SalePrice", ThisYear)
-        CheckBox5.Text = FillerSeqNoAdd("Received Up", ThisYear)
-        Label28.Text = FillerSeqNoAdd("CostPrice", ThisYear)
-        DisPlayNo(95) = FillerSeqNoAdd("Cost", ThisYear)
-        DisPlayNo(96) = FillerSeqNoAdd("Profit", ThisYear)
+        Label9.Text = Translate("Date", Language)
+        Label1.Text = Translate("Customer", Language)
+        Label7.Text = Translate("Received", Language)
+        Label3.Text = Translate("Memo", Language)
+        Label2.Text = Translate("Delevery", Language)
+        Label5.Text = Translate("Product", Language)
+        Label4.Text = Translate("Quantity", Language)
+        Label10.Text = Translate("Remark", Language)
+        Label8.Text = Translate("SalePrice", Language)
+        CheckBox5.Text = Translate("Received Up", Language)
+        Label28.Text = Translate("CostPrice", Language)
+        DisPlayNo(95) = Translate("Cost", Language)
+        DisPlayNo(96) = Translate("Profit", Language)
         PictureBox8.Image = MakeBitmap5(PictureBox8.Width, PictureBox8.Height, OpenDataDirData & "\" & "ItemMenuClick.bmp")
 
         m_picker.Value = System.DateTime.Now.Date
 
-        FillerS3 = FillerSeqNoAdd("Invoice", ThisYear)
+        FillerS3 = Translate("Invoice", Language)
         Me.Text = FillerS3
         FillerMeText = Me.Text
 
@@ -234,7 +234,7 @@ Partial Public Class norriBexSto
                 Sr23.Close()
                 EndPos()
             Else
-                InitDraw3()
+                DrawListPage()
             End If
         End If
         Me.Label22.Focus()
@@ -257,8 +257,8 @@ Partial Public Class norriBexSto
     ''' </summary>
     Function MailOutfile(ByVal Os1 As String, ByVal Os2 As String)
         If System.IO.File.Exists(Os1) = False Then
-            Filler = FillerSeqNoAdd("File not found.", ThisYear)
-            MsgBox(Filler, MsgBoxStyle.OKOnly, Smes1)
+            Filler = Translate("File not found.", Language)
+            MsgBox(Filler, MsgBoxStyle.OKOnly, MessageTitle)
             Exit Function
         End If
         If System.IO.File.Exists(Os2) = False Then
@@ -314,10 +314,10 @@ Partial Public Class norriBexSto
     End Sub
     Private Sub MenuItem53_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem53.Click
         Dim Os2 As String
-        ' TimeOutfile is cleared on form load, so this does nothing until another step sets it.
-        If TimeOutfile = "" Then Exit Sub
+        ' LastExportFile is cleared on form load, so this does nothing until another step sets it.
+        If LastExportFile = "" Then Exit Sub
         Os2 = OpenDataDirData + "\" + "MailAddressSales2.txt"
-        MailOutfile(TimeOutfile, Os2)
+        MailOutfile(LastExportFile, Os2)
     End Sub
     ''' <summary>
     ''' Counts records as CR bytes (13) in 100000-byte chunks from offset 3, after the 3-byte UTF-8
@@ -619,17 +619,17 @@ Partial Public Class norriBexSto
         m_picker.Value = CDate(System.DateTime.Now.Year & "/" & System.DateTime.Now.Month & "/" & System.DateTime.Now.Day)
         Tab5 = 6
 
-        MenuItem16.Text = FillerSeqNoAdd("Done", ThisYear)
-        MenuItem68.Text = FillerSeqNoAdd("Menu", ThisYear)
-        MenuItem26.Text = FillerSeqNoAdd("Save", ThisYear)
-        MenuItem27.Text = FillerSeqNoAdd("Add Item", ThisYear)
-        MenuItem29.Text = FillerSeqNoAdd("Replace Item", ThisYear)
-        MenuItem30.Text = FillerSeqNoAdd("Insert Item", ThisYear)
-        MenuItem33.Text = FillerSeqNoAdd("Delete Item", ThisYear)
-        MenuItem89.Text = FillerSeqNoAdd("Price history(customer)", ThisYear)
-        MenuItem90.Text = FillerSeqNoAdd("Price history(All)", ThisYear)
+        MenuItem16.Text = Translate("Done", Language)
+        MenuItem68.Text = Translate("Menu", Language)
+        MenuItem26.Text = Translate("Save", Language)
+        MenuItem27.Text = Translate("Add Item", Language)
+        MenuItem29.Text = Translate("Replace Item", Language)
+        MenuItem30.Text = Translate("Insert Item", Language)
+        MenuItem33.Text = Translate("Delete Item", Language)
+        MenuItem89.Text = Translate("Price history(customer)", Language)
+        MenuItem90.Text = Translate("Price history(All)", Language)
 
-        FillerNew = FillerSeqNoAdd("New", ThisYear)
+        FillerNew = Translate("New", Language)
         Me.Text = FillerNew
 
         ' These B-prefixed values reset the item list state. ButtomRecord -1 again means no items.
@@ -639,9 +639,9 @@ Partial Public Class norriBexSto
         BLGrid1 = 0
         BDgId1 = 0
         BDataLong = 0
-        GotNo1 = 1
+        SuppressScroll = 1
         Me.VScrollBar3.Maximum = 0
-        GotNo1 = 0
+        SuppressScroll = 0
         PictureBox4.Image = MakeBitmap4(PictureBox4.Width, PictureBox4.Height)
         ' Deleting the temporary item file makes a new invoice start with no items carried over
         ' from the last one.

@@ -16,20 +16,20 @@ Partial Public Class norriBexSto
 		Dim CustomerBalance As Double
 		DrawFlag = 0
 		If NoReg = 1 And DataLong >= 30 Then
-			Filler = FillerSeqNoAdd("The trail version is limited to 30 records", ThisYear)
-			MsgBox(Filler, 0, Smes1)
+			Filler = Translate("The trail version is limited to 30 records", Language)
+			MsgBox(Filler, 0, MessageTitle)
 			Exit Sub
 		End If
 		If NoReg = 1 And BDataLong >= 11 Then
-			Filler = FillerSeqNoAdd("The trail version is limited to 10 body items", ThisYear)
-			MsgBox(Filler, 0, Smes1)
+			Filler = Translate("The trail version is limited to 10 body items", Language)
+			MsgBox(Filler, 0, MessageTitle)
 			Exit Sub
 		End If
 		Dim CustomerNo As String = Trim(TextBox3.Text)
 		If CustomerNo.Length > 10 Then
-			Filler = FillerSeqNoAdd("CustomerNo", ThisYear)
-			Filler = Filler & " " & FillerSeqNoAdd("Up to 10 characters", ThisYear)
-			MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+			Filler = Translate("CustomerNo", Language)
+			Filler = Filler & " " & Translate("Up to 10 characters", Language)
+			MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
 			Exit Sub
 		End If
 
@@ -54,8 +54,8 @@ Partial Public Class norriBexSto
 		Try
 			sendTime = m_picker.Value
 		Catch s As Exception
-			Filler = FillerSeqNoAdd("Date error", ThisYear)
-			MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+			Filler = Translate("Date error", Language)
+			MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
 			Exit Sub
 		End Try
 		' All six fields are joined here only so the character check below can scan them at once.
@@ -71,8 +71,8 @@ Partial Public Class norriBexSto
 		' The "~" character separates fields in the saved record and "|" its items, so they are
 		' refused in any input along with the double quote and the asterisk.
 		If CustomerNo.IndexOf(Chr(34)) >= 0 Or CustomerNo.IndexOf(Chr(42)) >= 0 Or CustomerNo.IndexOf(Chr(126)) >= 0 Or CustomerNo.IndexOf(Chr(124)) >= 0 Then
-			Filler = FillerSeqNoAdd("Don't including characters.", ThisYear)
-			MsgBox(Filler & "(" & Chr(34) & " and " & Chr(42) & " and " & Chr(124) & " and " & Chr(126) & ")", MsgBoxStyle.OkOnly, Smes1)
+			Filler = Translate("Don't including characters.", Language)
+			MsgBox(Filler & "(" & Chr(34) & " and " & Chr(42) & " and " & Chr(124) & " and " & Chr(126) & ")", MsgBoxStyle.OkOnly, MessageTitle)
 			Exit Sub
 		End If
 		SeqNoText = ""
@@ -93,8 +93,8 @@ Partial Public Class norriBexSto
 			Try
 				CustomerDiscount = CDbl(TextBox6.Text)
 			Catch s As Exception
-				Filler = FillerSeqNoAdd("Only numeric character", ThisYear)
-				MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+				Filler = Translate("Only numeric character", Language)
+				MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
 				Exit Sub
 			End Try
 		End If
@@ -214,38 +214,38 @@ Partial Public Class norriBexSto
 		' characters are "^" plus the date. If they match, the record is updated under its old
 		' key. Otherwise it is rewritten under a new key and its photo is renamed.
 		If Tab5 = 6 Then
-			recNo = FillerWriteFile22(SeqNoKey, FillerSeqF)
+			recNo = LocateRecord(SeqNoKey, FillerSeqF)
 			If recNo = -2 Then
-				ShowWaitCursor1()
-				MsgBox(FillerSeqNoAdd("Data repeat", ThisYear), MsgBoxStyle.OkOnly, Smes1)
+				HideWaitCursor()
+				MsgBox(Translate("Data repeat", Language), MsgBoxStyle.OkOnly, MessageTitle)
 				Exit Sub
 			End If
-			FillerWriteFile1(recNo)
-			ShowWaitCursor1()
-			If MsgBox(FillerSeqNoAdd("Do you want to save?", ThisYear), MsgBoxStyle.YesNo, Smes1) = MsgBoxResult.No Then Exit Sub
+			WriteInsertingRecord(recNo)
+			HideWaitCursor()
+			If MsgBox(Translate("Do you want to save?", Language), MsgBoxStyle.YesNo, MessageTitle) = MsgBoxResult.No Then Exit Sub
 		ElseIf SeqNoKey.Substring(0, 9) = FillerSeqNotext.Substring(0, 9) Then
 			CustomerNo = ""
 			' The sales file is updated, also from a list of search results, whose file is put
 			' back when nothing is saved.
 			Dim ListFile As String = OpenTextDir1
 			OpenTextDir1 = OpenTextDir1c
-			recNo = FillerWriteFile22(SeqNoKey, FillerSeqF)
-			FillerWriteFile4(LView3)
+			recNo = LocateRecord(SeqNoKey, FillerSeqF)
+			FindNextRecord(FoundRecordOffset)
 			LView2 = 1
-			' Any result other than -2 from FillerWriteFile22 is treated as the record not being
+			' Any result other than -2 from LocateRecord is treated as the record not being
 			' found.
 			If recNo <> -2 Then
 				OpenTextDir1 = ListFile
-				ShowWaitCursor1()
-				Filler = FillerSeqNoAdd("Data not found.", ThisYear)
-				MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+				HideWaitCursor()
+				Filler = Translate("Data not found.", Language)
+				MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
 				Exit Sub
 			End If
-			FillerWriteFile3(LView3)
+			WriteReplacingRecord(FoundRecordOffset)
 			Sr23.Close()
-			ShowWaitCursor1()
-			Filler = FillerSeqNoAdd("Do you want to update?", ThisYear)
-			recNo = MsgBox(Filler, MsgBoxStyle.YesNo, Smes1)
+			HideWaitCursor()
+			Filler = Translate("Do you want to update?", Language)
+			recNo = MsgBox(Filler, MsgBoxStyle.YesNo, MessageTitle)
 			' MsgBox style 4 asks Yes/No, and a result of 7 means No.
 			If recNo = MsgBoxResult.No Then
 				OpenTextDir1 = ListFile
@@ -258,21 +258,21 @@ Partial Public Class norriBexSto
 			End If
 			OpenTextDir1 = OpenTextDir1c
 			OpenTextDir1b = OpenDataDirData & "\TempProductData1.txt"
-			recNo = FillerWriteFile21(CustomerNo)
-			FillerWriteFile4(LView3)
+			recNo = LocateSelectedRecord(CustomerNo)
+			FindNextRecord(FoundRecordOffset)
 			LView2 = 2
 			If recNo <> -2 Then
 				ReadData(FillerSeqF)
-				ShowWaitCursor1()
+				HideWaitCursor()
 				' Every exit path resets OpenTextDir1 and OpenTextDir1b to the main file and
 				' TempProductData.txt, because later calls rely on those paths.
 				OpenTextDir1 = OpenTextDir1c
 				OpenTextDir1b = OpenDataDirData & "\TempProductData.txt"
-				Filler = FillerSeqNoAdd("Data not found.", ThisYear)
-				MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+				Filler = Translate("Data not found.", Language)
+				MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
 				Exit Sub
 			Else
-				FillerWriteFile3(LView3)
+				WriteReplacingRecord(FoundRecordOffset)
 				Dim SrA As StreamReader
 				SrA = New StreamReader(OpenTextDir1b, System.Text.Encoding.UTF8)
 				FileL = SrA.BaseStream.Length
@@ -285,23 +285,23 @@ Partial Public Class norriBexSto
 				OpenTextDir1 = OpenDataDirData & "\TempProductData1.txt"
 				OpenTextDir1b = OpenDataDirData & "\TempProductData.txt"
 				ReadData(FillerSeqF)
-				recNo = FillerWriteFile22(SeqNoKey, FillerSeqF)
+				recNo = LocateRecord(SeqNoKey, FillerSeqF)
 				' Here -2 means the new key already exists.
 				If recNo = -2 Then
-					ShowWaitCursor1()
+					HideWaitCursor()
 					Sr23.Close()
 					OpenTextDir1 = OpenTextDir1c
 					OpenTextDir1b = OpenDataDirData & "\TempProductData.txt"
 
-					Filler = FillerSeqNoAdd("Data repeat", ThisYear)
-					recNo = MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+					Filler = Translate("Data repeat", Language)
+					recNo = MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
 
 					Exit Sub
 				End If
-				FillerWriteFile1(recNo)
-				ShowWaitCursor1()
-				Filler = FillerSeqNoAdd("Do you want to update?", ThisYear)
-				recNo = MsgBox(Filler, MsgBoxStyle.YesNo, Smes1)
+				WriteInsertingRecord(recNo)
+				HideWaitCursor()
+				Filler = Translate("Do you want to update?", Language)
+				recNo = MsgBox(Filler, MsgBoxStyle.YesNo, MessageTitle)
 				If recNo = MsgBoxResult.No Then
 					Sr23.Close()
 					OpenTextDir1 = OpenTextDir1c
@@ -400,30 +400,30 @@ Partial Public Class norriBexSto
 		End If
 
 		If Trim(TextBox5.Text) <> "" Then
-			WriteUnitData(OpenDataDirTemp & "\SalesDeleveryData.txt", Trim(TextBox5.Text))
+			WriteHistory(OpenDataDirTemp & "\SalesDeleveryData.txt", Trim(TextBox5.Text))
 		End If
 		If Trim(TextBox2.Text) <> "" Then
-			WriteUnitData(OpenDataDirTemp & "\SalesremarkData.txt", Trim(TextBox2.Text))
+			WriteHistory(OpenDataDirTemp & "\SalesremarkData.txt", Trim(TextBox2.Text))
 		End If
 
 		If Trim(TextBox14.Text) <> "" Then
-			WriteUnitData(OpenDataDirTemp & "\SalespromarkData.txt", Trim(TextBox14.Text))
+			WriteHistory(OpenDataDirTemp & "\SalespromarkData.txt", Trim(TextBox14.Text))
 		End If
 
 		If DrawFlag = 0 Then
 			Upbot = 1
 			EditFillerText = SeqNoKey
-			InitDraw3()
+			DrawListPage()
 		End If
 		Panel1.Visible = False
 		Me.Menu = MainMenu1
 		Label22.Focus()
 		Tab21 = 0
 		Try
-			ShowWaitCursor1()
+			HideWaitCursor()
 		Catch s As Exception
-			ShowWaitCursor1()
-			MsgBox(s.Message, MsgBoxStyle.OkOnly, Smes1)
+			HideWaitCursor()
+			MsgBox(s.Message, MsgBoxStyle.OkOnly, MessageTitle)
 		End Try
 	End Sub
 
@@ -477,39 +477,39 @@ Partial Public Class norriBexSto
 		Dim recNo As Integer
 		Dim QT2 As Point
 		If ButtomRecord = 0 Then
-			Filler = FillerSeqNoAdd("Data not found.", ThisYear)
-			MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+			Filler = Translate("Data not found.", Language)
+			MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
 			Exit Sub
 		End If
 		If FillerSeqNotext = "" Then
-			Filler = FillerSeqNoAdd("Data not found.", ThisYear)
-			MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+			Filler = Translate("Data not found.", Language)
+			MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
 			Exit Sub
 		End If
 
 		ShowWaitCursor()
 		ReadData(EditFillerText)
-		recNo = FillerWriteFile22(FillerSeqNotext, FillerSeqNotext)
-		FillerWriteFile4(LView3)
+		recNo = LocateRecord(FillerSeqNotext, FillerSeqNotext)
+		FindNextRecord(FoundRecordOffset)
 		LView2 = 2
 		If recNo <> -2 Then
-			ShowWaitCursor1()
-			Filler = FillerSeqNoAdd("Data not found.", ThisYear)
-			MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+			HideWaitCursor()
+			Filler = Translate("Data not found.", Language)
+			MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
 			Exit Sub
 		End If
-		FillerWriteFile3(LView3)
+		WriteReplacingRecord(FoundRecordOffset)
 		Sr23.Close()
-		ShowWaitCursor1()
+		HideWaitCursor()
 		' Deletion needs two separate Yes answers.
-		Filler = FillerSeqNoAdd("Do you want to delete?", ThisYear)
-		recNo = MsgBox(Filler, MsgBoxStyle.YesNo, Smes1)
+		Filler = Translate("Do you want to delete?", Language)
+		recNo = MsgBox(Filler, MsgBoxStyle.YesNo, MessageTitle)
 		If recNo = MsgBoxResult.No Then
 			Exit Sub
 		End If
 
-		Filler = FillerSeqNoAdd("Do you want to delete again?", ThisYear)
-		recNo = MsgBox(Filler, MsgBoxStyle.YesNo, Smes1)
+		Filler = Translate("Do you want to delete again?", Language)
+		recNo = MsgBox(Filler, MsgBoxStyle.YesNo, MessageTitle)
 		If recNo = MsgBoxResult.No Then
 			Exit Sub
 		End If
@@ -600,7 +600,7 @@ Partial Public Class norriBexSto
 				Countd1 = Countd1 - 1
 			End If
 			FillerSeq = Sr23.ReadLine().ToString
-			InitDraw3()
+			DrawListPage()
 		Else
 			Bmp2 = Nothing
 			' No record is left, so the picture is cleared and the title shows "0/0".
@@ -616,9 +616,9 @@ Partial Public Class norriBexSto
 
 		Tab21 = 0
 		Try
-			ShowWaitCursor1()
+			HideWaitCursor()
 		Catch s As Exception
-			ShowWaitCursor1()
+			HideWaitCursor()
 			MsgBox(s.Message, MsgBoxStyle.OkOnly)
 		End Try
 	End Sub

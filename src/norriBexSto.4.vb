@@ -101,11 +101,11 @@ Partial Public Class norriBexSto
         BUpButtom = 0
         BCountd1 = 0
         ' -1 marks "no item lines". ComputeLengthB replaces it with the line count, and only then
-        ' does InitDraw32 run.
+        ' does DrawItemList run.
         BButtomRecord = -1
-        GotNo1 = 1
+        SuppressScroll = 1
         VScrollBar3.Maximum = 0
-        GotNo1 = 0
+        SuppressScroll = 0
 
 
         If Sstring0 <> "" Then
@@ -138,7 +138,7 @@ Partial Public Class norriBexSto
 
         BDgId1 = 3
         If BButtomRecord >= 0 Then
-            InitDraw32()
+            DrawItemList()
         End If
     End Function
     ''' <summary>

@@ -32,13 +32,13 @@ Partial Public Class norriBexSto
         Dim Acor1 As String
 
 
-        Filler = FillerSeqNoAdd("Do you want to save file?", ThisYear)
-        Filler = Filler & "(" & fillerseqnoadd("Folder", ThisYear)
+        Filler = Translate("Do you want to save file?", Language)
+        Filler = Filler & "(" & Translate("Folder", Language)
         Filler = Filler & ":" & fillerDir & ")"
 
         ' Answering No here leaves the settings file untouched. Declining the overwrite prompt
         ' later exits only after the settings have already been saved.
-        V25 = MsgBox(Filler, MsgBoxStyle.YesNo, Smes1)
+        V25 = MsgBox(Filler, MsgBoxStyle.YesNo, MessageTitle)
         If V25 = MsgBoxResult.No Then
             Exit Sub
         End If
@@ -92,8 +92,8 @@ Partial Public Class norriBexSto
                     Case 0
                         TempDir = fillerDir & "\" & TextBox18.Text & ".txt"
                         If File.Exists(TempDir) Then
-                            strngTemp = FillerSeqNoAdd("Do you want to overwrite existing file?", ThisYear)
-                            V25 = MsgBox(strngTemp, MsgBoxStyle.YesNo, Smes1)
+                            strngTemp = Translate("Do you want to overwrite existing file?", Language)
+                            V25 = MsgBox(strngTemp, MsgBoxStyle.YesNo, MessageTitle)
                             If V25 = MsgBoxResult.No Then
                                 Exit Sub
                             End If
@@ -174,14 +174,14 @@ Partial Public Class norriBexSto
                         ' near-empty OpenTextDir2 therefore still leaves an empty file and reports
                         ' success.
                         builder.Close()
-                        ShowWaitCursor1()
-                        strngTemp = FillerSeqNoAdd("Save successful", ThisYear)
-                        V25 = MsgBox(strngTemp, MsgBoxStyle.OkOnly, Smes1)
+                        HideWaitCursor()
+                        strngTemp = Translate("Save successful", Language)
+                        V25 = MsgBox(strngTemp, MsgBoxStyle.OkOnly, MessageTitle)
                     Case 1
                         TempDir = fillerDir & "\" & TextBox18.Text & ".csv"
                         If File.Exists(TempDir) Then
-                            strngTemp = FillerSeqNoAdd("Do you want to overwrite existing file?", ThisYear)
-                            V25 = MsgBox(strngTemp, MsgBoxStyle.YesNo, Smes1)
+                            strngTemp = Translate("Do you want to overwrite existing file?", Language)
+                            V25 = MsgBox(strngTemp, MsgBoxStyle.YesNo, MessageTitle)
                             If V25 = MsgBoxResult.No Then
                                 Exit Sub
                             End If
@@ -238,9 +238,9 @@ Partial Public Class norriBexSto
                             End If
                         End If
                         builder.Close()
-                        ShowWaitCursor1()
-                        strngTemp = FillerSeqNoAdd("Save successful", ThisYear)
-                        V25 = MsgBox(strngTemp, MsgBoxStyle.OkOnly, Smes1)
+                        HideWaitCursor()
+                        strngTemp = Translate("Save successful", Language)
+                        V25 = MsgBox(strngTemp, MsgBoxStyle.OkOnly, MessageTitle)
 
                     Case 2
                         Dim doc As New XmlDocument()
@@ -253,8 +253,8 @@ Partial Public Class norriBexSto
 
                         TempDir = fillerDir & "\" & TextBox18.Text & ".xml"
                         If File.Exists(TempDir) Then
-                            strngTemp = FillerSeqNoAdd("Do you want to overwrite existing file?", ThisYear)
-                            V25 = MsgBox(strngTemp, MsgBoxStyle.YesNo, Smes1)
+                            strngTemp = Translate("Do you want to overwrite existing file?", Language)
+                            V25 = MsgBox(strngTemp, MsgBoxStyle.YesNo, MessageTitle)
                             If V25 = MsgBoxResult.No Then
                                 Exit Sub
                             End If
@@ -314,9 +314,9 @@ Partial Public Class norriBexSto
                         ' Nothing is written until this Save, so an exception while reading leaves
                         ' no file at TempDir. Any existing file was already deleted above.
                         doc.Save(TempDir)
-                        ShowWaitCursor1()
-                        strngTemp = FillerSeqNoAdd("Save successful", ThisYear)
-                        V25 = MsgBox(strngTemp, MsgBoxStyle.OkOnly, Smes1)
+                        HideWaitCursor()
+                        strngTemp = Translate("Save successful", Language)
+                        V25 = MsgBox(strngTemp, MsgBoxStyle.OkOnly, MessageTitle)
                 End Select
             End If
 
@@ -325,8 +325,8 @@ Partial Public Class norriBexSto
                     Case 0
                         TempDir = fillerDir & "\" & TextBox18.Text & ".txt"
                         If File.Exists(TempDir) Then
-                            strngTemp = FillerSeqNoAdd("Do you want to overwrite existing file?", ThisYear)
-                            V25 = MsgBox(strngTemp, MsgBoxStyle.YesNo, Smes1)
+                            strngTemp = Translate("Do you want to overwrite existing file?", Language)
+                            V25 = MsgBox(strngTemp, MsgBoxStyle.YesNo, MessageTitle)
                             If V25 = MsgBoxResult.No Then
                                 Exit Sub
                             End If
@@ -445,15 +445,15 @@ Partial Public Class norriBexSto
                             Next V1
                         End If
                         builder.Close()
-                        ShowWaitCursor1()
-                        strngTemp = FillerSeqNoAdd("Save successful", ThisYear)
-                        V25 = MsgBox(strngTemp, MsgBoxStyle.OkOnly, Smes1)
+                        HideWaitCursor()
+                        strngTemp = Translate("Save successful", Language)
+                        V25 = MsgBox(strngTemp, MsgBoxStyle.OkOnly, MessageTitle)
 
                     Case 1
                         TempDir = fillerDir & "\" & TextBox18.Text & ".csv"
                         If File.Exists(TempDir) Then
-                            strngTemp = FillerSeqNoAdd("Do you want to overwrite existing file?", ThisYear)
-                            V25 = MsgBox(strngTemp, MsgBoxStyle.YesNo, Smes1)
+                            strngTemp = Translate("Do you want to overwrite existing file?", Language)
+                            V25 = MsgBox(strngTemp, MsgBoxStyle.YesNo, MessageTitle)
                             If V25 = MsgBoxResult.No Then
                                 Exit Sub
                             End If
@@ -542,9 +542,9 @@ Partial Public Class norriBexSto
                             Next V1
                         End If
                         builder.Close()
-                        ShowWaitCursor1()
-                        strngTemp = FillerSeqNoAdd("Save successful", ThisYear)
-                        V25 = MsgBox(strngTemp, MsgBoxStyle.OkOnly, Smes1)
+                        HideWaitCursor()
+                        strngTemp = Translate("Save successful", Language)
+                        V25 = MsgBox(strngTemp, MsgBoxStyle.OkOnly, MessageTitle)
                     Case 2
                         Dim doc As New XmlDocument()
                         Dim dec As XmlDeclaration = doc.CreateXmlDeclaration("1.0", Nothing, Nothing)
@@ -554,8 +554,8 @@ Partial Public Class norriBexSto
 
                         TempDir = fillerDir & "\" & TextBox18.Text & ".xml"
                         If File.Exists(TempDir) Then
-                            strngTemp = FillerSeqNoAdd("Do you want to overwrite existing file?", ThisYear)
-                            V25 = MsgBox(strngTemp, MsgBoxStyle.YesNo, Smes1)
+                            strngTemp = Translate("Do you want to overwrite existing file?", Language)
+                            V25 = MsgBox(strngTemp, MsgBoxStyle.YesNo, MessageTitle)
                             If V25 = MsgBoxResult.No Then
                                 Exit Sub
                             End If
@@ -647,20 +647,20 @@ Partial Public Class norriBexSto
                             Next V1
                         End If
                         doc.Save(TempDir)
-                        ShowWaitCursor1()
-                        strngTemp = FillerSeqNoAdd("Save successful", ThisYear)
-                        V25 = MsgBox(strngTemp, MsgBoxStyle.OkOnly, Smes1)
+                        HideWaitCursor()
+                        strngTemp = Translate("Save successful", Language)
+                        V25 = MsgBox(strngTemp, MsgBoxStyle.OkOnly, MessageTitle)
                 End Select
             End If
 
-            ' This is skipped when an overwrite prompt is declined, so TimeOutfile then keeps its
+            ' This is skipped when an overwrite prompt is declined, so LastExportFile then keeps its
             ' previous value.
-            TimeOutfile = TempDir
+            LastExportFile = TempDir
 
         Catch ex As Exception
-            ShowWaitCursor1()
-            Filler = FillerSeqNoAdd("Save Error", ThisYear)
-            MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
+            HideWaitCursor()
+            Filler = Translate("Save Error", Language)
+            MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
         End Try
     End Sub
 

@@ -195,7 +195,7 @@ Partial Public Class norriBexSto
     ''' Expects FillerSeq to hold the top row's line and Sr23 to sit just after it. Reads up to four
     ''' more lines, closes Sr23 and draws the page into Bmp2.
     ''' </summary>
-    Private Sub InitDraw3()
+    Private Sub DrawListPage()
         Dim i, j As Integer
         Dim g As Graphics
         Dim LinearGtop As String
@@ -205,19 +205,19 @@ Partial Public Class norriBexSto
         Next
         LineNOa1 = 5
         i = 0
-        OverSeqGameNo = 1
+        LastCellNo = 1
         QuantityNO = 1
         WideNO = 480
         SubWideNO = 276
-        ' GotNo1 stays 1 while Value is set, so VScrollBar1_ValueChanged returns at once instead
+        ' SuppressScroll stays 1 while Value is set, so VScrollBar1_ValueChanged returns at once instead
         ' of reopening Sr23 and redrawing from inside this redraw.
-        GotNo1 = 1
+        SuppressScroll = 1
         ' User scrolling stops at Maximum - LargeChange + 1. With a LargeChange of 5 that is
         ' ButtomRecord - 5, the top of the last full five-row page.
         VScrollBar1.Maximum = ButtomRecord - 5 + 4
         VScrollBar1.Value = Countd1
         VScrollBar1.BringToFront()
-        GotNo1 = 0
+        SuppressScroll = 0
         Dim TopBotStair As String
         TopBotStair = FillerSeq
         LinearGtop = TopBotStair
@@ -325,7 +325,7 @@ Partial Public Class norriBexSto
         If DataLong <= 0 Then
             Exit Sub
         End If
-        If GotNo1 <> 0 Then Exit Sub
+        If SuppressScroll <> 0 Then Exit Sub
         If FillerPos = "" Then
             Countd1 = VScrollBar1.Value
             DgId1 = ComputeLengthBe(OpenTextDir1, Countd1, "^")
@@ -365,7 +365,7 @@ Partial Public Class norriBexSto
         Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
         Sr23.BaseStream.Position = DgId1
         FillerSeq = Sr23.ReadLine().ToString
-        InitDraw3()
+        DrawListPage()
     End Sub
     ''' <summary>
     ''' Selects the tapped row and redraws the page without moving it. Editing opens only when Tab9
@@ -401,7 +401,7 @@ Partial Public Class norriBexSto
                 Sr23 = New StreamReader(OpenTextDir1, System.Text.Encoding.UTF8)
                 Sr23.BaseStream.Position = DgId1
                 FillerSeq = Sr23.ReadLine().ToString
-                InitDraw3()
+                DrawListPage()
                 If (Morefuture = 1) And (Tab9 = 0) Then
                     EditMode()
                 End If
@@ -482,7 +482,7 @@ Partial Public Class norriBexSto
             DgId1 = 3
             FillerSeq = Sr23.ReadLine().ToString()
         End If
-        InitDraw3()
+        DrawListPage()
     End Function
     Private Sub MenuItem76_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem76.Click
         Bmp2.Dispose()
@@ -494,7 +494,7 @@ Partial Public Class norriBexSto
         dR2.Y = 0
         Panelp2.Location = dR2
         Panelp2.Visible = True
-        ' Sr23 was already closed by the last InitDraw3, and this reopens it at the current page
+        ' Sr23 was already closed by the last DrawListPage, and this reopens it at the current page
         ' start. Otherwise everything resets to the first record.
         If Countd1 >= 1 Then
             Sr23.Close()
@@ -511,7 +511,7 @@ Partial Public Class norriBexSto
             DgId1 = 3
             FillerSeq = Sr23.ReadLine().ToString
         End If
-        InitDraw3()
+        DrawListPage()
         Panel1.Visible = False
         Me.Menu = MainMenu1
         Label22.Focus()
@@ -543,7 +543,7 @@ Partial Public Class norriBexSto
     ''' first created with defaults chosen by Tab6: 103 for delivery, 107 for remark, 108 for item
     ''' mark.
     ''' </summary>
-    Public Function ReadTimeData(ByVal Strt1 As String, ByVal Strt2 As String)
+    Public Function ReadHistory(ByVal Strt1 As String, ByVal Strt2 As String)
         Dim filrs2 As String
         Dim Sw As System.IO.StreamWriter
         Dim Sr As System.IO.StreamReader
@@ -570,7 +570,7 @@ Partial Public Class norriBexSto
         ListView1.Font = New Font("Arial", 10, FontStyle.Regular)
         ListView1.FullRowSelect = True
 
-        filrs2 = FillerSeqNoAdd(Strt2, ThisYear)
+        filrs2 = Translate(Strt2, Language)
         ListView1.Columns.Add(New ColHeader(filrs2, 238, HorizontalAlignment.Left, True))
 
         filrs2 = ","
@@ -598,9 +598,9 @@ Partial Public Class norriBexSto
         Panel1.Visible = False
         Panel312.Location = dR2
         Panel312.Visible = True
-        MenuItem314.Text = FillerSeqNoAdd("Done", ThisYear)
-        MenuItem315.Text = FillerSeqNoAdd("Return", ThisYear)
-        Filler = FillerSeqNoAdd(Strt2, ThisYear)
+        MenuItem314.Text = Translate("Done", Language)
+        MenuItem315.Text = Translate("Return", Language)
+        Filler = Translate(Strt2, Language)
         Menu = MainMenu313
         ' The header shows the label followed by the item count, for example the label plus "2".
         ListView1.Columns(0).Text = Filler & CStr(ListView1.Items.Count)
@@ -620,33 +620,33 @@ Partial Public Class norriBexSto
         If e.KeyCode = Keys.Enter Then
             ' Tab6 also selects the defaults written when the pick-list file does not exist yet.
             Tab6 = 103
-            ReadTimeData(OpenDataDirTemp & "\SalesDeleveryData.txt", "Delevery")
+            ReadHistory(OpenDataDirTemp & "\SalesDeleveryData.txt", "Delevery")
         End If
     End Sub
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Tab6 = 103
-        ReadTimeData(OpenDataDirTemp & "\SalesDeleveryData.txt", "Delevery")
+        ReadHistory(OpenDataDirTemp & "\SalesDeleveryData.txt", "Delevery")
     End Sub
     Private Sub TextBox2_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox2.KeyDown
         If e.KeyCode = Keys.Enter Then
             Tab6 = 107
-            ReadTimeData(OpenDataDirTemp & "\SalesremarkData.txt", "Remark")
+            ReadHistory(OpenDataDirTemp & "\SalesremarkData.txt", "Remark")
         End If
     End Sub
 
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
         Tab6 = 107
-        ReadTimeData(OpenDataDirTemp & "\SalesremarkData.txt", "Remark")
+        ReadHistory(OpenDataDirTemp & "\SalesremarkData.txt", "Remark")
     End Sub
     Private Sub TextBox14_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox14.KeyDown
         If e.KeyCode = Keys.Enter Then
             Tab6 = 108
-            ReadTimeData(OpenDataDirTemp & "\SalespromarkData.txt", "ItemMark")
+            ReadHistory(OpenDataDirTemp & "\SalespromarkData.txt", "ItemMark")
         End If
     End Sub
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         Tab6 = 108
-        ReadTimeData(OpenDataDirTemp & "\SalespromarkData.txt", "ItemMark")
+        ReadHistory(OpenDataDirTemp & "\SalespromarkData.txt", "ItemMark")
     End Sub
 
 End Class

@@ -106,18 +106,18 @@ Partial Public Class norriBexSto
         Panelp2.Visible = False
         Panel1.Visible = False
         TextBox18.Focus()
-        MenuItem107.Text = FillerSeqNoAdd("Done", ThisYear)
-        MenuItem52.Text = FillerSeqNoAdd("Menu", ThisYear)
-        MenuItem108.Text = FillerSeqNoAdd("Save", ThisYear)
-        MenuItem53.Text = FillerSeqNoAdd("Email writing file", ThisYear)
-        Label26.Text = FillerSeqNoAdd("Folder", ThisYear)
-        Label25.Text = FillerSeqNoAdd("Filename", ThisYear)
-        CheckBox6.Text = FillerSeqNoAdd("*.txt (Tab)", ThisYear)
-        CheckBox7.Text = FillerSeqNoAdd("*.csv", ThisYear)
-        CheckBox8.Text = FillerSeqNoAdd("XML", ThisYear)
-        CheckBox1.Text = FillerSeqNoAdd("All fields", ThisYear)
-        CheckBox2.Text = FillerSeqNoAdd("Cut Profit", ThisYear)
-        CheckBox3.Text = FillerSeqNoAdd("Cut Memo(Remark)", ThisYear)
+        MenuItem107.Text = Translate("Done", Language)
+        MenuItem52.Text = Translate("Menu", Language)
+        MenuItem108.Text = Translate("Save", Language)
+        MenuItem53.Text = Translate("Email writing file", Language)
+        Label26.Text = Translate("Folder", Language)
+        Label25.Text = Translate("Filename", Language)
+        CheckBox6.Text = Translate("*.txt (Tab)", Language)
+        CheckBox7.Text = Translate("*.csv", Language)
+        CheckBox8.Text = Translate("XML", Language)
+        CheckBox1.Text = Translate("All fields", Language)
+        CheckBox2.Text = Translate("Cut Profit", Language)
+        CheckBox3.Text = Translate("Cut Memo(Remark)", Language)
         Menu = MnuBar8
 
     End Function
@@ -126,8 +126,8 @@ Partial Public Class norriBexSto
         Dim P1 As Point
         ' An empty search key means no record is selected, so the report screen is not opened.
         If FillerSeqNotext = "" Then
-            Filler = FillerSeqNoAdd("Data not found.", ThisYear)
-            MsgBox(Filler, MsgBoxStyle.OKOnly, Smes1)
+            Filler = Translate("Data not found.", Language)
+            MsgBox(Filler, MsgBoxStyle.OKOnly, MessageTitle)
         Else
             P1.X = 0
             P1.Y = 0
@@ -172,13 +172,13 @@ Partial Public Class norriBexSto
             m_picker1.Visible = True
             m_picker2.Visible = True
             Menu = MainMenu10
-            Label27.Text = FillerSeqNoAdd("To", ThisYear)
-            MenuItem24.Text = FillerSeqNoAdd("Done", ThisYear)
-            MenuItem63.Text = FillerSeqNoAdd("Menu", ThisYear)
-            Date1 = FillerSeqNoAdd("Date", ThisYear)
-            Date2 = FillerSeqNoAdd("Customer", ThisYear)
-            Date5 = FillerSeqNoAdd("Product", ThisYear)
-            Date6 = FillerSeqNoAdd("Monthly", ThisYear)
+            Label27.Text = Translate("To", Language)
+            MenuItem24.Text = Translate("Done", Language)
+            MenuItem63.Text = Translate("Menu", Language)
+            Date1 = Translate("Date", Language)
+            Date2 = Translate("Customer", Language)
+            Date5 = Translate("Product", Language)
+            Date6 = Translate("Monthly", Language)
             ' Captions are built from translated words joined by "-", and their order shows the
             ' grouping order of each report.
             MenuItem64.Text = Date1 & "-" & Date2
@@ -194,16 +194,16 @@ Partial Public Class norriBexSto
             MenuItem97.Text = Date5 & "-" & Date6 & "-" & Date2
             MenuItem98.Text = Date5 & "-" & Date2 & "-" & Date6
             MenuItem100.Text = Date6 & "-" & Date5 & "-" & Date2
-            MenuItem92.Text = FillerSeqNoAdd("Invoice total(Detail)", ThisYear)
-            MenuItem93.Text = FillerSeqNoAdd("Invoice body(Detail)", ThisYear)
-            MenuItem95.Text = FillerSeqNoAdd("Unreceived", ThisYear)
-            MenuItem65.Text = FillerSeqNoAdd("Export", ThisYear)
-            Fillers8 = FillerSeqNoAdd("Sub Total", ThisYear)
+            MenuItem92.Text = Translate("Invoice total(Detail)", Language)
+            MenuItem93.Text = Translate("Invoice body(Detail)", Language)
+            MenuItem95.Text = Translate("Unreceived", Language)
+            MenuItem65.Text = Translate("Export", Language)
+            Fillers8 = Translate("Sub Total", Language)
             MenuItem101.Text = Fillers8
-            MenuItem102.Text = FillerSeqNoAdd("By Date", ThisYear)
-            MenuItem103.Text = FillerSeqNoAdd("By Customer", ThisYear)
-            MenuItem104.Text = FillerSeqNoAdd("By Product", ThisYear)
-            MenuItem714.Text = FillerSeqNoAdd("All sales data file", ThisYear)
+            MenuItem102.Text = Translate("By Date", Language)
+            MenuItem103.Text = Translate("By Customer", Language)
+            MenuItem104.Text = Translate("By Product", Language)
+            MenuItem714.Text = Translate("All sales data file", Language)
             MenuItem714.Checked = False
 
             ' TabA 626 disables the all-sales-data option. Only TabA 8 adds the customer-focus
@@ -216,8 +216,8 @@ Partial Public Class norriBexSto
             MenuItem102.Enabled = False
             MenuItem103.Enabled = False
             MenuItem104.Enabled = False
-            FillerS4 = FillerSeqNoAdd("Reports", ThisYear)
-            Filler = "(" & FillerSeqNoAdd("Focus of customer", ThisYear) & ")"
+            FillerS4 = Translate("Reports", Language)
+            Filler = "(" & Translate("Focus of customer", Language) & ")"
             If TabA = 8 Then
                 Me.Text = FillerS4 & Filler
             Else
@@ -257,7 +257,7 @@ End Sub
     ''' Finds the record whose bytes match FillerSeqNotext in the sales data file, sets DgId1 to its
     ''' byte offset and redraws the list around it.
     ''' </summary>
-    Function Com316617()
+    Function ShowListAtKey()
         Dim Count4 As Integer
         Dim Count5 As Integer
         Dim COMSEARCH As Integer
@@ -342,7 +342,7 @@ End Sub
 
             Countd1 = ComputeLength1a(Count5)
             ' A match within the last five records of DataLong goes through EndPos and sets
-            ' Count8, which skips InitDraw3 below. A match before record 5 is reset to the first
+            ' Count8, which skips DrawListPage below. A match before record 5 is reset to the first
             ' record at offset 3.
             If Countd1 >= 5 Then
                 If (DataLong - 5) < Countd1 Then
@@ -379,10 +379,10 @@ End Sub
             End If
             UpbotBoolen = 0
             EditFillerText = FillerSeqNotext
-            InitDraw3()
+            DrawListPage()
             Upbot = 0
         End If
-        ShowWaitCursor1()
+        HideWaitCursor()
         Return Nothing
 
     End Function
@@ -398,19 +398,19 @@ Private Sub MenuItem24_Click(ByVal sender As System.Object, ByVal e As System.Ev
         m_picker3.Visible = False
         m_picker4.Visible = False
         CheckBox4.Visible = False
-        Com316617()
-        GotNo1 = 0
+        ShowListAtKey()
+        SuppressScroll = 0
         Menu = MainMenu614
     Else
         Panel8.Visible = False
         Panelp2.Visible = True
         ArList = Nothing
         UpbotBoolen = 1
-        Com316616()
+        ShowSalesFileAtKey()
     End If
 End Sub
 
-    Private Sub InitDraw33()
+    Private Sub DrawReportPage()
         Dim W1 As Integer
         Dim I As Integer
         W1 = 0
@@ -423,17 +423,17 @@ End Sub
         Next
         LineNOa1 = 6
         W1 = 0
-        OverSeqGameNo = 1
+        LastCellNo = 1
         QuantityNO = 1
         WideNO = Bmp1.Width
         SubWideNO = Bmp1.Height
-        GotNo1 = 1
-        ' Count - 10 + 9 is Count - 1, so every row index can be scrolled to. GotNo1 is 1 only
+        SuppressScroll = 1
+        ' Count - 10 + 9 is Count - 1, so every row index can be scrolled to. SuppressScroll is 1 only
         ' while the scroll bar is being set.
         Me.VScrollBar4.Maximum = ArList.Count - 10 + 9
         Me.VScrollBar4.Value = Me.ACountd1
         VScrollBar4.BringToFront()
-        GotNo1 = 0
+        SuppressScroll = 0
         Dim Tab5 As String
         Dim Tab6 As String
         Dim Taba1 As String
@@ -571,21 +571,21 @@ End Sub
         grx.Dispose()
     End Sub
 Private Sub MenuItem64_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem64.Click
-    ' The ComStartdate argument selects the report kind: 1 for Date-Customer, 2 for Customer-Date,
+    ' The BuildReport argument selects the report kind: 1 for Date-Customer, 2 for Customer-Date,
     ' 0 for Unreceived and 3 for Customer-Monthly.
-    ComStartdate(1)
+    BuildReport(1)
 End Sub
 
 Private Sub MenuItem66_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem66.Click
-    ComStartdate(2)
+    BuildReport(2)
 End Sub
 
 Private Sub MenuItem95_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem95.Click
-    ComStartdate(0)
+    BuildReport(0)
 End Sub
 
 Private Sub MenuItem96_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem96.Click
-    ComStartdate(3)
+    BuildReport(3)
 End Sub
 
 End Class

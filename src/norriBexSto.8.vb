@@ -8,43 +8,43 @@ Partial Public Class norriBexSto
     Inherits System.Windows.Forms.Form
 
     Private Sub MenuItem99_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem99.Click
-        ComStartdate(4)
+        BuildReport(4)
     End Sub
 
     Private Sub MenuItem70_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem70.Click
-        ComStartdate(5)
+        BuildReport(5)
     End Sub
 
     Private Sub MenuItem72_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem72.Click
-        ComStartdate(6)
+        BuildReport(6)
     End Sub
 
     Private Sub MenuItem73_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem73.Click
-        ComStartdate(7)
+        BuildReport(7)
     End Sub
 
     Private Sub MenuItem78_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem78.Click
-        ComStartdate(9)
+        BuildReport(9)
     End Sub
 
     Private Sub MenuItem79_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem79.Click
-        ComStartdate(10)
+        BuildReport(10)
     End Sub
 
     Private Sub MenuItem75_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem75.Click
-        ComStartdate(8)
+        BuildReport(8)
     End Sub
 
     Private Sub MenuItem97_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem97.Click
-        ComStartdate(11)
+        BuildReport(11)
     End Sub
 
     Private Sub MenuItem98_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem98.Click
-        ComStartdate(12)
+        BuildReport(12)
     End Sub
 
     Private Sub MenuItem100_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem100.Click
-        ComStartdate(13)
+        BuildReport(13)
     End Sub
 ''' <summary>
 ''' Fills the layout for view number Sht2 (0 to 13): captions for the three sort menus,
@@ -53,7 +53,7 @@ Partial Public Class norriBexSto
 ''' an Object that is Nothing. An Sht2 outside 0 to 13 matches no Case, so captions and codes keep
 ''' their old values, but the headings are still rebuilt from whatever codes are present.
 ''' </summary>
-Public Function Sdisplay(ByVal Sht2 As Short)
+Public Function SetReportLayout(ByVal Sht2 As Short)
     Dim Spath As String
     Dim Wketa As String
     ' Enable all three menus first. Views 0 to 4 disable MenuItem104, and this step is the only
@@ -68,8 +68,8 @@ Public Function Sdisplay(ByVal Sht2 As Short)
         ' Views 0 to 4 fill slots 21 to 28 with summary columns (G, R, B, E). Views 5 to 13 fill
         ' slots 21 to 32 with detail columns (Q, U, A, O, L, T).
         Case 0
-            MenuItem102.Text = FillerSeqNoAdd("By Customer", ThisYear)
-            MenuItem103.Text = FillerSeqNoAdd("By Date", ThisYear)
+            MenuItem102.Text = Translate("By Customer", Language)
+            MenuItem103.Text = Translate("By Date", Language)
             ' Views with two keys leave the third sort menu blank and disabled.
             MenuItem104.Text = ""
             MenuItem104.Enabled = False
@@ -82,8 +82,8 @@ Public Function Sdisplay(ByVal Sht2 As Short)
             DisPlayNo(27) = "10612E"                ' 粗利益
             DisPlayNo(28) = "0S5S5Z"
         Case 1
-            MenuItem102.Text = FillerSeqNoAdd("By Date", ThisYear)
-            MenuItem103.Text = FillerSeqNoAdd("By Customer", ThisYear)
+            MenuItem102.Text = Translate("By Date", Language)
+            MenuItem103.Text = Translate("By Customer", Language)
             MenuItem104.Text = ""
             MenuItem104.Enabled = False
             DisPlayNo(21) = "00008D"                ' 日付
@@ -96,8 +96,8 @@ Public Function Sdisplay(ByVal Sht2 As Short)
             DisPlayNo(28) = "0S5S5Z"
         ' Same captions and layout as Case 0. Keep the two in step when editing either.
         Case 2
-            MenuItem102.Text = FillerSeqNoAdd("By Customer", ThisYear)
-            MenuItem103.Text = FillerSeqNoAdd("By Date", ThisYear)
+            MenuItem102.Text = Translate("By Customer", Language)
+            MenuItem103.Text = Translate("By Date", Language)
             MenuItem104.Text = ""
             MenuItem104.Enabled = False
             DisPlayNo(21) = "00010C"                ' 	 対象月
@@ -109,8 +109,8 @@ Public Function Sdisplay(ByVal Sht2 As Short)
             DisPlayNo(27) = "10612E"                ' 粗利益
             DisPlayNo(28) = "0S5S5Z"
         Case 3
-            MenuItem102.Text = FillerSeqNoAdd("By Customer", ThisYear)
-            MenuItem103.Text = FillerSeqNoAdd("By Monthly", ThisYear)
+            MenuItem102.Text = Translate("By Customer", Language)
+            MenuItem103.Text = Translate("By Monthly", Language)
             MenuItem104.Text = ""
             MenuItem104.Enabled = False
             DisPlayNo(21) = "00010C"                ' 	 対象月
@@ -122,8 +122,8 @@ Public Function Sdisplay(ByVal Sht2 As Short)
             DisPlayNo(27) = "10612E"                ' 粗利益
             DisPlayNo(28) = "0S5S5Z"
         Case 4
-            MenuItem102.Text = FillerSeqNoAdd("By Monthly", ThisYear)
-            MenuItem103.Text = FillerSeqNoAdd("By Customer", ThisYear)
+            MenuItem102.Text = Translate("By Monthly", Language)
+            MenuItem103.Text = Translate("By Customer", Language)
             MenuItem104.Text = ""
             MenuItem104.Enabled = False
             DisPlayNo(21) = "00006F"                ' 月別のみ
@@ -135,11 +135,11 @@ Public Function Sdisplay(ByVal Sht2 As Short)
             DisPlayNo(27) = "11212E"                ' 粗利益
             DisPlayNo(28) = "0S5S5Z"
         ' The menu item numbers do not follow the view numbers. MenuItem75 passes 8 and MenuItem78
-        ' passes 9 to ComStartdate.
+        ' passes 9 to BuildReport.
         Case 5
-            MenuItem102.Text = FillerSeqNoAdd("By Date", ThisYear)
-            MenuItem103.Text = FillerSeqNoAdd("By Customer", ThisYear)
-            MenuItem104.Text = FillerSeqNoAdd("By Product", ThisYear)
+            MenuItem102.Text = Translate("By Date", Language)
+            MenuItem103.Text = Translate("By Customer", Language)
+            MenuItem104.Text = Translate("By Product", Language)
             DisPlayNo(21) = "00008D"                ' 日付
             DisPlayNo(22) = "00810C"                ' 	 対象月
             DisPlayNo(23) = "01816P"                ' 商品No.+商品名
@@ -153,9 +153,9 @@ Public Function Sdisplay(ByVal Sht2 As Short)
             DisPlayNo(31) = "0S3S3Y"                ' 摘要
             DisPlayNo(32) = "999S9N"                ' データ番号
         Case 6
-            MenuItem102.Text = FillerSeqNoAdd("By Date", ThisYear)
-            MenuItem103.Text = FillerSeqNoAdd("By Product", ThisYear)
-            MenuItem104.Text = FillerSeqNoAdd("By Customer", ThisYear)
+            MenuItem102.Text = Translate("By Date", Language)
+            MenuItem103.Text = Translate("By Product", Language)
+            MenuItem104.Text = Translate("By Customer", Language)
             DisPlayNo(21) = "00008D"                ' 日付
             DisPlayNo(22) = "00816P"                ' 商品No.+商品名
             DisPlayNo(23) = "02410C"                ' 	 対象月
@@ -169,9 +169,9 @@ Public Function Sdisplay(ByVal Sht2 As Short)
             DisPlayNo(31) = "0S3S3Y"                ' 摘要
             DisPlayNo(32) = "999S9N"                ' データ番号
         Case 7
-            MenuItem102.Text = FillerSeqNoAdd("By Customer", ThisYear)
-            MenuItem103.Text = FillerSeqNoAdd("By Date", ThisYear)
-            MenuItem104.Text = FillerSeqNoAdd("By Product", ThisYear)
+            MenuItem102.Text = Translate("By Customer", Language)
+            MenuItem103.Text = Translate("By Date", Language)
+            MenuItem104.Text = Translate("By Product", Language)
             DisPlayNo(21) = "00010C"                ' 	 対象月
             DisPlayNo(22) = "01008D"                ' 日付
             DisPlayNo(23) = "01816P"                ' 商品No.+商品名
@@ -185,9 +185,9 @@ Public Function Sdisplay(ByVal Sht2 As Short)
             DisPlayNo(31) = "0S3S3Y"                ' 摘要
             DisPlayNo(32) = "999S9N"                ' データ番号
         Case 8
-            MenuItem102.Text = FillerSeqNoAdd("By Customer", ThisYear)
-            MenuItem103.Text = FillerSeqNoAdd("By Product", ThisYear)
-            MenuItem104.Text = FillerSeqNoAdd("By Date", ThisYear)
+            MenuItem102.Text = Translate("By Customer", Language)
+            MenuItem103.Text = Translate("By Product", Language)
+            MenuItem104.Text = Translate("By Date", Language)
             DisPlayNo(21) = "00010C"                ' 	 対象月
             DisPlayNo(22) = "01016P"                ' 商品No.+商品名
             DisPlayNo(23) = "02608D"                ' 日付
@@ -201,9 +201,9 @@ Public Function Sdisplay(ByVal Sht2 As Short)
             DisPlayNo(31) = "0S3S3Y"                ' 摘要
             DisPlayNo(32) = "999S9N"                ' データ番号
         Case 9
-            MenuItem102.Text = FillerSeqNoAdd("By Product", ThisYear)
-            MenuItem103.Text = FillerSeqNoAdd("By Date", ThisYear)
-            MenuItem104.Text = FillerSeqNoAdd("By Customer", ThisYear)
+            MenuItem102.Text = Translate("By Product", Language)
+            MenuItem103.Text = Translate("By Date", Language)
+            MenuItem104.Text = Translate("By Customer", Language)
             DisPlayNo(21) = "00016P"                ' 商品No.+商品名
             DisPlayNo(22) = "01608D"                ' 日付
             DisPlayNo(23) = "02410C"                ' 	 対象月
@@ -217,9 +217,9 @@ Public Function Sdisplay(ByVal Sht2 As Short)
             DisPlayNo(31) = "0S3S3Y"                ' 摘要
             DisPlayNo(32) = "999S9N"                ' データ番号
         Case 10
-            MenuItem102.Text = FillerSeqNoAdd("By Product", ThisYear)
-            MenuItem103.Text = FillerSeqNoAdd("By Customer", ThisYear)
-            MenuItem104.Text = FillerSeqNoAdd("By Date", ThisYear)
+            MenuItem102.Text = Translate("By Product", Language)
+            MenuItem103.Text = Translate("By Customer", Language)
+            MenuItem104.Text = Translate("By Date", Language)
             DisPlayNo(21) = "00016P"                ' 商品No.+商品名
             DisPlayNo(22) = "01610C"                ' 	 対象月
             DisPlayNo(23) = "02608D"                ' 日付
@@ -233,9 +233,9 @@ Public Function Sdisplay(ByVal Sht2 As Short)
             DisPlayNo(31) = "0S3S3Y"                ' 摘要
             DisPlayNo(32) = "999S9N"                ' データ番号
         Case 11
-            MenuItem102.Text = FillerSeqNoAdd("By Product", ThisYear)
-            MenuItem103.Text = FillerSeqNoAdd("By Monthly", ThisYear)
-            MenuItem104.Text = FillerSeqNoAdd("By Customer", ThisYear)
+            MenuItem102.Text = Translate("By Product", Language)
+            MenuItem103.Text = Translate("By Monthly", Language)
+            MenuItem104.Text = Translate("By Customer", Language)
             DisPlayNo(21) = "00016P"                ' 商品No.+商品名
             DisPlayNo(22) = "01606F"                ' 月別のみ
             DisPlayNo(23) = "02210C"                ' 	 対象月
@@ -249,9 +249,9 @@ Public Function Sdisplay(ByVal Sht2 As Short)
             DisPlayNo(31) = "0S3S3Y"                ' 摘要
             DisPlayNo(32) = "999S9N"                ' データ番号
         Case 12
-            MenuItem102.Text = FillerSeqNoAdd("By Product", ThisYear)
-            MenuItem103.Text = FillerSeqNoAdd("By Customer", ThisYear)
-            MenuItem104.Text = FillerSeqNoAdd("By Monthly", ThisYear)
+            MenuItem102.Text = Translate("By Product", Language)
+            MenuItem103.Text = Translate("By Customer", Language)
+            MenuItem104.Text = Translate("By Monthly", Language)
             DisPlayNo(21) = "00016P"                ' 商品No.+商品名
             DisPlayNo(22) = "01610C"                ' 	 対象月
             DisPlayNo(23) = "02606F"                ' 月別のみ
@@ -265,9 +265,9 @@ Public Function Sdisplay(ByVal Sht2 As Short)
             DisPlayNo(31) = "0S3S3Y"                ' 摘要
             DisPlayNo(32) = "999S9N"                ' データ番号
         Case 13
-            MenuItem102.Text = FillerSeqNoAdd("By Monthly", ThisYear)
-            MenuItem103.Text = FillerSeqNoAdd("By Product", ThisYear)
-            MenuItem104.Text = FillerSeqNoAdd("By Customer", ThisYear)
+            MenuItem102.Text = Translate("By Monthly", Language)
+            MenuItem103.Text = Translate("By Product", Language)
+            MenuItem104.Text = Translate("By Customer", Language)
             DisPlayNo(21) = "00006F"                ' 月別のみ
             DisPlayNo(22) = "00616P"                ' 商品No.+商品名
             DisPlayNo(23) = "02210C"                ' 	 対象月
@@ -302,41 +302,41 @@ Public Function Sdisplay(ByVal Sht2 As Short)
             ' summary and detail layouts use different letters for the same heading.
             Select Case Wketa
                 Case "C"
-                    Spath = FillerSeqNoAdd("CustomerNo", ThisYear)
+                    Spath = Translate("CustomerNo", Language)
                 Case "N"
-                    Spath = FillerSeqNoAdd("CustomerName", ThisYear)
+                    Spath = Translate("CustomerName", Language)
                 Case "P"
-                    Spath = FillerSeqNoAdd("ProductNo", ThisYear)
+                    Spath = Translate("ProductNo", Language)
                 Case "T"
-                    Spath = FillerSeqNoAdd("ProductName", ThisYear)
+                    Spath = Translate("ProductName", Language)
                 Case "D"
-                    Spath = FillerSeqNoAdd("Date", ThisYear)
+                    Spath = Translate("Date", Language)
                 Case "Q"
-                    Spath = FillerSeqNoAdd("Quantity", ThisYear)
+                    Spath = Translate("Quantity", Language)
                 Case "U"
-                    Spath = FillerSeqNoAdd("SalePrice", ThisYear)
+                    Spath = Translate("SalePrice", Language)
                 Case "O"
-                    Spath = FillerSeqNoAdd("CostPrice", ThisYear)
+                    Spath = Translate("CostPrice", Language)
                 Case "A"
-                    Spath = FillerSeqNoAdd("Amount", ThisYear)
+                    Spath = Translate("Amount", Language)
                 Case "L"
-                    Spath = FillerSeqNoAdd("Profit", ThisYear)
+                    Spath = Translate("Profit", Language)
                 Case "G"
-                    Spath = FillerSeqNoAdd("Amount", ThisYear)
+                    Spath = Translate("Amount", Language)
                 Case "R"
-                    Spath = FillerSeqNoAdd("Received", ThisYear)
+                    Spath = Translate("Received", Language)
                 Case "B"
-                    Spath = FillerSeqNoAdd("Unreceived", ThisYear)
+                    Spath = Translate("Unreceived", Language)
                 Case "E"
-                    Spath = FillerSeqNoAdd("Profit", ThisYear)
+                    Spath = Translate("Profit", Language)
                 Case "X"
-                    Spath = FillerSeqNoAdd("Unit", ThisYear)
+                    Spath = Translate("Unit", Language)
                 Case "Y"
-                    Spath = FillerSeqNoAdd("Remark", ThisYear)              ' 2005.09.01 add
+                    Spath = Translate("Remark", Language)              ' 2005.09.01 add
                 Case "Z"
-                    Spath = FillerSeqNoAdd("Memo", ThisYear)
+                    Spath = Translate("Memo", Language)
                 Case "F"
-                    Spath = FillerSeqNoAdd("Monthly", ThisYear)
+                    Spath = Translate("Monthly", Language)
                 ' An unknown letter gets an empty heading. Every branch assigns Spath, so nothing
                 ' carries over from the previous column.
                 Case Else

@@ -10,7 +10,7 @@ Partial Public Class norriBexSto
     ''' and 5 to 13 add one per '|' segment. Returns 1 when a picker date cannot be read, otherwise
     ''' 0.
     ''' </summary>
-    Public Function ComStartdate(ByVal Sht1 As Short) As Short
+    Public Function BuildReport(ByVal Sht1 As Short) As Short
 
         Dim StartDate1 As Date
         Dim StartDate2 As Date
@@ -61,9 +61,9 @@ Partial Public Class norriBexSto
             StartDate1 = m_picker1.Value '　日付
 
         Catch Exp As System.Exception
-            Filler = FillerSeqNoAdd("Date error", ThisYear)
-            MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
-            ComStartdate = 1
+            Filler = Translate("Date error", Language)
+            MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
+            BuildReport = 1
             Exit Function
         End Try
 
@@ -71,9 +71,9 @@ Partial Public Class norriBexSto
             StartDate2 = m_picker2.Value '　日付
 
         Catch Exp As System.Exception
-            Filler = FillerSeqNoAdd("Date error", ThisYear)
-            MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
-            ComStartdate = 1
+            Filler = Translate("Date error", Language)
+            MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
+            BuildReport = 1
             Exit Function
         End Try
 
@@ -516,29 +516,29 @@ Partial Public Class norriBexSto
                 DisPlayNo(ACountd1) = ""
             Next
 
-            Call Sdisplay(Sht1)
+            Call SetReportLayout(Sht1)
 
             ' ACountd1 served as the loop counter above. It is reset to 0, together with
-            ' AUpButtom, before InitDraw33 draws.
+            ' AUpButtom, before DrawReportPage draws.
             ACountd1 = 0
             AUpButtom = 0
 
-            InitDraw33()
+            DrawReportPage()
 
         Else
-            ShowWaitCursor1()
-            Filler = FillerSeqNoAdd("Data not found", ThisYear)
-            MsgBox(Filler, MsgBoxStyle.OkOnly, Smes1)
-            ' The function returns here without assigning ComStartdate, so it returns 0, the same
+            HideWaitCursor()
+            Filler = Translate("Data not found", Language)
+            MsgBox(Filler, MsgBoxStyle.OkOnly, MessageTitle)
+            ' The function returns here without assigning BuildReport, so it returns 0, the same
             ' as on success. An empty ArList tells the two cases apart.
             Exit Function
         End If
 
         Label18.Focus()
 
-        ShowWaitCursor1()
+        HideWaitCursor()
 
-        ComStartdate = 0
+        BuildReport = 0
 
     End Function
 

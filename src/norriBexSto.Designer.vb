@@ -32,7 +32,7 @@ Partial Public Class norriBexSto
     Private PAllcount, Pcount As Object
     Private Dc2 As Integer
     Private PAllcount2, Pcount2 As Object
-    Private DgId1, LView1, LView2, LView3, LView4, LGrid1, TabA, LPos1, MonthPoint As Integer
+    Private DgId1, LView1, LView2, FoundRecordOffset, NextRecordOffset, LGrid1, TabA, LPos1, MonthPoint As Integer
 
     Private Buttonpress As Boolean
 
@@ -41,13 +41,13 @@ Partial Public Class norriBexSto
 
     Private FillerSeqSearch As String
 
-    Private GotNo1, SendNo As Short
+    Private SuppressScroll, SendNo As Short
     Private OpenTextDir1a, OpenTextDir1b, OpenTextDir1c, _
     FillerWriteSeqNo, ErrorST, MessageBody, _
     OpenTextDir3 As String
     Private AryCom As ArrayList
     Private FillerDirName, FillerDir, FillerDir0, FillerDir1, FillerDir2, DirS2, DirS0 As String
-    Private EditFillerText, FullDir, TimeOutfile, AEditFillerText, AFillerSeqNoText As String
+    Private EditFillerText, FullDir, LastExportFile, AEditFillerText, AFillerSeqNoText As String
     Private FillerNew, FillerSt3, FillerSt4, OpenTextDir1, OpenTextDir2 As String
 
     Private WriteSendText, WriteFileTextTrue, WriteFileText As String
