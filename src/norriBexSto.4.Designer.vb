@@ -1,4 +1,0 @@
-Partial Class norriBexSto
-    Inherits System.Windows.Forms.Form
-
-End Class
