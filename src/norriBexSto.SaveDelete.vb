@@ -246,7 +246,6 @@ Partial Public Class norriBexSto
 			HideWaitCursor()
 			Filler = Translate("Do you want to update?", Language)
 			recNo = MsgBox(Filler, MsgBoxStyle.YesNo, MessageTitle)
-			' MsgBox style 4 asks Yes/No, and a result of 7 means No.
 			If recNo = MsgBoxResult.No Then
 				OpenTextDir1 = ListFile
 				Exit Sub

@@ -190,7 +190,7 @@ Partial Public Class norriBexSto
         End Select
     End Sub
     ''' <summary>
-    ''' Searches the product file for FillerSeqNotext and redraws the product list at the match, or
+    ''' Searches the sales file for FillerSeqNotext and redraws the invoice list at the match, or
     ''' at the start if not found.
     ''' </summary>
     Function ShowSalesFileAtKey()
